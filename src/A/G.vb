@@ -7,7 +7,7 @@ Imports System.IO
 
 Namespace Global.A
 
-Module G
+Partial Module G
     ''' <summary>
     ''' This field must stay above _profileOptionsFn. Module fields initialise in textual order, and
     ''' the initialiser below calls fProfilesDirectory, which reads and caches this value.

@@ -7,7 +7,7 @@ Imports System.Reflection
 
 
 Namespace Global.A
-Friend Module g
+Partial Friend Module g
     Private Const BufferSize As Integer = 32000
     Private Declare Unicode Function GetPrivateProfileString Lib "kernel32.dll" Alias "GetPrivateProfileString" (ByVal p0 As String, ByVal p1 As String, ByVal p2 As String, ByVal p3 As StringBuilder, ByVal p4 As Integer, ByVal p5 As String) As Integer
     Private Declare Unicode Function WritePrivateProfileString Lib "kernel32.dll" Alias "WritePrivateProfileString" (ByVal p0 As String, ByVal p1 As String, ByVal p2 As String, ByVal p3 As String) As Boolean
