@@ -133,7 +133,7 @@ Public Class ProxyCheckerClass
                 ' Three sources are tried in order until one gives a valid IP: a curl download
                 ' (10000 ms), one fixed service (10000 ms), then the first answering service
                 ' (5000 ms).
-                xRequiredCountryCode = ProxyHelperClass.DownloadStringWithCURL(_CURLPATH, ZalsaNo.baa.ben.aDa, baa.ben.an, 0, ProxyHelperClass.ProxyType.UNKNOWN, 10000, 1, 1, 0)
+                xRequiredCountryCode = ProxyHelperClass.DownloadStringWithCURL(_CURLPATH, baa.ben.aDa, baa.ben.an, 0, ProxyHelperClass.ProxyType.UNKNOWN, 10000, 1, 1, 0)
 
                 If MM.GF.IsValidIP(xRequiredCountryCode) = False Then
                     xRequiredCountryCode = ProxyHelperClass.WhatIsMyIP(ProxyHelperClass.CheckMyIPFrom.dortedorcom, baa.ben.an, baa.ben.an, 10000)
