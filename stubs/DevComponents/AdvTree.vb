@@ -157,7 +157,7 @@ Namespace DevComponents.AdvTree
         End Property
     End Class
 
-    ''' <summary>The tree's nodes; Add, AddRange, Insert and Remove raise AfterNodeInsert / AfterNodeRemove, Clear raises nothing.</summary>
+    ''' <summary>The tree's nodes (or, without a tree, a plain list); Add, AddRange, Insert and Remove raise AfterNodeInsert / AfterNodeRemove, Clear raises nothing.</summary>
     Public Class NodeCollection
         Inherits ObjectModel.Collection(Of Node)
         Private ReadOnly _tree As AdvTree
@@ -176,27 +176,31 @@ Namespace DevComponents.AdvTree
             For Each n In l
                 Items.Add(n)
             Next
-            _tree.Invalidate()
+            _tree?.Invalidate()
         End Sub
         Protected Overrides Sub InsertItem(index As Integer, item As Node)
-            item.Tree = _tree : item.Owner = Me
             MyBase.InsertItem(index, item)
+            If _tree Is Nothing Then Return
+            item.Tree = _tree : item.Owner = Me
             _tree.Invalidate()
             _tree.OnAfterNodeInsert(New TreeNodeCollectionEventArgs(item))
         End Sub
         Protected Overrides Sub RemoveItem(index As Integer)
             Dim n = Me(index)
             MyBase.RemoveItem(index)
+            If _tree Is Nothing Then Return
             n.Tree = Nothing : n.Owner = Nothing
             _tree.Deselect(n)
             _tree.OnAfterNodeRemove(New TreeNodeCollectionEventArgs(n))
         End Sub
         Protected Overrides Sub ClearItems()
-            For Each n In Me
-                n.Tree = Nothing : n.Owner = Nothing
-            Next
+            If _tree IsNot Nothing Then
+                For Each n In Me
+                    n.Tree = Nothing : n.Owner = Nothing
+                Next
+                _tree.Deselect(Nothing)
+            End If
             MyBase.ClearItems()
-            _tree.Deselect(Nothing)
         End Sub
     End Class
 
@@ -291,9 +295,9 @@ Namespace DevComponents.AdvTree
         End Sub
         Public ReadOnly Property SelectedNodes As NodeCollection
             Get
-                Dim c As New NodeCollection(Me)
+                Dim c As New NodeCollection(Nothing)
                 For Each n In _selected
-                    CType(c, IList(Of Node)).Add(n)
+                    c.Add(n)
                 Next
                 Return c
             End Get
@@ -342,7 +346,7 @@ Namespace DevComponents.AdvTree
             _widths.Clear()
             Dim visible = Nodes.Where(Function(x) x.Visible).ToList
             If Columns.Count = 0 Then
-                _widths.Add(Math.Max(ClientSize.Width, If(visible.Count = 0, 0, visible.Max(Function(n) CellWidth(g, n, 0)))))
+                _widths.Add(If(visible.Count = 0, 0, visible.Max(Function(n) CellWidth(g, n, 0))))
             Else
                 For i = 0 To Columns.Count - 1
                     Dim c = Columns(i), w = c.Width.Absolute
@@ -355,12 +359,12 @@ Namespace DevComponents.AdvTree
                     End If
                     _widths.Add(w)
                 Next
-                Dim s = Columns.ToList.FindLastIndex(Function(c) c.StretchToFill)
-                If s >= 0 Then _widths(s) += Math.Max(ClientSize.Width - _widths.Sum, 0)
             End If
             _rowsTop = If(ColumnsVisible AndAlso Columns.Count > 0, Math.Max(Font.Height + 6, 20), 0)
             Dim h = visible.Sum(Function(n) RowHeight(n))
             AutoScrollMinSize = New Size(_widths.Sum, _rowsTop + h)
+            Dim s = If(Columns.Count = 0, 0, Columns.ToList.FindLastIndex(Function(c) c.StretchToFill))
+            If s >= 0 Then _widths(s) += Math.Max(ClientSize.Width - _widths.Sum, 0)
             Return _rowsTop + h
         End Function
         Friend ReadOnly Property ContentHeight As Integer

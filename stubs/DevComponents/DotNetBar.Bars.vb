@@ -149,7 +149,9 @@ Namespace DevComponents.DotNetBar
                 If value Is _selected Then Return
                 Dim old = _selected
                 _selected = value
-                Rebuild()
+                For Each it In Entries
+                    If it.Changed IsNot Nothing Then it.Changed()
+                Next
                 RaiseEvent SelectedTabChanged(Me, New SuperTabStripSelectedTabChangedEventArgs With {.OldValue = old, .NewValue = value})
             End Set
         End Property

@@ -121,7 +121,15 @@ Namespace DevComponents.DotNetBar.SuperGrid
     End Class
 
     Public Class GridElement
-        Public Overridable Property Visible As Boolean = True
+        Private _visible As Boolean = True
+        Public Overridable Property Visible As Boolean
+            Get
+                Return _visible
+            End Get
+            Set(value As Boolean)
+                _visible = value
+            End Set
+        End Property
     End Class
 
     ''' <summary>A text line above (Caption, Title, Header) or below (Footer) the rows; it shows markup.</summary>
@@ -303,7 +311,7 @@ Namespace DevComponents.DotNetBar.SuperGrid
         Public Sub EnsureVisible(center As Boolean)
             Dim v = Panel.View
             If Index >= v.RowCount OrElse (IsOnScreen AndAlso Not center) Then Return
-            v.FirstDisplayedScrollingRowIndex = Math.Max(0, If(center, Index - v.DisplayedRowCount(False) \ 2, Index))
+            v.ScrollTo(Math.Max(0, If(center, Index - v.DisplayedRowCount(False) \ 2, Index)))
         End Sub
     End Class
 
@@ -338,7 +346,7 @@ Namespace DevComponents.DotNetBar.SuperGrid
     ''' <summary>The grid's rows and columns. In virtual mode VirtualRowCount sets the row count and rows are loaded when shown.</summary>
     Public Class GridPanel
         Inherits GridElement
-        Friend ReadOnly Grid As SuperGridControl, View As DataGridView
+        Friend ReadOnly Grid As SuperGridControl, View As GridView
         Private ReadOnly _cache As New Dictionary(Of Integer, GridRow)
         Private _count As Integer
         Public ReadOnly Property Columns As GridColumnCollection
@@ -357,7 +365,7 @@ Namespace DevComponents.DotNetBar.SuperGrid
         Public Property EnsureVisibleAfterSort As Boolean
         Public Property EnableColumnFiltering As Boolean
         Public Property FilterLevel As FilterLevel
-        Friend Sub New(grid As SuperGridControl, view As DataGridView)
+        Friend Sub New(grid As SuperGridControl, view As GridView)
             Me.Grid = grid : Me.View = view
             Columns = New GridColumnCollection(Me)
             VirtualRows = New GridRowCollection(AddressOf GetRow, Function() _count, AddressOf Reset)
@@ -458,10 +466,24 @@ Namespace DevComponents.DotNetBar.SuperGrid
         End Function
     End Class
 
+    ''' <summary>The DataGridView inside a SuperGridControl.</summary>
+    Public Class GridView
+        Inherits DataGridView
+        ''' <summary>Makes row i the first shown. Mono's grid only stores FirstDisplayedScrollingRowIndex and scrolls on its scroll bar's Scroll, so that is raised too.</summary>
+        Friend Sub ScrollTo(i As Integer)
+            FirstDisplayedScrollingRowIndex = i
+            Dim m = GetType(DataGridView).GetMethod("OnVScrollBarScroll", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            If m Is Nothing Then Return
+            Dim v = i * RowTemplate.Height
+            If v <= VerticalScrollBar.Maximum Then VerticalScrollBar.Value = v
+            m.Invoke(Me, {VerticalScrollBar, New ScrollEventArgs(ScrollEventType.ThumbPosition, v)})
+        End Sub
+    End Class
+
     ''' <summary>A grid in virtual mode: it raises LoadVirtualRow for each row it shows and PreRenderCell for each cell it draws; cells holding an Image draw it.</summary>
     Public Class SuperGridControl
         Inherits Control
-        Private WithEvents View As New DataGridView With {.Dock = DockStyle.Fill, .VirtualMode = True, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .ReadOnly = True,
+        Private WithEvents View As New GridView With {.Dock = DockStyle.Fill, .VirtualMode = True, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False, .ReadOnly = True,
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = True, .BorderStyle = BorderStyle.None, .BackgroundColor = SystemColors.Window, .AllowUserToResizeRows = False}
         Public ReadOnly Property PrimaryGrid As GridPanel
         Public ReadOnly Property DefaultVisualStyles As New Style.DefaultVisualStyles
