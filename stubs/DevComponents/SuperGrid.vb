@@ -35,78 +35,42 @@ Namespace DevComponents.DotNetBar.SuperGrid
     Public Class GridEventArgs
         Inherits EventArgs
         Public Property GridPanel As GridPanel
-        Public Sub New(panel As GridPanel)
-            GridPanel = panel
-        End Sub
     End Class
     Public Class GridRowEventArgs
         Inherits GridEventArgs
         Public Property GridRow As GridRow
-        Public Sub New(panel As GridPanel, row As GridRow)
-            MyBase.New(panel) : GridRow = row
-        End Sub
     End Class
     Public Class GridVirtualRowEventArgs
         Inherits GridRowEventArgs
-        Public Sub New(panel As GridPanel, row As GridRow)
-            MyBase.New(panel, row)
-        End Sub
     End Class
     Public Class GridRowClickEventArgs
         Inherits GridRowEventArgs
-        Public Sub New(panel As GridPanel, row As GridRow)
-            MyBase.New(panel, row)
-        End Sub
     End Class
     Public Class GridRowDoubleClickEventArgs
         Inherits GridRowEventArgs
-        Public Sub New(panel As GridPanel, row As GridRow)
-            MyBase.New(panel, row)
-        End Sub
     End Class
     Public Class GridPreRenderRowEventArgs
         Inherits GridRowEventArgs
-        Public Sub New(panel As GridPanel, row As GridRow)
-            MyBase.New(panel, row)
-        End Sub
     End Class
     Public Class GridPostRenderRowEventArgs
         Inherits GridRowEventArgs
-        Public Sub New(panel As GridPanel, row As GridRow)
-            MyBase.New(panel, row)
-        End Sub
     End Class
     Public Class GridRowAddedEventArgs
         Inherits GridEventArgs
-        Public Sub New(panel As GridPanel)
-            MyBase.New(panel)
-        End Sub
     End Class
     Public Class GridRowDeletedEventArgs
         Inherits GridEventArgs
-        Public Sub New(panel As GridPanel)
-            MyBase.New(panel)
-        End Sub
     End Class
     Public Class GridColumnHeaderClickEventArgs
         Inherits GridEventArgs
         Public Property GridColumn As GridColumn
-        Public Sub New(panel As GridPanel, column As GridColumn)
-            MyBase.New(panel) : GridColumn = column
-        End Sub
     End Class
     Public Class GridPreRenderCellEventArgs
         Inherits GridEventArgs
         Public Property GridCell As GridCell
-        Public Sub New(panel As GridPanel, cell As GridCell)
-            MyBase.New(panel) : GridCell = cell
-        End Sub
     End Class
     Public Class GridPostRenderCellEventArgs
         Inherits GridPreRenderCellEventArgs
-        Public Sub New(panel As GridPanel, cell As GridCell)
-            MyBase.New(panel, cell)
-        End Sub
     End Class
 
     ''' <summary>Used only as a GridColumn.EditorType: the column shows images.</summary>
@@ -461,7 +425,7 @@ Namespace DevComponents.DotNetBar.SuperGrid
             If _cache.TryGetValue(index, r) Then Return r
             r = New GridRow(Me, index)
             _cache(index) = r
-            Grid.OnLoadVirtualRow(New GridVirtualRowEventArgs(Me, r))
+            Grid.OnLoadVirtualRow(New GridVirtualRowEventArgs With {.GridPanel = Me, .GridRow = r})
             Return r
         End Function
     End Class
@@ -515,7 +479,7 @@ Namespace DevComponents.DotNetBar.SuperGrid
             Dim r = Row(e.RowIndex)
             If e.ColumnIndex >= r.Cells.Count Then Return
             Dim c = r.Cells(e.ColumnIndex)
-            RaiseEvent PreRenderCell(Me, New GridPreRenderCellEventArgs(PrimaryGrid, c))
+            RaiseEvent PreRenderCell(Me, New GridPreRenderCellEventArgs With {.GridPanel = PrimaryGrid, .GridCell = c})
             e.Value = c.Value
         End Sub
         Private Sub View_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles View.CellFormatting
@@ -539,28 +503,28 @@ Namespace DevComponents.DotNetBar.SuperGrid
                 e.Graphics.DrawImage(img, e.CellBounds.X + (e.CellBounds.Width - w) \ 2, e.CellBounds.Y + (e.CellBounds.Height - h) \ 2, w, h)
                 e.Handled = True
             End If
-            RaiseEvent PostRenderCell(Me, New GridPostRenderCellEventArgs(PrimaryGrid, c))
+            RaiseEvent PostRenderCell(Me, New GridPostRenderCellEventArgs With {.GridPanel = PrimaryGrid, .GridCell = c})
         End Sub
         Private Sub View_RowPrePaint(sender As Object, e As DataGridViewRowPrePaintEventArgs) Handles View.RowPrePaint
-            RaiseEvent PreRenderRow(Me, New GridPreRenderRowEventArgs(PrimaryGrid, Row(e.RowIndex)))
+            RaiseEvent PreRenderRow(Me, New GridPreRenderRowEventArgs With {.GridPanel = PrimaryGrid, .GridRow = Row(e.RowIndex)})
         End Sub
         Private Sub View_RowPostPaint(sender As Object, e As DataGridViewRowPostPaintEventArgs) Handles View.RowPostPaint
-            RaiseEvent PostRenderRow(Me, New GridPostRenderRowEventArgs(PrimaryGrid, Row(e.RowIndex)))
+            RaiseEvent PostRenderRow(Me, New GridPostRenderRowEventArgs With {.GridPanel = PrimaryGrid, .GridRow = Row(e.RowIndex)})
         End Sub
         Private Sub View_RowsAdded(sender As Object, e As DataGridViewRowsAddedEventArgs) Handles View.RowsAdded
-            RaiseEvent RowAdded(Me, New GridRowAddedEventArgs(PrimaryGrid))
+            RaiseEvent RowAdded(Me, New GridRowAddedEventArgs With {.GridPanel = PrimaryGrid})
         End Sub
         Private Sub View_RowsRemoved(sender As Object, e As DataGridViewRowsRemovedEventArgs) Handles View.RowsRemoved
-            RaiseEvent RowDeleted(Me, New GridRowDeletedEventArgs(PrimaryGrid))
+            RaiseEvent RowDeleted(Me, New GridRowDeletedEventArgs With {.GridPanel = PrimaryGrid})
         End Sub
         Private Sub View_SelectionChanged(sender As Object, e As EventArgs) Handles View.SelectionChanged
-            RaiseEvent SelectionChanged(Me, New GridEventArgs(PrimaryGrid))
+            RaiseEvent SelectionChanged(Me, New GridEventArgs With {.GridPanel = PrimaryGrid})
         End Sub
         Private Sub View_CellMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles View.CellMouseClick
-            If e.RowIndex >= 0 Then RaiseEvent RowClick(Me, New GridRowClickEventArgs(PrimaryGrid, Row(e.RowIndex)))
+            If e.RowIndex >= 0 Then RaiseEvent RowClick(Me, New GridRowClickEventArgs With {.GridPanel = PrimaryGrid, .GridRow = Row(e.RowIndex)})
         End Sub
         Private Sub View_CellMouseDoubleClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles View.CellMouseDoubleClick
-            If e.RowIndex >= 0 Then RaiseEvent RowDoubleClick(Me, New GridRowDoubleClickEventArgs(PrimaryGrid, Row(e.RowIndex)))
+            If e.RowIndex >= 0 Then RaiseEvent RowDoubleClick(Me, New GridRowDoubleClickEventArgs With {.GridPanel = PrimaryGrid, .GridRow = Row(e.RowIndex)})
         End Sub
         ''' <summary>A sortable column toggles its SortDirection and becomes the sort column; then ColumnHeaderClick is raised.</summary>
         Private Sub View_ColumnHeaderMouseClick(sender As Object, e As DataGridViewCellMouseEventArgs) Handles View.ColumnHeaderMouseClick
@@ -574,7 +538,7 @@ Namespace DevComponents.DotNetBar.SuperGrid
                 PrimaryGrid.SortColumns.Clear() : PrimaryGrid.SortColumns.Add(col)
                 PrimaryGrid.Reset()
             End If
-            RaiseEvent ColumnHeaderClick(Me, New GridColumnHeaderClickEventArgs(PrimaryGrid, col))
+            RaiseEvent ColumnHeaderClick(Me, New GridColumnHeaderClickEventArgs With {.GridPanel = PrimaryGrid, .GridColumn = col})
         End Sub
         Private Sub View_MouseUp(sender As Object, e As MouseEventArgs) Handles View.MouseUp
             OnMouseUp(New MouseEventArgs(e.Button, e.Clicks, e.X + View.Left, e.Y + View.Top, e.Delta))
