@@ -178,8 +178,8 @@ Namespace DevComponents.DotNetBar
     ''' <summary>The application-wide skin; setting Style keeps the one before in PreviousStyle.</summary>
     Public Class StyleManager
         Inherits Component
-        Private Shared _style As eStyle = eStyle.Office2010Blue
-        Public Shared Property PreviousStyle As eStyle = eStyle.Office2010Blue
+        Private Shared _style As eStyle
+        Public Shared Property PreviousStyle As eStyle
         Public Shared Property ColorTint As Color
         Public Shared Property MetroColorGeneratorParameters As Metro.ColorTables.MetroColorGeneratorParameters
         Public Shared Property Style As eStyle
