@@ -15,7 +15,7 @@ Module H
     Public MainForm As System.Windows.Forms.Form = Nothing
     Public InvokeRequired As Boolean = False
     Public CurrentProduct As frmKayit.ProductType = frmKayit.ProductType.FreeWareWithLiteUpgradeToPro
-    Private Sub DownloadManual1()
+    Friend Sub DownloadManual1()
         Dim lst As New List(Of String)
         lst.Add(My.Resources.DEVCOMPONENTS_FTP)
         lst.Add(My.Resources.DEVCOMPONENTS_OFFICIAL_DL)

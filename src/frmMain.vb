@@ -1,0 +1,16 @@
+''' <summary>
+''' Main window: the toolbar, the ad box and the donate button, and one button for each tool window.
+''' </summary>
+Public Class frmMain
+
+    Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Me.Text = A.H.AppName
+        Me.MainTopMenu1.Init()
+    End Sub
+
+    Private Sub AddOpener(ByVal text As String, ByVal open As Action)
+        Dim b As New DevComponents.DotNetBar.ButtonX With {.Text = text, .Width = 220, .Height = 32}
+        AddHandler b.Click, Sub() open()
+        Me.PanelTools.Controls.Add(b)
+    End Sub
+End Class
