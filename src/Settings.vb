@@ -156,8 +156,8 @@ Namespace Global
     End Class
 End Namespace
 
-''' <summary>Application services: settings, UI language, error display.</summary>
-Public NotInheritable Class AppCore
+''' <summary>Application services: settings, UI language, error display (AppCore.ErrorReporter.vb).</summary>
+Partial Public NotInheritable Class AppCore
 
     ''' <summary>
     ''' Settings in the current user's registry: HKEY_CURRENT_USER\Software\app\section, value
@@ -196,12 +196,6 @@ Public NotInheritable Class AppCore
         Public Shared Function IsLocalized() As Boolean
             Return MM.Localization.IsTurkish()
         End Function
-    End Class
-
-    Public NotInheritable Class ErrorReporter
-        Public Shared Sub ShowException(ex As Exception, autoClose As Boolean, timeout As Integer, location As LocationNew)
-            Global.ZalsaNo.ErrorReporter.Show(ex, autoClose, timeout, location)
-        End Sub
     End Class
 
 End Class
