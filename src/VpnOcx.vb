@@ -29,6 +29,7 @@ Public Class VpnOcx
         btnConnect.Text = If(connected, "Disconnect", "Connect")
         btnConnect.Enabled = Not VpnClient.Busy
         lblStatus.Text = String.Format("{0}    {1} servers", If(connected, "Connected to " & VpnClient.Selected?.HostName, "Not connected"), VpnClient.Servers.Count)
+        TakeSelection()
     End Sub
 
     Private Sub gridServers_LoadVirtualRow(sender As Object, e As SuperGrid.GridVirtualRowEventArgs) Handles gridServers.LoadVirtualRow
@@ -39,8 +40,15 @@ Public Class VpnOcx
         Next
     End Sub
 
-    ''' <summary>The chosen row becomes the server to dial, unless a connection is up or being made.</summary>
     Private Sub gridServers_SelectionChanged(sender As Object, e As SuperGrid.GridEventArgs) Handles gridServers.SelectionChanged
+        TakeSelection()
+    End Sub
+
+    ''' <summary>
+    ''' The highlighted row (the first when several are) is the server to dial, also after a sort,
+    ''' unless a connection is up or being made.
+    ''' </summary>
+    Private Sub TakeSelection()
         Dim rows = gridServers.PrimaryGrid.SelectedRows
         If rows.Count = 0 OrElse VpnClient.Busy OrElse VpnClient.Is_VPN_Connected Then Return
         If rows(0).Index < VpnClient.Servers.Count Then VpnClient.Selected = VpnClient.Servers(rows(0).Index)
