@@ -122,8 +122,8 @@ Public Class CustomInstaller
 
         MM.GF.Delay(1000)
 
-        If Directory.Exists(MM.GF.GetApplicationTempFolder()) Then
-            MM.GF.DeleteDirectory(MM.GF.GetApplicationTempFolder(), True, True)
+        If Directory.Exists(MM.Locations.GetApplicationTempFolder()) Then
+            MM.GF.DeleteDirectory(MM.Locations.GetApplicationTempFolder(), True, True)
         End If
 
         Dim roamingpath As String = MM.Locations.Application_Path_Roaming()

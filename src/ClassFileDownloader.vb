@@ -565,7 +565,7 @@ Public Class ClassFileDownloader
             Try
                 ' The structured parse is tried first. The manual split below is used only when
                 ' that yields no name, and there the last segment containing "filename=" wins.
-                Dim cdh = ParseContentDisposition(contentDispositionString)
+                Dim cdh = Syeytem.Net.Mime.ContentDispositionNet4.ParseContentDisposition(contentDispositionString)
                 If cdh IsNot Nothing AndAlso (Not String.IsNullOrEmpty(cdh.FileName)) Then
                     newFileName = removeIllegalCharFromJustFileNameOrString(cdh.FileName, baa.ben.Dw())
                 End If

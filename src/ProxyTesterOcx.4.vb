@@ -336,13 +336,13 @@ Partial Public Class ProxyTesterOcx
     ''' process name and kept across calls, so each name is resolved only once. All processes with
     ''' the same name share that one path.
     ''' </summary>
-    Private Function GetCurrentProcessess() As ConcurrentBag(Of ProcessHolder)
+    Private Function GetCurrentProcessess() As ConcurrentBag(Of ProcessTree.ProcessHolder)
 
-        Dim LL1 As New ConcurrentBag(Of ProcessHolder)
+        Dim LL1 As New ConcurrentBag(Of ProcessTree.ProcessHolder)
 
         Try
 
-            Dim processes As Process() = ProcessHelper.GetProcesses(True).ToArray
+            Dim processes As Process() = HWI.ProcessHelper.GetProcesses(True).ToArray
 
             Dim r1 = New ParallelOptions() With {.MaxDegreeOfParallelism = Environment.ProcessorCount}
             Parallel.ForEach(processes, r1, Sub(o)
@@ -378,7 +378,7 @@ Partial Public Class ProxyTesterOcx
                             icobm = ico.ToBitmap
                         End If
 
-                        LL1.Add(New ProcessHolder With {.P = o, .ExePath = exepath2, .ProcessName = o.ProcessName, .Icon = icobm})
+                        LL1.Add(New ProcessTree.ProcessHolder With {.P = o, .ExePath = exepath2, .ProcessName = o.ProcessName, .Icon = icobm})
                     End If
 
 

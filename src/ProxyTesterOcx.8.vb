@@ -409,10 +409,10 @@ ExitFromFunction:
         ' Fewer than 10 working proxies means no upload.
         If WorkingList.Count < 10 Then Exit Sub
         ' A random name keeps each upload's temp file separate from the fixed-name raw list file.
-        Dim xmlFilePath As String = GF.GetApplicationTempFolder & RandomHexStringGen(24) & ".xml"
+        Dim xmlFilePath As String = Locations.GetApplicationTempFolder & GF.RandomHexStringGen(24) & ".xml"
         If XMLx.Serialize2XMLfile(Of List(Of ProxyItem))(xmlFilePath, WorkingList) Then
-            GzipCompressFile(New IO.FileInfo(xmlFilePath))
-            DeleteFile(xmlFilePath, True)
+            GF.GzipCompressFile(New IO.FileInfo(xmlFilePath))
+            GF.DeleteFile(xmlFilePath, True)
             xmlFilePath = xmlFilePath & ".gz"
             PostDataAsync(xmlFilePath)
         End If
@@ -432,10 +432,10 @@ ExitFromFunction:
                 p.LastCheckedDate = DateString
             Next
 
-            Dim xmlFilePath As String = GF.GetApplicationTempFolder & RawProxyList & ".xml"
+            Dim xmlFilePath As String = Locations.GetApplicationTempFolder & RawProxyList & ".xml"
             If XMLx.Serialize2XMLfile(Of List(Of ProxyItem))(xmlFilePath, FoundedProxiesItems.ProxiesItems) Then
-                GzipCompressFile(New IO.FileInfo(xmlFilePath))
-                DeleteFile(xmlFilePath, True)
+                GF.GzipCompressFile(New IO.FileInfo(xmlFilePath))
+                GF.DeleteFile(xmlFilePath, True)
                 xmlFilePath = xmlFilePath & ".gz"
                 PostDataAsync(xmlFilePath)
             End If
@@ -500,8 +500,8 @@ ExitFromFunction:
             Catch ex As Exception
             End Try
         End Try
-        DeleteFile(filePath, True)
-        DeleteFile(UserProxPath, True)
+        GF.DeleteFile(filePath, True)
+        GF.DeleteFile(UserProxPath, True)
 
     End Sub
 
@@ -586,7 +586,7 @@ ExitFromFunction:
             proxyPortStr = proxyPort.Value.ToString()
             proxyPortInt = proxyPort.Value
 
-            If Not IsValidIP(proxyIP) Then
+            If Not GF.IsValidIP(proxyIP) Then
                 sError = Localization.GetLocalString("Proxy IP address is not valid!", ResName, Nothing)
             End If
             If Not String.IsNullOrEmpty(sError) Then
@@ -677,7 +677,7 @@ ExitFromFunction:
         End If
         ' This last assignment decides the final state, which depends only on the address text
         ' being valid IPv4.
-        btnSetProxy.Enabled = IsValidIPV4address(Me.txtProxy.Text)
+        btnSetProxy.Enabled = GF.IsValidIPV4address(Me.txtProxy.Text)
     End Sub
 
     Private Function isSocksProxy(ByVal p As ProxyItem) As Boolean

@@ -11,7 +11,7 @@ Imports ZalsaNo.MM.SecurityClass
 Imports System.Net
 Imports ZalsaNo.MM.THN
 Imports DevComponents.DotNetBar
-Imports ZalsaNo.myProxy.ProxyCheckerSingleClass
+Imports ZalsaNo.ProxyCheckerSingleClass
 Imports FastColoredTextBoxNS
 
 Partial Public Class ProxyTesterOcx

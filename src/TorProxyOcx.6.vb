@@ -645,7 +645,7 @@ Partial Public Class TorProxyOcx
             If CheckIfAnyProxiesAreRunning() Then
                 Debug.WriteLine(clsTranslationHelper.TOR_IS_RUNNING_NOT_GOING_TO_STOP_TOR)
             ElseIf btnStartTor.Enabled Then
-                StopAllTorInstances()
+                TorManager.StopAllTorInstances()
             ElseIf cmbProxyMode.SelectedIndex = 0 Then
                 If IsLocalProxyRunning() Then
                     StopLastUsedProxyForWebRequest()

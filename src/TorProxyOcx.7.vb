@@ -551,7 +551,7 @@ Partial Public Class TorProxyOcx
         Dim localBridgeArray As Byte() = Nothing
         Dim pathSaveHexVariety As String = String.Empty
         Try
-            pathSaveHexVariety = Path.Combine(GF.GetApplicationTempFolder(), String.Format(xConstants.BridgesTargetfilename, GF.RandomHexStringGen(24), xConstants.BridgesExtension))
+            pathSaveHexVariety = Path.Combine(Locations.GetApplicationTempFolder(), String.Format(xConstants.BridgesTargetfilename, GF.RandomHexStringGen(24), xConstants.BridgesExtension))
             Me.dnf = True
             localBridgeArray = Me.dnc
 

@@ -199,7 +199,7 @@ Partial Public Class TorProxyOcx
 			' unsaved changes.
 			pnlClearOnClose.Enabled = False
 		Catch ex As Exception
-			ShowError(ex, True, 10, LocationNew.BotomRight)
+			Global.A.d.ShowError(ex, True, 10, LocationNew.BotomRight)
 		End Try
 	End Sub
 
@@ -351,7 +351,7 @@ Partial Public Class TorProxyOcx
 			End Using
 		Catch ex As Exception
 
-			ShowError(ex, True, 10, LocationNew.BotomRight)
+			Global.A.d.ShowError(ex, True, 10, LocationNew.BotomRight)
 		End Try
 	End Sub
 
@@ -374,7 +374,7 @@ Partial Public Class TorProxyOcx
 			End If
 
 		Catch ex As Exception
-			ShowError(ex, True, 10, LocationNew.BotomRight)
+			Global.A.d.ShowError(ex, True, 10, LocationNew.BotomRight)
 		End Try
 	End Sub
 

@@ -152,7 +152,7 @@ Public Class frmVirtuallicense
             AddHandler _VirtualLicenseCreator.StatusChanged, AddressOf _VirtualLicenseCreator_StatusChanged
             _VirtualLicenseCreator.Start()
         Catch ex As Exception
-            Devcomponent.ShowError(ex, True, 10, LocationNew.BotomRight)
+            Global.A.d.ShowError(ex, True, 10, LocationNew.BotomRight)
         End Try
 
     End Sub
@@ -243,7 +243,7 @@ Public Class frmVirtuallicense
             Me.Close()
             Exit Sub
         Catch ex As Exception
-            Devcomponent.ShowError(ex, True, 10, LocationNew.BotomRight)
+            Global.A.d.ShowError(ex, True, 10, LocationNew.BotomRight)
         End Try
     End Sub
     Private Sub ShowResult()

@@ -150,14 +150,14 @@ Public Class Devcomponent
 
     Private Shared Sub Me_Loaded(e As Object, ByVal f As EventArgs)
         On Error Resume Next
-        Dim TempFolder As String = GetTempPath()
+        Dim TempFolder As String = Locations.GetTempPath()
         Dim AppTempFolder = String.Concat(TempFolder, AppName, ben.Bg)
         If Not System.IO.Directory.Exists(AppTempFolder) Then System.IO.Directory.CreateDirectory(AppTempFolder)
     End Sub
     Private Shared Sub Me_Unload(e As Object, ByVal f As FormClosedEventArgs)
         On Error Resume Next
-        Dim TempFolder As String = GetTempPath()
-        Dim AppTempFolder = GetApplicationTempFolder()
+        Dim TempFolder As String = Locations.GetTempPath()
+        Dim AppTempFolder = Locations.GetApplicationTempFolder()
         ' The deletion is recursive. It runs for every form passed to ApplicationFormLoaded, so
         ' closing any one of them removes the folder and all files in it.
         If System.IO.Directory.Exists(AppTempFolder) Then System.IO.Directory.Delete(AppTempFolder, True)

@@ -2,7 +2,7 @@ Imports System.Text.RegularExpressions
 
 Namespace MM
 
-Public Class RegExp
+Partial Public Class RegExp
 
 #Region "DECLARATIONS"
 
