@@ -94,12 +94,13 @@ Partial Public Class GF
             Return Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName = "tr"
         End Get
     End Property
-    ''' <summary>True when the UI language is one the program has its own texts in (English, Turkish);
+    ''' <summary>True when the UI language is one the program has its own texts in (English, also for the
+    ''' invariant culture, and Turkish);
     ''' otherwise the shorter technical messages are shown.</summary>
     Public Shared ReadOnly Property isReadableLanguage As Boolean
         Get
-            Dim l = Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName
-            Return l = "en" OrElse l = "tr"
+            Dim c = Globalization.CultureInfo.CurrentUICulture
+            Return c.Name = String.Empty OrElse c.TwoLetterISOLanguageName = "en" OrElse c.TwoLetterISOLanguageName = "tr"
         End Get
     End Property
     Public Shared Function Is64bit() As Boolean
@@ -184,15 +185,22 @@ Partial Public Class GF
         Return GetUniqueCountries().ToDictionary(Function(r) r.TwoLetterISORegionName, Function(r) r.EnglishName, StringComparer.OrdinalIgnoreCase)
     End Function
     ''' <summary>Time span as text, e.g. "2d 3h 4m 5s". partsToShow picks units by index (0 months,
-    ''' 1 days, 2 hours, 3 minutes, 4 seconds); without it every unit from the first non-zero one is shown.</summary>
+    ''' 1 days, 2 hours, 3 minutes, 4 seconds); without it, or when all picked units are zero, every
+    ''' unit from the first non-zero one is shown.</summary>
     Public Shared Function ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(ms As Double, ParamArray partsToShow As Integer()) As String
         Dim t = TimeSpan.FromMilliseconds(Math.Max(0, ms))
         Dim v = {t.Days \ 30, t.Days Mod 30, t.Hours, t.Minutes, t.Seconds}
         Dim u = {"mo", "d", "h", "m", "s"}
         Dim sb As New Text.StringBuilder
-        For i = 0 To 4
-            If If(partsToShow.Length > 0, partsToShow.Contains(i), sb.Length > 0 OrElse v(i) > 0 OrElse i = 4) Then sb.Append(v(i)).Append(u(i)).Append(" "c)
-        Next
+        If partsToShow.Any(Function(i) i >= 0 AndAlso i <= 4 AndAlso v(i) > 0) Then
+            For i = 0 To 4
+                If partsToShow.Contains(i) Then sb.Append(v(i)).Append(u(i)).Append(" "c)
+            Next
+        Else
+            For i = 0 To 4
+                If sb.Length > 0 OrElse v(i) > 0 OrElse i = 4 Then sb.Append(v(i)).Append(u(i)).Append(" "c)
+            Next
+        End If
         Return sb.ToString().TrimEnd()
     End Function
     Public Shared Function GetFilename4CurrentDateTime(withMilliseconds As Boolean) As String
@@ -588,13 +596,10 @@ Partial Public Class GF
     Public Shared Function BytesToHex(b As Byte()) As String
         Return BitConverter.ToString(b).Replace("-", String.Empty)
     End Function
-    ''' <summary>A number in hexadecimal (upper case).</summary>
-    Public Shared Function ToHexString(n As ULong) As String
-        Return n.ToString("X")
-    End Function
-    ''' <summary>The UTF-8 bytes of a text in hexadecimal.</summary>
-    Public Shared Function ToHexString(s As String) As String
-        Return BytesToHex(Text.Encoding.UTF8.GetBytes(If(s, String.Empty)))
+    ''' <summary>A whole number in hexadecimal (upper case), or the UTF-8 bytes of a text in hexadecimal.</summary>
+    Public Shared Function ToHexString(value As Object) As String
+        If TypeOf value Is String Then Return BytesToHex(Text.Encoding.UTF8.GetBytes(CStr(value)))
+        Return String.Format("{0:X}", value)
     End Function
 #End Region
 

@@ -39,10 +39,12 @@ Namespace MM
             End Get
         End Property
 
-        ''' <summary>Two-letter code of the installed system's UI language, e.g. "en".</summary>
+        ''' <summary>Two-letter code of the installed system's UI language, e.g. "en" (the user's when the
+        ''' system reports the invariant culture).</summary>
         Public Shared ReadOnly Property OSlang As String
             Get
-                Return Globalization.CultureInfo.InstalledUICulture.TwoLetterISOLanguageName
+                Dim c = Globalization.CultureInfo.InstalledUICulture
+                Return If(c.Name = String.Empty, TryToGuessUserCulture(), c).TwoLetterISOLanguageName
             End Get
         End Property
 
