@@ -329,7 +329,7 @@ Public Class ProcessTree
     ''' settings file.
     ''' </summary>
     <Serializable()> _
-    Public Class ProcessHolder
+    Partial Public Class ProcessHolder
 
         ''' <summary>
         ''' Images are not written to the settings file, so Start sets them again after loading.

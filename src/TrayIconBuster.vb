@@ -8,7 +8,7 @@ Public Module TrayIconBuster
     <Runtime.InteropServices.DllImport("user32.dll")>
     Private Function EnumThreadWindows(threadId As Integer, callback As EnumWindowsProc, lParam As IntPtr) As Boolean
     End Function
-    <Runtime.InteropServices.StructLayout(Runtime.InteropServices.LayoutKind.Sequential)>
+    <Runtime.InteropServices.StructLayout(Runtime.InteropServices.LayoutKind.Sequential, CharSet:=Runtime.InteropServices.CharSet.Unicode)>
     Private Structure NOTIFYICONDATA
         Public cbSize As Integer
         Public hWnd As IntPtr
@@ -16,8 +16,10 @@ Public Module TrayIconBuster
         Public uFlags As Integer
         Public uCallbackMessage As Integer
         Public hIcon As IntPtr
+        <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.ByValTStr, SizeConst:=64)>
+        Public szTip As String
     End Structure
-    <Runtime.InteropServices.DllImport("shell32.dll")>
+    <Runtime.InteropServices.DllImport("shell32.dll", CharSet:=Runtime.InteropServices.CharSet.Unicode)>
     Private Function Shell_NotifyIcon(message As Integer, ByRef data As NOTIFYICONDATA) As Boolean
     End Function
     Private Const NIM_DELETE As Integer = 2
