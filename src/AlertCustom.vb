@@ -73,8 +73,8 @@ Public Class AlertCustom
             s = MM.GF.removeHtmlTags(s)
             s = Replace(s, en.Nothing, en.NewLineMe, Count:=-1)
             s = Replace(s, en.BR2, en.Balloon, Count:=-1)
-            Clipboard.SetText(s.Trim)
-            MessageBox.Show(Me, Clipboard.GetText, H.cor, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            System.Windows.Forms.Clipboard.SetText(s.Trim)
+            MessageBox.Show(Me, System.Windows.Forms.Clipboard.GetText, H.cor, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             ' An existing folder wins, then an existing file, and only otherwise is the text tried
             ' as a web address; a link that matches none of these does nothing.

@@ -43,16 +43,16 @@ Public Class CountTimeOCX
         On Error Resume Next
         Dim OneHour As Integer = 60 * 30
         ' Outside debug builds the countdown is raised to at least 1800 seconds (60 * 30).
-        If Not GF.isDebug Then If CountDownFromInSecond < OneHour Then CountDownFromInSecond = OneHour
+        If Not MM.GF.isDebug Then If CountDownFromInSecond < OneHour Then CountDownFromInSecond = OneHour
 
         ' Any value of 3600 or more is reset to 1800, so outside debug the range is 1800 to 3599;
         ' for example 7200 becomes 1800.
         If CountDownFromInSecond >= 2 * OneHour Then CountDownFromInSecond = OneHour
         If Licensing.IsTrial() Then
-            Dim strRemaining As String = GF.ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(CountDownFromInSecond * 1000, 1, 2, 1)
+            Dim strRemaining As String = MM.GF.ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(CountDownFromInSecond * 1000, 1, 2, 1)
             lblUpgrade.Text = String.Format("Trial period expired. Upgrade now 40% OFF: {0}", strRemaining)
         Else
-            Dim strRemaining As String = GF.ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(CountDownFromInSecond * 1000, 3, 4, 3, 4)
+            Dim strRemaining As String = MM.GF.ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(CountDownFromInSecond * 1000, 3, 4, 3, 4)
             lblUpgrade.Text = String.Format("PARTNER Package - 40% OFF: {0}", strRemaining)
         End If
 
@@ -230,12 +230,12 @@ Public Class CountTimeOCX
         PictureBox1.Image = picWarning.Image
         Dim strFuckingLabel As String = String.Empty
         If Licensing.IsTrial() Then
-            Dim strRemaining As String = GF.ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(CountDownFromInSecond * 1000, 1, 2, 1)
+            Dim strRemaining As String = MM.GF.ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(CountDownFromInSecond * 1000, 1, 2, 1)
             strFuckingLabel &= lblUpgrade.Text
             strFuckingLabel &= vbCrLf
             strFuckingLabel &= em.Color(String.Format("Command <font face='wingdings'>0xAB</font> Button Hide all running bots Trading software. Trial member only can be used for maximum 1 month. Upgrade Now. Remaining: {0}", strRemaining), Color.DarkRed)
         Else
-            Dim strRemaining As String = GF.ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(CountDownFromInSecond * 1000, 3, 4, 3, 4)
+            Dim strRemaining As String = MM.GF.ConvertMilliSecondsTo_MonthDayHoursMinutesSeconds(CountDownFromInSecond * 1000, 3, 4, 3, 4)
             strFuckingLabel &= lblUpgrade.Text
             strFuckingLabel &= vbCrLf
             strFuckingLabel &= em.Color(String.Format("Your contract with us is only valid until {0}", strRemaining), Color.DarkRed)

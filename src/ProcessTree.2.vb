@@ -7,20 +7,20 @@ Partial Class ProcessTree
         <Xml.Serialization.XmlIgnore>
         Public Property ExePath As String
             Get
-                Return path
+                Return Me.path
             End Get
             Set(value As String)
-                path = value
+                Me.path = value
             End Set
         End Property
         ''' <summary>Same as img.</summary>
         <Xml.Serialization.XmlIgnore>
         Public Property Icon As Image
             Get
-                Return img
+                Return Me.img
             End Get
             Set(value As Image)
-                img = value
+                Me.img = value
             End Set
         End Property
     End Class

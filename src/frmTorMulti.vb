@@ -56,13 +56,13 @@ Public Class frmTorMulti
             ' MultipleTor counts are kept apart.
             Me.UzakIpRegEx = "MultiTorChainTorUzakIP"
             Me.Icon = My.Resources.chaintor
-            If GF.TR Then
+            If MM.GF.TR Then
                 Me.Text = "ChainTor / Tor Seçilmiş"
             Else
                 Me.Text = "Tor"
             End If
         ElseIf Me.TorMode = TorProxyOcx.TorModes.MultipleTor Then
-            If GF.TR Then
+            If MM.GF.TR Then
                 Me.Text = "Tor Laşdıkliyok / Multi Tor"
             Else
                 Me.Text = "Tor Tasikliyok / Multi Tor"
@@ -81,7 +81,7 @@ Public Class frmTorMulti
         End If
 
 
-        If GF.TR Then
+        If MM.GF.TR Then
 
             Me.btnTorCount.Text = "Toplam Tor Sayısı: " & Me.TorCount.ToString
             Me.btnTorCount.Tooltip = "Bu adada kaç tane modum başlatmak istediğinizi Seçiniz"
@@ -126,7 +126,7 @@ Public Class frmTorMulti
         If Me.MyKillSwitch IsNot Nothing Then
             If Me.MyKillSwitch.btnStopKillswitch.Enabled = True Then
                 Dim resultstr1 As String = vbNullString
-                If GF.TR Then
+                If MM.GF.TR Then
                     resultstr1 &= String.Format("{0}butonu ile Killswitch aktif. Killswitch'i pasif hale getirememe riskiniz ile burada kalabilirsiniz ya da çıkabilirsiniz. Çıkacak mısınız?{1}{1}{0}butonuna basılırsa, uygulama kapanması sırasında OpenVPN afterKillswitchHandlerScript scriptini kapatmak " &
                                             "istediğniz sorulacaktır. Burada isteklerinizi önceden belirterek kapatmayı isteyebilirsiniz. 'afterKillswitchHandlerScript' scripti genelde Killswitch'i kapatmak amacı ile " &
                                             "kullanılır.", Me.MyKillSwitch.btnStartKillswitch.Text, vbCrLf, vbCrLf)
@@ -238,7 +238,7 @@ Public Class frmTorMulti
         On Error Resume Next
         Dim ReturnValue As String = vbNullString
         If Me.TorMode = TorProxyOcx.TorModes.ChainTor Then
-            If GF.TR Then
+            If MM.GF.TR Then
 
                 ReturnValue = HtmlHelper.HTML(Me.Text, Drawing.Color.Empty, "True")
                 ReturnValue &= "<br/>" & "<br/>"
@@ -274,7 +274,7 @@ Public Class frmTorMulti
 
             End If
         ElseIf Me.TorMode = TorProxyOcx.TorModes.MultipleTor Then
-            If GF.TR Then
+            If MM.GF.TR Then
                 ReturnValue = HtmlHelper.HTML(Me.Text, Drawing.Color.Empty, "True")
                 ReturnValue &= "<br/>" & "<br/>"
                 ReturnValue &= "Multi Tor birbirinden bağımsız birden fazla Tor başlatır."
@@ -326,7 +326,7 @@ Public Class frmTorMulti
         Try
 
             Dim msgstr1 As String = vbNullString
-            If GF.TR Then
+            If MM.GF.TR Then
                 msgstr1 = String.Format("Başlatmak istediğiniz toplam tor adedini giriniz (2 ile {0} arasında). Default 2.", Me.MaxTorCount)
             Else
                 msgstr1 = String.Format("How many Tors you want to run? Enter between 2 and {0}. Default is 2", Me.MaxTorCount)
@@ -341,7 +341,7 @@ Public Class frmTorMulti
             If answerInt < 2 Then answerInt = 2
             If answerInt > Me.MaxTorCount Then answerInt = Me.MaxTorCount
             Me.TorCount = answerInt
-            If GF.TR Then
+            If MM.GF.TR Then
                 Me.btnTorCount.Text = "Toplam Tor Sayısı: " & Me.TorCount.ToString
                 Me.btnTorCount.Tooltip = "Bu adada kaç tane modum başlatmak istediğinizi Seçiniz"
             Else
@@ -372,7 +372,7 @@ Public Class frmTorMulti
                 ' is refused until the last Tor's progress bar reaches 100.
                 If LastTorProxy.pbTorProgress.Value < 100 Then
                     Dim result As String = vbNullString
-                    If GF.TR Then
+                    If MM.GF.TR Then
                         result &= "Üstteki Tor " & HtmlHelper.B(LastTorProxy.meFriendlyName) & " henüz doğrulanmadı. "
                         result &= "Yeni Chain Tor, " & HtmlHelper.B(LastTorProxy.meFriendlyName) & " proxy'si socks5 üzerinden doğrulandıktan (" & HtmlHelper.B(LastTorProxy.btnStartTor.Text) & ") sonra başlatılabilir."
                     Else
@@ -624,7 +624,7 @@ Public Class frmTorMulti
             Next
             Dim TorInfoStringStr As String = TorInfoStringBuilder.ToString
             If String.IsNullOrEmpty(TorInfoStringStr) Then
-                If GF.TR Then
+                If MM.GF.TR Then
                     TorInfoStringStr = "Hiç bir Tor henüz başlatılmamış"
                 Else
                     TorInfoStringStr = "Sorry, No Tors have been initiated yet"
