@@ -1,6 +1,6 @@
 ' Stands in for System.Management (WMI), which Mono leaves unimplemented. It answers WQL
 ' "SELECT a,b FROM Win32_X [WHERE p = 'v' AND ...]" for the Win32 classes the licence and MM/WMI.vb
-' code query, from /sys/class/dmi/id, /etc/machine-id, /etc/os-release and lsblk; every other class
+' code query, from /sys/class/dmi/id, /proc/cpuinfo, /etc/machine-id, /etc/os-release and lsblk; every other class
 ' has no instances here.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
@@ -145,6 +145,12 @@ Namespace System.Management
                     l.Add(Row("Caption", Regex.Match(If(Text("/etc/os-release"), ""), "PRETTY_NAME=""?([^""\n]*)").Groups(1).Value,
                               "Version", Text("/proc/sys/kernel/osrelease"), "CSName", Environment.MachineName,
                               "Primary", True, "InstallDate", installed))
+                Case "WIN32_PROCESSOR"
+                    ' One processor from /proc/cpuinfo (its first entry); the logical ones are its entries.
+                    Dim info = If(Text("/proc/cpuinfo"), "")
+                    Dim f = Function(k As String) Regex.Match(info, "^" & k & "\s*:\s*(.*)$", RegexOptions.Multiline).Groups(1).Value.Trim()
+                    l.Add(Row("Manufacturer", f("vendor_id"), "Name", f("model name"), "Family", CUShort(Val(f("cpu family"))),
+                              "NumberOfCores", CUInt(Val(f("cpu cores"))), "NumberOfLogicalProcessors", CUInt(Regex.Matches(info, "^processor\s*:", RegexOptions.Multiline).Count)))
                 Case "WIN32_DISKDRIVE"
                     ' Whole disks as lsblk lists them, numbered as \\.\PHYSICALDRIVEn; RAM disks left out.
                     For Each m As Match In Regex.Matches(Lsblk(), "NAME=""(?!zram)(\w+)"" TYPE=""disk"" SIZE=""(\d+)"" SERIAL=""(.*?)"" MODEL=""(.*?)"" TRAN=""(.*?)""")
