@@ -1,12 +1,13 @@
 ' Stands in for the update server of MM.Updater.UpdateChecker (URltaslak, .../updater.ashx) and for
 ' the download it offers. Usage: UpdateServer <port> <version> <file> <certificate.pfx>
-' It serves HTTPS on 127.0.0.1:<port> with the certificate (empty password):
+' It serves HTTPS on 127.0.0.1:<port> (0: a free port) with the certificate (PKCS#12, empty password;
+' Mono reads only the legacy encryption, openssl pkcs12 -legacy) and first prints a line naming the port:
 '   GET .../updater.ashx?p=<product>&v=<version>&... -> when <version> is newer than v, a ProductInfo
 '     serialized with XmlSerializer as UTF-8 (the reply the checker looks for: "<ProductInfo");
 '     otherwise an empty reply (no newer version).
 '   GET /<file name> -> the bytes of <file> (ProductInfo.Download_URL points here).
-' Run the program with curl pointed here (see README): connect-to for the update host and the
-' certificate as curl's CA.
+' The program reaches it through curl's own settings, not its code (README: CURL_HOME with a .curlrc
+' giving connect-to for the update host and the certificate as cacert).
 Imports System.Net
 Imports System.Net.Security
 Imports System.Net.Sockets
