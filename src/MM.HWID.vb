@@ -256,7 +256,7 @@ Partial Public Class HWI
             ' later step throws.
             _KodDonatim = GetRelevantHash.ToList
             Dim sb As New StringBuilder
-            sb.AppendFormat("That's 5, now give me {1} more of something and keep using it forever *_*! -> {0}:OK:", GetProductID(HWI_ServiceProductID))
+            sb.AppendFormat("That's 5, now give me {{1}} more of something and keep using it forever *_*! -> {0}:OK:", GetProductID(HWI_ServiceProductID))
             For Each s In _KodDonatim
                 sb.Append(s)
             Next

@@ -1,4 +1,16 @@
 Partial Public Class frmKayit
+    ''' <summary>The edition the program runs as.</summary>
+    Public Shared ReadOnly Property cox As ProductType
+        Get
+            Return AppInfo.Edition
+        End Get
+    End Property
+
+    ''' <summary>True when the UI language is the native one (the Turkish buttons).</summary>
+    Public Shared Function NVB() As Boolean
+        Return MM.LanguageHelper.IsNativeLanguage()
+    End Function
+
     ''' <summary>True when this copy holds a fixed activation code (the texts for fixed-licence users).</summary>
     Private Shared Function isFixedLicense() As Boolean
         Return HWI.FixedLicense.isFixedLicense(HWI.FixedLicense.AC)

@@ -1,7 +1,7 @@
 ' Stands in for System.Management (WMI), which Mono leaves unimplemented. It answers WQL
 ' "SELECT a,b FROM Win32_X [WHERE p = 'v' AND ...]" for the Win32 classes the licence and MM/WMI.vb
-' code query, from /sys/class/dmi/id, /proc/cpuinfo, /etc/machine-id, /etc/os-release and lsblk; every other class
-' has no instances here.
+' code query, from /sys/class/dmi/id, /proc/cpuinfo, /etc/machine-id, /etc/os-release and lsblk;
+' every other class has no instances here.
 Imports System.Collections.ObjectModel
 Imports System.ComponentModel
 Imports System.Globalization
