@@ -161,8 +161,9 @@ End Class
 Public Class RM
     ''' <summary>curl proxy address of Tor's SOCKS port (host, port); Tor resolves the names.</summary>
     Public Const SocksOnlyPatternExtended As String = "socks5h://{0}:{1}"
-    ''' <summary>WinINET proxy string for the local listener (host, port).</summary>
-    Public Const HTTPProxyFor As String = "http={0}:{1};https={0}:{1}"
+    ''' <summary>WinINET proxy string for the local listener (host, port): one server for all protocols,
+    ''' so HttpProxy and HttpsProxy read it back as host:port, as TorProxyOcx compares them.</summary>
+    Public Const HTTPProxyFor As String = "{0}:{1}"
     Public Const ProxyBypassList As String = "localhost;127.*;<local>"
     Public Const LocalHostPortPattern As String = "localhost:{0}"
     Public Const DefaultLabelStyle As String = en.StyleSheet
