@@ -145,7 +145,7 @@ Namespace ProxyHub
                 Dim sb As New StringBuilder
                 sb.Append(rl(0) & " " & If(fwd, "http://" & HostPort(req.Host, req.Port) & path, path) & " " & rl.Last & vbCrLf)
                 For Each h In hd
-                    If Not Forwarded(h.Key) Then sb.Append(h.Key & ": " & h.Value & vbCrLf)
+                    If Not Dropped(h.Key) Then sb.Append(h.Key & ": " & h.Value & vbCrLf)
                 Next
                 Send(up, sb.Append("Connection: close" & vbCrLf & vbCrLf).ToString)
             End If
@@ -156,7 +156,7 @@ Namespace ProxyHub
         Private Shared ReadOnly Leaks As String() = {"via", "forwarded", "x-forwarded-for", "x-forwarded-host", "x-forwarded-proto", "x-real-ip", "client-ip", "x-client-ip", "x-originating-ip", "true-client-ip", "from"}
 
         ''' <summary>True for a header that is not passed on.</summary>
-        Private Shared Function Forwarded(name As String) As Boolean
+        Private Shared Function Dropped(name As String) As Boolean
             name = name.ToLowerInvariant
             Return name = "connection" OrElse name = "proxy-connection" OrElse
                 (Not GlobalSettings.AllowHopByHopHeaders AndAlso HopByHop.Contains(name)) OrElse
