@@ -325,7 +325,7 @@ Public Class DNShelper
             ' Only the first adapter that is Up and not loopback is read. Its value is returned
             ' even when empty, so later adapters are never checked. An exception on one adapter
             ' moves on to the next.
-            For Each a In NetworkHelper.GetAllNetworkAdapters(True)
+            For Each a As NetworkInterfaceEx In NetworkHelper.GetAllNetworkAdapters(True)
                 Try
                     If a.NetworkInterfaceType = Net.NetworkInformation.NetworkInterfaceType.Loopback Then Continue For
                     If a.OperationalStatus <> Net.NetworkInformation.OperationalStatus.Up Then Continue For
