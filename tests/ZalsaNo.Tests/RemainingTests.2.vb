@@ -3,8 +3,8 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports ZalsaNo
 
-' Held out of the test build (ZalsaNo.Tests.vbproj) until A/H.vb and MM/Devcomponent.vb, which
-' AlertCustom, A.d, ComboTreeX and DNShelper need, are in the program's build.
+' Held out of the test build (ZalsaNo.Tests.vbproj) until module A.H (A/H.vb), which AlertCustom,
+' A.d, ComboTreeX and DNShelper reach, is in the program's build.
 Public Class RemainingAlertTests
     Private Shared Function Balloons() As List(Of AlertCustom)
         Return Application.OpenForms.OfType(Of AlertCustom)().ToList()
