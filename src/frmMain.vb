@@ -6,6 +6,7 @@ Public Class frmMain
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Text = A.H.AppName
         Me.MainTopMenu1.Init()
+        AddOpener("VPN", Sub() Call New frmVpn().Show(Me))
     End Sub
 
     Private Sub AddOpener(ByVal text As String, ByVal open As Action)
