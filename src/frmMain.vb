@@ -6,6 +6,8 @@ Public Class frmMain
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.Text = A.H.AppName
         Me.MainTopMenu1.Init()
+        DonateButtonOcx.initBuyOrDonation(Me, True, Me.DonateButtonOcx1)
+        Me.MyAdsBox1.initShareButtons(UIText.WebsiteUrl, A.H.AppName)
         AddOpener("VPN", Sub() Call New frmVpn().Show(Me))
     End Sub
 
