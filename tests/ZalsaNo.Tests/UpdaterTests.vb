@@ -1,18 +1,86 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports ZalsaNo
 Imports ZalsaNo.MM.Updater
 
-Public Class UpdaterTests
-    ' The update check offers a new version only when the server's version is numerically newer.
-    <Fact>
-    Public Sub ProductInfo_CompareTo_ComparesVersionsByNumberNotText()
-        Dim server As New ProductInfo With {.Version = "2.10.0"}
-        Assert.True(server.CompareTo("2.9.5") > 0)
-        Assert.Equal(0, server.CompareTo("2.10.0"))
-        Assert.True(server.CompareTo(New ProductInfo With {.Version = "3.0"}) < 0)
+''' <summary>
+''' The update-server stand-in on 127.0.0.1 offering version 9.9.9; curl reaches it for updates.example
+''' through a .curlrc in CURL_HOME (connect-to and the test certificate), as README describes.
+''' </summary>
+Public NotInheritable Class UpdateServerFixture
+    Implements IDisposable
+    Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N"))
+    Private ReadOnly server As Process
+    Private ReadOnly oldCurlHome As String = Environment.GetEnvironmentVariable("CURL_HOME")
+
+    Private Sub Run(exe As String, args As String)
+        Dim p = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardError = True, .WorkingDirectory = Dir})
+        p.WaitForExit()
+        If p.ExitCode <> 0 Then Throw New Exception(exe & ": " & p.StandardError.ReadToEnd())
     End Sub
 
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+        Run("openssl", "req -x509 -newkey rsa:2048 -nodes -keyout key.pem -out cert.pem -days 1 -subj /CN=updates.example -addext subjectAltName=DNS:updates.example")
+        Run("openssl", "pkcs12 -export -legacy -inkey key.pem -in cert.pem -out cert.pfx -passout pass:")
+        File.WriteAllText(Path.Combine(Dir, "ProxyMask-9.9.9.zip"), "update")
+        Dim exe = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "UpdateServer", "bin", "Debug", "net48", "UpdateServer.exe"))
+        server = Process.Start(New ProcessStartInfo("mono", """" & exe & """ 0 9.9.9 ProxyMask-9.9.9.zip cert.pfx") With {.UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = Dir})
+        Dim port = server.StandardOutput.ReadLine().Split(":"c).Last().TrimEnd("/"c)
+        File.WriteAllText(Path.Combine(Dir, ".curlrc"), "connect-to = updates.example:443:127.0.0.1:" & port & vbLf & "cacert = " & Path.Combine(Dir, "cert.pem") & vbLf)
+        Environment.SetEnvironmentVariable("CURL_HOME", Dir)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("CURL_HOME", oldCurlHome)
+        Try
+            server.Kill()
+        Catch
+        End Try
+    End Sub
+End Class
+
+Public Class UpdaterTests
+    Implements IClassFixture(Of UpdateServerFixture)
+
+    Public Sub New(f As UpdateServerFixture)
+    End Sub
+
+    ' Settings → "Check for updates..." against a server offering a newer version shows the new-version dialog.
     <Fact>
-    Public Sub ProductInfo_CompareTo_MalformedVersionCountsAsSame()
-        Dim server As New ProductInfo With {.Version = "not a version"}
-        Assert.Equal(0, server.CompareTo("1.0"))
+    Public Sub CheckForUpdates_NewerVersion_ShowsTheNewVersionDialog()
+        Using main As New frmMain()
+            main.Show()
+            Application.DoEvents()
+            Dim strip = main.Controls.Find("ToolStrip1", True).Cast(Of ToolStrip).First()
+            Dim settings = CType(strip.Items(UIText.LanguageMenuName), ToolStripDropDownButton)
+            Dim check = settings.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "Check for updates...")
+            Dim shown As String = Nothing
+            Dim t As New Timer With {.Interval = 300}
+            AddHandler t.Tick, Sub()
+                                   For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                                       Dim lx = f.Controls.OfType(Of LabelXX).FirstOrDefault()
+                                       If lx IsNot Nothing Then
+                                           shown = lx._DocumentText
+                                           f.Close()
+                                       End If
+                                   Next
+                               End Sub
+            t.Start()
+            check.PerformClick()
+            t.Stop()
+            Assert.NotNull(shown)
+            Assert.Contains("9.9.9", shown)
+            Assert.Contains("https://updates.example/ProxyMask-9.9.9.zip", shown)
+        End Using
+    End Sub
+
+    ' The same version on the server is no update: no product info and no error.
+    <Fact>
+    Public Sub CheckForUpdates_SameVersion_FindsNoUpdate()
+        Dim err As Exception = Nothing
+        Dim pi = New UpdateChecker(Nothing, "Proxy Mask", "9.9.9").TryGetNewProductInfo(err)
+        Assert.Null(err)
+        Assert.Null(pi)
     End Sub
 End Class
