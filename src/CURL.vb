@@ -132,30 +132,30 @@ Public Class CURL
     End Function
 
     ''' <summary>
-    ''' The body of URL, or Nothing on failure (ThrowOnError: the error is thrown). Empty Referer,
+    ''' The body of URL; a failed download throws its error (ReturnEmptyOnError: Nothing instead). Empty Referer,
     ''' Proxy, UserAgent and ArgsCustom are left out; TimeOutMs limits the whole download.
     ''' </summary>
-    Public Shared Function DownloadSmallFiles_Byte(URL As String, Referer As String, Proxy As String, TimeOutMs As UInteger, AllowInsecure As Boolean, UserAgent As String, FollowRedirects As Boolean, ArgsCustom As String, ThrowOnError As Boolean) As Byte()
+    Public Shared Function DownloadSmallFiles_Byte(URL As String, Referer As String, Proxy As String, TimeOutMs As UInteger, AllowInsecure As Boolean, UserAgent As String, FollowRedirects As Boolean, ArgsCustom As String, ReturnEmptyOnError As Boolean) As Byte()
         Dim c = Request(URL, Referer, Proxy, TimeOutMs, AllowInsecure, UserAgent, FollowRedirects, ArgsCustom)
         If c.Success Then Return c.Data
-        If ThrowOnError Then Throw c.Error
-        Return Nothing
+        If ReturnEmptyOnError Then Return Nothing
+        Throw c.Error
     End Function
 
-    ''' <summary>As DownloadSmallFiles_Byte, as text (String.Empty on failure).</summary>
-    Public Shared Function DownloadSmallFiles_String(URL As String, Referer As String, Proxy As String, TimeOutMs As UInteger, AllowInsecure As Boolean, UserAgent As String, FollowRedirects As Boolean, ArgsCustom As String, ThrowOnError As Boolean) As String
+    ''' <summary>As DownloadSmallFiles_Byte, as text (String.Empty on failure with ReturnEmptyOnError).</summary>
+    Public Shared Function DownloadSmallFiles_String(URL As String, Referer As String, Proxy As String, TimeOutMs As UInteger, AllowInsecure As Boolean, UserAgent As String, FollowRedirects As Boolean, ArgsCustom As String, ReturnEmptyOnError As Boolean) As String
         Dim c = Request(URL, Referer, Proxy, TimeOutMs, AllowInsecure, UserAgent, FollowRedirects, ArgsCustom)
         If c.Success Then Return c.DataString
-        If ThrowOnError Then Throw c.Error
-        Return String.Empty
+        If ReturnEmptyOnError Then Return String.Empty
+        Throw c.Error
     End Function
 
     ''' <summary>
     ''' Saves the body of URL as FileName; an existing file is replaced only when Overwrite. True
     ''' when the file was written.
     ''' </summary>
-    Public Shared Function DownloadSmallFiles_toFile(URL As String, FileName As String, Overwrite As Boolean, Referer As String, Proxy As String, TimeOutMs As UInteger, AllowInsecure As Boolean, UserAgent As String, FollowRedirects As Boolean, ArgsCustom As String, ThrowOnError As Boolean) As Boolean
-        Dim b = DownloadSmallFiles_Byte(URL, Referer, Proxy, TimeOutMs, AllowInsecure, UserAgent, FollowRedirects, ArgsCustom, ThrowOnError)
+    Public Shared Function DownloadSmallFiles_toFile(URL As String, FileName As String, Overwrite As Boolean, Referer As String, Proxy As String, TimeOutMs As UInteger, AllowInsecure As Boolean, UserAgent As String, FollowRedirects As Boolean, ArgsCustom As String, ReturnEmptyOnError As Boolean) As Boolean
+        Dim b = DownloadSmallFiles_Byte(URL, Referer, Proxy, TimeOutMs, AllowInsecure, UserAgent, FollowRedirects, ArgsCustom, ReturnEmptyOnError)
         If b Is Nothing OrElse (File.Exists(FileName) AndAlso Not Overwrite) Then Return False
         File.WriteAllBytes(FileName, b)
         Return True

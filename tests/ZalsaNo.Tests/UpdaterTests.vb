@@ -31,19 +31,26 @@ Public NotInheritable Class UpdateServerFixture
         Environment.SetEnvironmentVariable("CURL_HOME", Dir)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Environment.SetEnvironmentVariable("CURL_HOME", oldCurlHome)
+    Public Sub StopServer()
         Try
             server.Kill()
+            server.WaitForExit()
         Catch
         End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Environment.SetEnvironmentVariable("CURL_HOME", oldCurlHome)
+        StopServer()
     End Sub
 End Class
 
 Public Class UpdaterTests
     Implements IClassFixture(Of UpdateServerFixture)
+    Private ReadOnly server As UpdateServerFixture
 
     Public Sub New(f As UpdateServerFixture)
+        server = f
     End Sub
 
     ' Settings → "Check for updates..." against a server offering a newer version shows the new-version dialog.
@@ -82,5 +89,21 @@ Public Class UpdaterTests
         Dim pi = New UpdateChecker(Nothing, "Proxy Mask", "9.9.9").TryGetNewProductInfo(err)
         Assert.Null(err)
         Assert.Null(pi)
+    End Sub
+
+    ' With the server gone, curl fails, the fallback download fails too, and the check reports the error.
+    <Fact>
+    Public Sub CheckForUpdates_ServerStopped_ReportsTheError()
+        Dim other As New UpdateServerFixture()
+        other.StopServer()
+        Try
+            Dim err As Exception = Nothing
+            Dim pi = New UpdateChecker(Nothing, "Proxy Mask", "1.0.0").TryGetNewProductInfo(err)
+            Assert.Null(pi)
+            Assert.NotNull(err)
+        Finally
+            other.Dispose()
+            Environment.SetEnvironmentVariable("CURL_HOME", server.Dir)
+        End Try
     End Sub
 End Class
