@@ -327,6 +327,7 @@ Namespace DevComponents.DotNetBar
         Public Property ImageFixedSize As Size
         Public Property Shape As ShapeDescriptor
         Public Property ShowSubItems As Boolean = True
+        Public Property SplitButton As Boolean
         Public Property Style As eDotNetBarStyle
         Public Sub New()
             SubItems.Changed = AddressOf Invalidate

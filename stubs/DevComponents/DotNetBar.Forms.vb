@@ -90,6 +90,8 @@ Namespace DevComponents.DotNetBar
         Public Property LicenseKey As String
         Public Property ShowTooltipImmediately As Boolean
         Public Property TooltipDuration As Integer
+        ''' <summary>The tooltip text shown for a control without its own SuperTooltipInfo.</summary>
+        Public Property Tooltip As String
         Public Function GetSuperTooltip(c As Object) As SuperTooltipInfo
             Dim i As SuperTooltipInfo = Nothing
             Infos.TryGetValue(c, i)

@@ -187,6 +187,7 @@ Namespace DevComponents.DotNetBar
         Inherits BaseItem
         Public Property AllowItemResize As Boolean
         Public Property MenuVisibility As eMenuVisibility
+        Public Property Control As Control
     End Class
 
     ''' <summary>A progress bar shown in a Bar; it draws through a ProgressBarX.</summary>
