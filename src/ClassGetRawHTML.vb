@@ -8,7 +8,7 @@ Imports ZalsaNo.MM
 ''' Fetches one URL on a background worker, either the full text or only the headers. Results
 ''' are read from the properties after the work completes.
 ''' </summary>
-Public Class ClassGetRawHTML
+Partial Public Class ClassGetRawHTML
     Inherits ClassBackgroundWorkerBase
 
     Private REQ As HttpWebRequest = Nothing

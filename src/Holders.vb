@@ -2,7 +2,7 @@
 ''' Addresses of the online proxy lists. Nothing in the program names the files on the maker's
 ''' server, so they stay empty until set.
 ''' </summary>
-Public Class ProxyHubSettings
+Partial Public Class ProxyHubSettings
     Public Shared WorkingProxyListOnlineLocation As String = String.Empty
     Public Shared WorkingProxyListOnlineVersionFile As String = String.Empty
     Public Shared WorkingProxyByUsersListOnlineVersionFile As String = String.Empty

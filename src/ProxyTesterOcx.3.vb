@@ -8,8 +8,7 @@ Imports System.ServiceProcess
 Imports DevComponents.DotNetBar.SuperGrid
 Imports System.Management
 Imports ZalsaNo.ProxyHub
-Imports A = ZalsaNoProxyMask.c
-Imports C = ZalsaNoProxyMask.c
+Imports C = A.c
 Imports System.Runtime.InteropServices
 
 Partial Public Class ProxyTesterOcx
