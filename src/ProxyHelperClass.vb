@@ -57,7 +57,7 @@ Public Class ProxyHelperClass
         Public Response As String
         ''' <summary>The first IPv4 address on the judge page: the address the server saw.</summary>
         Public Function WhatIsMyIp() As String
-            Return Text.RegularExpressions.Regex.Match(If(Response, ""), "\b\d{1,3}(\.\d{1,3}){3}\b").Value
+            Return System.Text.RegularExpressions.Regex.Match(If(Response, ""), "\b\d{1,3}(\.\d{1,3}){3}\b").Value
         End Function
     End Class
 
@@ -70,7 +70,7 @@ Public Class ProxyHelperClass
         If String.IsNullOrEmpty(response) Then Return d
         If Not String.IsNullOrEmpty(realIP) AndAlso response.Contains(realIP) Then
             d.ProxyType = ProxyAnonymityType.Transparent
-        ElseIf Text.RegularExpressions.Regex.IsMatch(response, "\b(Via|X-Forwarded-For|Forwarded|Proxy-Connection|X-Proxy-ID|Client-IP)\b", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+        ElseIf System.Text.RegularExpressions.Regex.IsMatch(response, "\b(Via|X-Forwarded-For|Forwarded|Proxy-Connection|X-Proxy-ID|Client-IP)\b", System.Text.RegularExpressions.RegexOptions.IgnoreCase) Then
             d.ProxyType = ProxyAnonymityType.Anonymous
         Else
             d.ProxyType = ProxyAnonymityType.Elite

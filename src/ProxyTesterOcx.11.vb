@@ -113,7 +113,7 @@ Partial Public Class ProxyTesterOcx
     ''' <summary>Every "IPv4 address : port" (or address, blanks, port) in the text.</summary>
     Private Function ParseProxyFromIpPortList(s As String) As List(Of IpPortHolder)
         Dim l As New List(Of IpPortHolder)
-        For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(If(s, ""), "\b(\d{1,3}(?:\.\d{1,3}){3})(?:\s*:\s*|[ \t]+)(\d{1,5})\b")
+        For Each m As System.Text.RegularExpressions.Match In System.Text.RegularExpressions.Regex.Matches(If(s, ""), "\b(\d{1,3}(?:\.\d{1,3}){3})(?:\s*:\s*|[ \t]+)(\d{1,5})\b")
             Dim port = CInt(m.Groups(2).Value)
             If MM.GF.IsValidIPV4address(m.Groups(1).Value) AndAlso port > 0 AndAlso port < 65536 Then l.Add(New IpPortHolder With {.IpAddres = m.Groups(1).Value, .Port = port})
         Next
@@ -143,7 +143,7 @@ Partial Public Class ProxyTesterOcx
 
     ''' <summary>The proxies the grid shows (the filters apply), one CSV line each.</summary>
     Private Sub ExportCsv(path As String)
-        Dim sb As New Text.StringBuilder("IP,Port,Type,Anonymity,Country,Working,ServerUp,Failed,Success,LastChecked" & vbCrLf)
+        Dim sb As New System.Text.StringBuilder("IP,Port,Type,Anonymity,Country,Working,ServerUp,Failed,Success,LastChecked" & vbCrLf)
         For Each p In VirtualSuperGridX1._VirtualItemList
             sb.AppendLine(String.Join(",", p.IPaddress, p.Port, CType(p.ProxyType, ProxyHelperClass.ProxyType), CType(p.Anonymity, ProxyHelperClass.ProxyAnonymity),
                                       """" & Convert.ToString(p.Country).Replace("""", """""") & """", p.isWorking, p.isServerUP, p.CheckingFailedCount, p.CheckingSuccessCount, p.LastCheckedDate))
