@@ -1,8 +1,9 @@
 ''' <summary>
 ''' File names and torrc lines of TorManager. Paths are joined by plain concatenation, so each
-''' piece carries its own separator. The Tor archive (tor.7z, 64-bit: tor64.7z, beside the
-''' executable) unpacks into the roaming folder as Tor\tor.exe, Tor\PluggableTransports\obfs4proxy.exe
-''' and Data\Tor\geoip, geoip6 (the Tor Expert Bundle layout).
+''' piece carries its own separator: the start-up folder comes without a trailing backslash, the
+''' roaming folder with one. The Tor archive (tor32.7z, 64-bit: tor64.7z, in the start-up folder;
+''' stubs/Tor packs tor32.7z) unpacks into the roaming folder as Tor\tor.exe,
+''' Tor\PluggableTransports\obfs4proxy.exe and Data\Tor\geoip, geoip6 (the Tor Expert Bundle layout).
 ''' </summary>
 Public Class fs
     Public Const Tor_Bridge_LineStartsWith As String = "bridge "
@@ -10,8 +11,8 @@ Public Class fs
     Public Const torrcSkipComment As String = "Custom torrc line skipped (option already set): "
 
     Public Class appNames
-        Public Const tor32_7z As String = "tor.7z"
-        Public Const tor64_7z As String = "tor64.7z"
+        Public Const tor32_7z As String = "\tor32.7z"
+        Public Const tor64_7z As String = "\tor64.7z"
         Public Const latest7zzip As String = "tor-latest.7z"
         Public Const extract_to As String = ""
         Public Const tor_application As String = "Tor\"
@@ -24,7 +25,7 @@ Public Class fs
         Public Const torrc As String = "Data\Tor\torrc"
         Public Const data_directory_path As String = "Data\"
         Public Const data_directory As String = "Data"
-        Public Const torrc_startup As String = "torrc"
+        Public Const torrc_startup As String = "\torrc"
         Public Const torrc_roaming As String = "torrc"
         ''' <summary>The torrc written into each data directory; TorInstance starts tor with it.</summary>
         Public Const Temp_torrc_Filename As String = "torrc"

@@ -135,8 +135,8 @@ Partial Public Class GF
             ' The trailing backslash is trimmed first so a folder path yields its parent, not
             ' itself.
             Dim parentDirPath = Directory.GetParent(FolerOrFilePath.TrimEnd("\"c)).FullName
-            If Not parentDirPath.EndsWith("\"c) Then
-                parentDirPath += "\"c
+            If Not parentDirPath.EndsWith(Path.DirectorySeparatorChar) Then
+                parentDirPath += Path.DirectorySeparatorChar
             End If
             Return parentDirPath
         End If
