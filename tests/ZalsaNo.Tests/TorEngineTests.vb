@@ -6,22 +6,28 @@ Imports System.Text
 Imports ZalsaNo
 
 ''' <summary>
-''' A fresh roaming folder for the Tor engine: the per-user data folder is XDG_CONFIG_HOME under Mono,
-''' set before TorManager first computes its paths. Stops every instance at the end.
+''' A temporary roaming folder for the Tor engine: under Mono the per-user data folder is XDG_CONFIG_HOME,
+''' which must point there before TorManager first computes its paths. A run that already set it to a
+''' temporary folder (e.g. .ci/run) keeps it; otherwise a fresh one is made and removed at the end.
 ''' </summary>
 Public Class TorRoamingFixture
     Implements IDisposable
-    Public ReadOnly Home As String = Path.Combine(Path.GetTempPath(), "torengine-" & Guid.NewGuid().ToString("N"))
+    Public ReadOnly Home As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+    Private ReadOnly Made As Boolean
 
     Public Sub New()
-        Directory.CreateDirectory(Home)
-        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Home)
+        If String.IsNullOrEmpty(Home) OrElse Not Home.StartsWith(Path.GetTempPath().TrimEnd("/"c)) Then
+            Home = Path.Combine(Path.GetTempPath(), "torengine-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(Home)
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Home)
+            Made = True
+        End If
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         TorManager.StopAllTorInstances()
         Try
-            Directory.Delete(Home, True)
+            If Made Then Directory.Delete(Home, True)
         Catch
         End Try
     End Sub
@@ -51,7 +57,7 @@ Public Class TorEngineTests
     End Function
 
     <Fact>
-    Public Sub CreateTorInstance_FromFreshRoamingFolder_UnpacksStartsAndReportsReady()
+    Public Sub CreateTorInstance_FromTempRoamingFolder_UnpacksStartsAndReportsReady()
         Assert.StartsWith(Fx.Home, TorManager.TorRoamingPath)
         Dim ti = Start(fs.appNames.tor1_browser, "secret")
         Try
@@ -113,12 +119,14 @@ Public Class TorEngineTests
     End Sub
 
     <Fact>
-    Public Sub StopTorInstances_EndsTheTorProcess()
+    Public Sub StopTorInstances_EndsTheTorProcess_AndItsDataFolderCanBeDeleted()
         Dim ti = Start(fs.appNames.tor4_browser)
         Dim p = ti.TorProcess
         TorManager.StopTorInstances(fs.appNames.tor4_browser)
         Assert.True(p.WaitForExit(5000))
         Assert.True(ti.isDisposed)
+        TorManager.DeleteTorDataFolder(fs.appNames.tor4_browser)
+        Assert.False(Directory.Exists(DataDir(fs.appNames.tor4_browser)))
     End Sub
 
     ' The torrc of a started instance holds the password hash; a controller with another password
