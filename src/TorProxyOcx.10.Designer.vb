@@ -162,6 +162,7 @@ Partial Class TorProxyOcx
     Public Sub New()
         InitializeComponent()
         InitializeComponent2()
+        InitLoggerConsole()
         JoinHandlers()
     End Sub
 
@@ -258,6 +259,19 @@ Partial Class TorProxyOcx
             Me.SuperTabControl1.Tabs.Add(New SuperTabItem With {.Text = t})
         Next
         Me.SuperTabStrip1.Tabs.AddRange(New BaseItem() {Me.tabTorConnection, Me.TabBridges, Me.TabProxySettings, Me.tabManualTORSettings, Me.TabCountry, Me.TabFirewallPorts, Me.tabProxyChain})
+        Me.CombozListenerListenerHost.Items.AddRange({"This computer (system proxy)", "Tor only (no system proxy)"})
+        Me.CombozListenerListenerHost.SelectedIndex = 0
+        Me.CombozListenerListenerHostDev.Items.AddRange({"Tor only", "Tor and direct"})
+        Me.TorRegimeSelector.Items.AddRange({"Through Tor only", "Tor and direct", "Direct"})
+        Me.TorRegimeSelector.SelectedIndex = 0
+        Me.ComboBoxEx2.Items.AddRange({"Restore the system proxy on cancel", "Keep the system proxy"})
+        Me.ComboBoxEx2.SelectedIndex = 0
+        Me.CheckOpenTorControlPort.Checked = True
+        Me.StartTorProxy.Text = "Start" : Me.StopTorProxy.Text = "Stop" : Me.btnCancel.Text = "Cancel"
+        Me.btnNewTorNetwork.Text = "New identity" : Me.btnSendCommand.Text = "Send" : Me.btnseeLogs.Text = "Log"
+        Me.btnDeleteTorDataFolder.Text = "Delete Tor data" : Me.btnClearDataDirectory.Text = "Clear data folder"
+        Me.AeroCircleTorStatus.Width = 150 : Me.LabelProxyPath.AutoSize = True : Me.TorInfo.AutoSize = True
+        Me.CheckOpenTorControlPort.Text = "Tor control port"
         Me.SuperTabControl1.Dock = DockStyle.Top
         Me.pnlMainPage.Dock = DockStyle.Fill
         Me.RichTextBoxEx1.Dock = DockStyle.Fill
@@ -285,11 +299,11 @@ Partial Class TorProxyOcx
             Me.btnCheckTorBridges, Me.BridgeTestTimeout, Me.lblBridgeTimeout, Me.BridgeList1, Me.panelBridges, Me.lblTisBridges,
             Me.CheckboxCloneBridges, Me.btnBridgeLines, Me.btnDiagnoseBridges, Me.cmb_Torrc_TransportUDP_Selector,
             Me.tglUseBridge, Me.chkBridgeWithBrowserForUser, Me.lblBridgeInfo, Me.treeBridgesOrTorrcOptions, Me.udBridgeUpdateFrequency)
-        Place(Me.panelTorSupport, Me.Panel1, Me.lblTips, Me.PanelEx1, Me.AdvTree1, Me.panelStatus, Me.PicShowThumbs,
-            Me.PicHideThumbs, Me.btnUncheckAll, Me.btnseeLogs, Me.lblIPoptions, Me.txtcommand, Me.btnSendCommand,
-            Me.btnClearDataDirectory, Me.btnTorCustomSettings, Me.CheckBoxUseCustomSettings, Me.Picchecked, Me.PanelLogSettings,
-            Me.btnDeleteTorDataFolder, Me.PicElite, Me.btnie, Me.CheckBoxLogInfo, Me.CheckBoxLogDebug, Me.btnCopyBrdiges,
-            Me.ProgressBarTimeOutnew, Me.picExclamation, Me.CheckOpenTorControlPort, Me.ButtonX2, Me.SuperTabStrip1,
+        Place(Me.panelTorSupport, Me.txtcommand, Me.btnSendCommand, Me.btnseeLogs, Me.CheckBoxLogInfo, Me.CheckBoxLogDebug,
+            Me.CheckOpenTorControlPort, Me.btnDeleteTorDataFolder, Me.btnClearDataDirectory, Me.Panel1, Me.lblTips,
+            Me.PanelEx1, Me.AdvTree1, Me.panelStatus, Me.PicShowThumbs, Me.PicHideThumbs, Me.btnUncheckAll, Me.lblIPoptions,
+            Me.btnTorCustomSettings, Me.CheckBoxUseCustomSettings, Me.Picchecked, Me.PanelLogSettings, Me.PicElite,
+            Me.btnie, Me.btnCopyBrdiges, Me.ProgressBarTimeOutnew, Me.picExclamation, Me.ButtonX2, Me.SuperTabStrip1,
             Me.Panel3, Me.lblPort, Me.txtIPaddressOrHostName, Me.PanelCustomTorSettings, Me.lblSecurityOption, Me.lblusetor,
             Me.ComboProxifierChoice, Me.PanelStop, Me.GroupBox1, Me.GroupBox2, Me.ButtonCallPage, Me.ButtonInfo,
             Me.ButtonX5, Me.BtnCombo, Me.ButtonCustom1, Me.ButtonCustom2, Me.ButtonCustom12, Me.btnSaveOptions, Me.btnSocksPort,

@@ -70,7 +70,7 @@ Partial Public Class TorProxyOcx
     End Property
     Friend ReadOnly Property ProgressBarTor As DevComponents.DotNetBar.Controls.ProgressBarX
         Get
-            Return ProgressBarX1
+            Return AeroCircleTorStatus
         End Get
     End Property
     ''' <summary>The Tor bootstrap percentage (frmTorMulti waits for 100).</summary>
@@ -241,7 +241,7 @@ Partial Public Class TorProxyOcx
         Try
             isCancelRequested = False
             AeroCircleTorStatus.Value = 0
-            ProxySettingsBackupRestore.BackUpProxySettingsToMemory()
+            If Not proxyWasSet Then proxyWasSet = ProxySettingsBackupRestore.BackUpProxySettingsToMemory()
             Dim logMode = TorSettings.LogMode.LogNotice Or If(CheckBoxLogInfo.Checked, TorSettings.LogMode.LogInfo, 0) Or If(CheckBoxLogDebug.Checked, TorSettings.LogMode.LogDebug, 0)
             Dim ti = TorManager.CreateTorInstance(Me, AddressOf gotresponse, AddressOf vmSetProgreesBarByPass, logMode, mGetFilterList(), BridgeList1.GetBridgeLines(), TorSettings.NodesType.Auto, "", CheckBoxUseCustomSettings.Checked, Not CheckBoxNOTStrict.Checked)
             If ti Is Nothing OrElse ti.TorProcess Is Nothing OrElse ti.TorProcess.HasExited Then Throw New Exception(Form1.Text_Tor_Proxy_not_running)
@@ -276,7 +276,6 @@ Partial Public Class TorProxyOcx
         Dim m = Regex.Match(ResponseStr, "Bootstrapped (\d+)%")
         If m.Success Then
             AeroCircleTorStatus.Value = CInt(m.Groups(1).Value)
-            ProgressBarX1.Value = AeroCircleTorStatus.Value
             UpdateTorProgress()
         End If
     End Sub
@@ -310,9 +309,10 @@ Partial Public Class TorProxyOcx
         StopTorInstances()
     End Sub
 
-    ''' <summary>Puts back the system proxy that was set before this control's listener.</summary>
+    ''' <summary>Puts back the system proxy that was set before this control's listener, once.</summary>
     Private Sub RemoveThisTorProxyFromSharedSystemProxyConnection()
-        vmRestoreWinInetSettings()
+        If proxyWasSet Then vmRestoreWinInetSettings()
+        proxyWasSet = False
     End Sub
 
     Private Sub SetProxyOffAtWinINET()
