@@ -159,6 +159,9 @@ Partial Class TorProxyOcx
     Friend WithEvents ccBrowserHost As ControlContainerItem
     Friend WithEvents wwwTestWebSitesInteg As WebBrowser
 
+    Friend WithEvents FORCE_STOP_TOR As ButtonX, SWITCH_TOR_SETTINGS As ButtonX, btnSaveRules As ButtonX, btnLockSettings As ButtonX, btnUnlockSettings As ButtonX
+    Friend WithEvents clearLogMessages As ButtonX, resetProxyChanges As ButtonX, ChkSetCustomExit As DevComponents.DotNetBar.Controls.CheckBoxX, ChkEnablePrivateProxy As DevComponents.DotNetBar.Controls.CheckBoxX
+
     Public Sub New()
         InitializeComponent()
         InitializeComponent2()
@@ -254,6 +257,9 @@ Partial Class TorProxyOcx
         Me.tmrStart = New System.Windows.Forms.Timer(Me.components) : Me.CheckBoxItem1 = New ButtonItem : Me.SwitchButtonItem4 = New ButtonItem
         Me.superTooltip2 = New ButtonItem : Me.LabelItem1 = New LabelItem : Me.LabelItem8 = New LabelItem : Me.pb1 = New PictureBox
         Me.ccBrowserHost = New ControlContainerItem : Me.wwwTestWebSitesInteg = New WebBrowser
+        Me.FORCE_STOP_TOR = New ButtonX : Me.SWITCH_TOR_SETTINGS = New ButtonX : Me.btnSaveRules = New ButtonX : Me.btnLockSettings = New ButtonX
+        Me.btnUnlockSettings = New ButtonX : Me.clearLogMessages = New ButtonX : Me.resetProxyChanges = New ButtonX
+        Me.ChkSetCustomExit = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.ChkEnablePrivateProxy = New DevComponents.DotNetBar.Controls.CheckBoxX
         Me.SuspendLayout()
         For Each t In {"Tor", "Exit countries", "IP", "Bridges", "Log and control", "Custom torrc", "Proxy chains"}
             Me.SuperTabControl1.Tabs.Add(New SuperTabItem With {.Text = t})
@@ -267,6 +273,10 @@ Partial Class TorProxyOcx
         Me.ComboBoxEx2.Items.AddRange({"Restore the system proxy on cancel", "Keep the system proxy"})
         Me.ComboBoxEx2.SelectedIndex = 0
         Me.CheckOpenTorControlPort.Checked = True
+        Me.sgcmbInterval.Items.AddRange({"New identity every minute", "every 5 minutes", "every 10 minutes", "every 30 minutes", "No automatic new identity"})
+        Me.FORCE_STOP_TOR.Text = "Force stop" : Me.SWITCH_TOR_SETTINGS.Text = "Tor settings" : Me.btnSaveRules.Text = "Save rules"
+        Me.btnLockSettings.Text = "Lock" : Me.btnUnlockSettings.Text = "Unlock" : Me.clearLogMessages.Text = "Clear log" : Me.resetProxyChanges.Text = "Reset"
+        Me.ChkSetCustomExit.Text = "Custom exit proxy" : Me.ChkEnablePrivateProxy.Text = "Private HTTP tunnel proxy"
         Me.StartTorProxy.Text = "Start" : Me.StopTorProxy.Text = "Stop" : Me.btnCancel.Text = "Cancel"
         Me.btnNewTorNetwork.Text = "New identity" : Me.btnSendCommand.Text = "Send" : Me.btnseeLogs.Text = "Log"
         Me.btnDeleteTorDataFolder.Text = "Delete Tor data" : Me.btnClearDataDirectory.Text = "Clear data folder"
@@ -288,18 +298,18 @@ Partial Class TorProxyOcx
         Me.panelIPinfo.Controls.Add(Me.panelmaskIPtop)
         Me.splitProxy.Top = 5 : Me.btnApplyProxy.Top = 400
         Me.grp_SmartproxyChains.Controls.AddRange({Me.splitProxy, Me.splitProxyChain, Me.btnApplyProxy})
-        Place(Me.CONTAINER_TOR_SERVERS, Me.lblRealCountry, Me.btnRealCountry, Me.lblVivibleCountry, Me.btnVivibleCountry,
+        Place(Me.CONTAINER_TOR_SERVERS, Me.btnSaveRules,
             Me.picFlags, Me.lblExitNodes, Me.ComboPreferredCountryOptions, Me.btnChooseExitNodes, Me.PanelIPcountry,
             Me.lblCountryIPTips, Me.CheckBoxNOTStrict, Me.cmbRelayMode, Me.cmbExitNodes, Me.cmbGetTorNodestoGetMethods,
             Me.txtTorQuery, Me.IPNetwork_InputCountry, Me.ChkUseRelays, Me.chkPreserveNodesBetweenSessions, Me.lblRelayMode,
             Me.lblChangeCircuitCountry, Me.lblVerbose_Keyword_Countries, Me.pnlKeywordExitNodes, Me.CountrySuperGridControl1,
             Me.ExitCountryTree, Me.intCircuitCount)
-        Place(Me.panelIPinfo, Me.btnWhatIsMyIP, Me.lblRealIP, Me.btnRealIP, Me.lblVisibleIP, Me.btnVisibleIP)
+        Place(Me.panelIPinfo, Me.lblRealCountry, Me.btnRealCountry, Me.lblVivibleCountry, Me.btnVivibleCountry, Me.btnWhatIsMyIP, Me.lblRealIP, Me.btnRealIP, Me.lblVisibleIP, Me.btnVisibleIP)
         Place(Me.CONTAINER_TORINSTALLER, Me.CheckBoxUseBridge, Me.btnGetBridges, Me.btnExpandBridges, Me.btnAddBridges,
             Me.btnCheckTorBridges, Me.BridgeTestTimeout, Me.lblBridgeTimeout, Me.BridgeList1, Me.panelBridges, Me.lblTisBridges,
             Me.CheckboxCloneBridges, Me.btnBridgeLines, Me.btnDiagnoseBridges, Me.cmb_Torrc_TransportUDP_Selector,
             Me.tglUseBridge, Me.chkBridgeWithBrowserForUser, Me.lblBridgeInfo, Me.treeBridgesOrTorrcOptions, Me.udBridgeUpdateFrequency)
-        Place(Me.panelTorSupport, Me.txtcommand, Me.btnSendCommand, Me.btnseeLogs, Me.CheckBoxLogInfo, Me.CheckBoxLogDebug,
+        Place(Me.panelTorSupport, Me.txtcommand, Me.btnSendCommand, Me.btnseeLogs, Me.clearLogMessages, Me.btnLockSettings, Me.btnUnlockSettings, Me.CheckBoxLogInfo, Me.CheckBoxLogDebug,
             Me.CheckOpenTorControlPort, Me.btnDeleteTorDataFolder, Me.btnClearDataDirectory, Me.Panel1, Me.lblTips,
             Me.PanelEx1, Me.AdvTree1, Me.panelStatus, Me.PicShowThumbs, Me.PicHideThumbs, Me.btnUncheckAll, Me.lblIPoptions,
             Me.btnTorCustomSettings, Me.CheckBoxUseCustomSettings, Me.Picchecked, Me.PanelLogSettings, Me.PicElite,
@@ -318,7 +328,7 @@ Partial Class TorProxyOcx
             Me.lblTranslatedSearch, Me.lblCustomFile, Me.lblHint, Me.lblIPoraddress, Me.lblLoginUsername, Me.pnlEnableClosedAccessibilityFilter,
             Me.pnlTorrcAdvanced, Me.GroupPanel1, Me.GroupPanel4, Me.TbFts, Me.DelayNewIdentity, Me.spinnerPortNumber,
             Me.pb1)
-        Place(Me.grp_SmartproxyChains, Me.btnCurProxyStatus, Me.lblProxyAddress, Me.picFirewallOn, Me.PanelProxy,
+        Place(Me.grp_SmartproxyChains, Me.ChkSetCustomExit, Me.ChkEnablePrivateProxy, Me.resetProxyChanges, Me.btnCurProxyStatus, Me.lblProxyAddress, Me.picFirewallOn, Me.PanelProxy,
             Me.lblProxyPassword, Me.txtProxyPassword, Me.lblProxyUserName, Me.txtProxyUserName, Me.txtProxyPort,
             Me.lblProxyAddress1, Me.ComboProxyType, Me.PanelProxySettings, Me.btnSaveTorProxySettings, Me.lblProxyTips,
             Me.PanelFascistFirewallSettings, Me.PanelFascistFirewall, Me.bntSaveFascistFirewall, Me.PanelFascistFirewallTips,
@@ -332,7 +342,7 @@ Partial Class TorProxyOcx
             Me.lblSystemProxy, Me.lblTorProxyType, Me.pnlApplications, Me.pnlSystemProxy, Me.ProxyOrderChooserPanel,
             Me.UcProxySettings, Me.torProxyLst, Me.ProxyOrderChooser, Me.OrderChooserHttpTunnel, Me.ProxyListOcx1,
             Me.ProxyListOcx2)
-        Place(Me.pnlMainPage, Me.StartTorProxy, Me.StopTorProxy, Me.btnCancel, Me.ButtonNewIdentity, Me.btnNewTorNetwork,
+        Place(Me.pnlMainPage, Me.StartTorProxy, Me.StopTorProxy, Me.btnCancel, Me.FORCE_STOP_TOR, Me.sgcmbInterval, Me.SWITCH_TOR_SETTINGS, Me.ButtonNewIdentity, Me.btnNewTorNetwork,
             Me.CircularProgress3, Me.AeroCircleTorStatus, Me.ProgressBarX1, Me.LabelProxyPath, Me.TorInfo, Me.lblStatus,
             Me.lblEventLog, Me.CombozListenerListenerHost, Me.TorRegimeSelector, Me.lblCurrentsystemProxy, Me.txtCurrentSystProxy)
         Me.Controls.Add(Me.pnlMainPage)

@@ -227,6 +227,17 @@ Partial Public Class TorProxyOcx
         AddHandler panelmaskIPtop.SizeChanged, AddressOf panelmaskIPtop_SizeChanged
         AddHandler cmbExitNodes.SelectedIndexChanged, AddressOf cmbExitNodes_SelectedIndexChanged
         AddHandler txtTorQuery.TextChanged, AddressOf txtQuery_TextChanged
+        AddHandler FORCE_STOP_TOR.Click, AddressOf FORCE_STOP_TOR_Click
+        AddHandler SWITCH_TOR_SETTINGS.Click, AddressOf SWITCH_TOR_SETTINGS_Click
+        AddHandler btnSaveRules.Click, AddressOf btnSaveRules_Click
+        AddHandler btnLockSettings.Click, AddressOf btnLockSettings_Click
+        AddHandler btnUnlockSettings.Click, AddressOf btnUnlockSettings_Click
+        AddHandler clearLogMessages.Click, AddressOf clearLogMessages_Click
+        AddHandler resetProxyChanges.Click, AddressOf resetProxyChanges_Click
+        AddHandler ChkSetCustomExit.CheckedChanged, AddressOf ChkSetCustomExit_CheckedChanged
+        AddHandler ChkEnablePrivateProxy.CheckedChanged, AddressOf ChkEnablePrivateProxy_CheckedChanged
+        AddHandler sgcmbInterval.SelectedIndexChanged, AddressOf sgcmbInterval_SelectedIndexChanged
+        AddHandler Timer1.Tick, AddressOf RequestNewIdentity
         AddHandler Me.DragDrop, AddressOf TorProxyOcx_DragDrop
         AddHandler Me.DragEnter, AddressOf TorProxyOcx_DragEnter
         AddHandler Me.DragOver, AddressOf TorProxyOcx_DragOver
@@ -329,6 +340,13 @@ Partial Public Class TorProxyOcx
                         If WaitDialog IsNot Nothing Then WaitDialog.Hide()
                         Logger.WriteLine(resp, If(ok, LoggerConsole.DebugCode.Good, LoggerConsole.DebugCode.Error), True)
                     End Sub)
+    End Sub
+
+    ''' <summary>New identity every N minutes: sgcmbInterval's last item turns it off.</summary>
+    Private Sub sgcmbInterval_SelectedIndexChanged(sender As Object, e As EventArgs)
+        Dim minutes = {1, 5, 10, 30}
+        Timer1.Enabled = sgcmbInterval.SelectedIndex >= 0 AndAlso sgcmbInterval.SelectedIndex < minutes.Length
+        If Timer1.Enabled Then Timer1.Interval = minutes(sgcmbInterval.SelectedIndex) * 60000
     End Sub
 
     Private Sub CallButton_Click(sender As Object, e As EventArgs)
