@@ -1,126 +1,45 @@
 Partial Class TorProxyOcx
     ' Controls InitializeComponent (TorProxyOcx.Designer.vb) creates, declared here.
-    Friend WithEvents ButtonItem2 As ButtonItem
-    Friend WithEvents ButtonItem4 As ButtonItem
-    Friend WithEvents ButtonX8 As ButtonX
-    Friend WithEvents CheckBoxX10 As LabelX
-    Friend WithEvents CheckBoxX11 As LabelX
-    Friend WithEvents CheckBoxX3 As LabelX
-    Friend WithEvents CheckBoxX9 As LabelX
-    Friend WithEvents LabelX1 As System.Windows.Forms.Panel
-    Friend WithEvents LabelX10 As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents LabelX13 As LabelX
-    Friend WithEvents LabelX3 As DevComponents.DotNetBar.Controls.ProgressBarX
-    Friend WithEvents LabelX7 As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents LabelX9 As LabelX
-    Friend WithEvents OSIcon As LabelX
-    Friend WithEvents PanelEx7 As PanelEx
-    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox3 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox5 As System.Windows.Forms.PictureBox
-    Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox
-    Friend WithEvents Picturebox2 As System.Windows.Forms.PictureBox
-    Friend WithEvents ProcessesRunningIcon As ButtonX
-    Friend WithEvents ProxyStartStop As ButtonX
-    Friend WithEvents TabApp As SuperTabItem
-    Friend WithEvents TabBridge As SuperTabItem
-    Friend WithEvents TabGeneral As SuperTabItem
-    Friend WithEvents TabLogging As SuperTabItem
-    Friend WithEvents TabPerf As SuperTabItem
-    Friend WithEvents btnAddedProcs As LabelX
-    Friend WithEvents btnApply As ButtonX
-    Friend WithEvents btnBrowseAuth As LabelX
-    Friend WithEvents btnChangePw As ButtonX
-    Friend WithEvents btnDownloadBridges As ButtonX
-    Friend WithEvents btnEnableDisable As DevComponents.DotNetBar.Controls.ProgressBarX
-    Friend WithEvents btnExpandProcTree As ButtonX
-    Friend WithEvents btnFind As ButtonX
-    Friend WithEvents btnListenNC As ButtonX
-    Friend WithEvents btnNewAuth As ButtonX
-    Friend WithEvents btnNewBridge As ButtonX
-    Friend WithEvents btnOK As ButtonX
-    Friend WithEvents btnPING As ButtonX
-    Friend WithEvents btnProgramInfo As ButtonX
-    Friend WithEvents btnPurgeAll As ButtonX
-    Friend WithEvents btnRefreshProcs As ButtonX
-    Friend WithEvents btnRestart As ButtonX
-    Friend WithEvents btnRestore As ButtonX
-    Friend WithEvents btnRuleInfo As ButtonX
-    Friend WithEvents btnRun As ButtonX
-    Friend WithEvents btnSetListeningPort As ButtonX
-    Friend WithEvents btnStart As ButtonX
-    Friend WithEvents btnStop As ButtonX
-    Friend WithEvents btnViewPortTracker As ButtonX
-    Friend WithEvents btnViewProc As ButtonX
-    Friend WithEvents cbLeakTypeFilter As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents cbLeakTypeTracker As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents cbPasswordType As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents cbVerifyRunTime As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents chkAutoMaskRunBridges As LabelX
-    Friend WithEvents chkCancelUpgrade As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkDisplayCountries As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkDontShowAgain As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkDownloadBridges As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkEnsureAllTrafficGoesViaTOR As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkForceExit As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkIgnoreAllErrors As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkListen As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkShowProgress As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents lbBridges As ZalsaNo.BridgeList
-    Friend WithEvents lblControlPass As LabelX
-    Friend WithEvents lblCreationTime As LabelX
-    Friend WithEvents lblCustomSettingsInfo As LabelX
-    Friend WithEvents lblDescription As LabelX
-    Friend WithEvents lblDownloadingBridges As System.Windows.Forms.Panel
-    Friend WithEvents lblLeak As LabelX
-    Friend WithEvents lblMsgInPanel As System.Windows.Forms.Panel
-    Friend WithEvents lblPassword As LabelX
-    Friend WithEvents lblPingStatus As LabelX
-    Friend WithEvents lblSendRequestForNewBridge As DevComponents.AdvTree.AdvTree
-    Friend WithEvents lblTimeBetwPowerChanges As LabelX
-    Friend WithEvents lblVerifyRunTime As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents lblViewTor As LabelX
-    Friend WithEvents p1 As System.Windows.Forms.Panel
-    Friend WithEvents pbCheckingBridges As System.Windows.Forms.PictureBox
-    Friend WithEvents pbOperation As DevComponents.DotNetBar.Controls.CircularProgress
-    Friend WithEvents pbRequestingNewBridge As LabelX
-    Friend WithEvents piBtnFilter As ButtonItem
-    Friend WithEvents pnAppPanel As System.Windows.Forms.Panel
-    Friend WithEvents pnBridges As System.Windows.Forms.Panel
-    Friend WithEvents pnInitial As LabelX
-    Friend WithEvents pnOsVersion As ButtonX
-    Friend WithEvents pnPanelSetup As System.Windows.Forms.Panel
-    Friend WithEvents pnPassword As LabelX
-    Friend WithEvents pnProcTree As System.Windows.Forms.GroupBox
-    Friend WithEvents pnProcessSelect As System.Windows.Forms.Panel
-    Friend WithEvents pnProcsConfigMain As System.Windows.Forms.Panel
-    Friend WithEvents pnProgDesc As ZalsaNo.ProxyChainingList
-    Friend WithEvents pnProgramSettings As System.Windows.Forms.Panel
-    Friend WithEvents pnRunningCmdLine As LabelX
-    Friend WithEvents pnServiceCnt As ZalsaNo.ProxyChainingList
-    Friend WithEvents pnSysInfo As System.Windows.Forms.GroupBox
-    Friend WithEvents pnTaskManagerCmdLine As LabelX
-    Friend WithEvents pnTaskRunDesc As System.Windows.Forms.Panel
-    Friend WithEvents pnTorInfo As System.Windows.Forms.Panel
-    Friend WithEvents pnTrafficPanel As System.Windows.Forms.Panel
-    Friend WithEvents pnTrafficSummary As System.Windows.Forms.PictureBox
-    Friend WithEvents procTreePanel As System.Windows.Forms.Panel
+    Friend WithEvents ButtonItem2 As ButtonItem, ButtonItem4 As ButtonItem, piBtnFilter As ButtonItem
+    Friend WithEvents ButtonX8 As ButtonX, ProcessesRunningIcon As ButtonX, ProxyStartStop As ButtonX, btnApply As ButtonX, btnChangePw As ButtonX, btnDownloadBridges As ButtonX
+    Friend WithEvents btnExpandProcTree As ButtonX, btnFind As ButtonX, btnListenNC As ButtonX, btnNewAuth As ButtonX, btnNewBridge As ButtonX, btnOK As ButtonX
+    Friend WithEvents btnPING As ButtonX, btnProgramInfo As ButtonX, btnPurgeAll As ButtonX, btnRefreshProcs As ButtonX, btnRestart As ButtonX, btnRestore As ButtonX
+    Friend WithEvents btnRuleInfo As ButtonX, btnRun As ButtonX, btnSetListeningPort As ButtonX, btnStart As ButtonX, btnStop As ButtonX, btnViewPortTracker As ButtonX
+    Friend WithEvents btnViewProc As ButtonX, pnOsVersion As ButtonX
+    Friend WithEvents CheckBoxX10 As LabelX, CheckBoxX11 As LabelX, CheckBoxX3 As LabelX, CheckBoxX9 As LabelX, LabelX13 As LabelX, LabelX9 As LabelX, OSIcon As LabelX
+    Friend WithEvents btnAddedProcs As LabelX, btnBrowseAuth As LabelX, chkAutoMaskRunBridges As LabelX, lblControlPass As LabelX, lblCreationTime As LabelX
+    Friend WithEvents lblCustomSettingsInfo As LabelX, lblDescription As LabelX, lblLeak As LabelX, lblPassword As LabelX, lblPingStatus As LabelX, lblTimeBetwPowerChanges As LabelX
+    Friend WithEvents lblViewTor As LabelX, pbRequestingNewBridge As LabelX, pnInitial As LabelX, pnPassword As LabelX, pnRunningCmdLine As LabelX, pnTaskManagerCmdLine As LabelX
     Friend WithEvents pv As LabelX
-    Friend WithEvents stTabControl As SuperTabStrip
-    Friend WithEvents timerAlertSendCheck As System.Windows.Forms.Timer
-    Friend WithEvents timerEnableDisable As System.Windows.Forms.Timer
-    Friend WithEvents timerErrorLabel As System.Windows.Forms.Timer
-    Friend WithEvents timerGraph As System.Windows.Forms.Timer
-    Friend WithEvents timerPacketFilter As System.Windows.Forms.Timer
-    Friend WithEvents tpHiddenServices As SuperTabItem
-    Friend WithEvents tpTraffic As SuperTabItem
+    Friend WithEvents LabelX1 As System.Windows.Forms.Panel, lblDownloadingBridges As System.Windows.Forms.Panel, lblMsgInPanel As System.Windows.Forms.Panel
+    Friend WithEvents p1 As System.Windows.Forms.Panel, pnAppPanel As System.Windows.Forms.Panel, pnBridges As System.Windows.Forms.Panel, pnPanelSetup As System.Windows.Forms.Panel
+    Friend WithEvents pnProcessSelect As System.Windows.Forms.Panel, pnProcsConfigMain As System.Windows.Forms.Panel, pnProgramSettings As System.Windows.Forms.Panel
+    Friend WithEvents pnTaskRunDesc As System.Windows.Forms.Panel, pnTorInfo As System.Windows.Forms.Panel, pnTrafficPanel As System.Windows.Forms.Panel, procTreePanel As System.Windows.Forms.Panel
     Friend WithEvents treePanel As System.Windows.Forms.Panel
+    Friend WithEvents LabelX10 As Controls.ComboBoxEx, cbLeakTypeFilter As Controls.ComboBoxEx, cbLeakTypeTracker As Controls.ComboBoxEx
+    Friend WithEvents cbPasswordType As Controls.ComboBoxEx, cbVerifyRunTime As Controls.ComboBoxEx, txtBridge As Controls.ComboBoxEx
+    Friend WithEvents LabelX3 As Controls.ProgressBarX, btnEnableDisable As Controls.ProgressBarX
+    Friend WithEvents LabelX7 As Controls.TextBoxX, lblVerifyRunTime As Controls.TextBoxX, txtControlPassword As Controls.TextBoxX
+    Friend WithEvents txtCtrlAddress As Controls.TextBoxX, txtCtrlPort As Controls.TextBoxX, txtPassword As Controls.TextBoxX
+    Friend WithEvents PanelEx7 As PanelEx
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox, PictureBox3 As System.Windows.Forms.PictureBox, PictureBox5 As System.Windows.Forms.PictureBox
+    Friend WithEvents PictureBox7 As System.Windows.Forms.PictureBox, Picturebox2 As System.Windows.Forms.PictureBox, pbCheckingBridges As System.Windows.Forms.PictureBox
+    Friend WithEvents pnTrafficSummary As System.Windows.Forms.PictureBox
+    Friend WithEvents TabApp As SuperTabItem, TabBridge As SuperTabItem, TabGeneral As SuperTabItem, TabLogging As SuperTabItem, TabPerf As SuperTabItem, tpHiddenServices As SuperTabItem
+    Friend WithEvents tpTraffic As SuperTabItem
+    Friend WithEvents chkCancelUpgrade As Controls.CheckBoxX, chkDisplayCountries As Controls.CheckBoxX, chkDontShowAgain As Controls.CheckBoxX
+    Friend WithEvents chkDownloadBridges As Controls.CheckBoxX, chkEnsureAllTrafficGoesViaTOR As Controls.CheckBoxX
+    Friend WithEvents chkForceExit As Controls.CheckBoxX, chkIgnoreAllErrors As Controls.CheckBoxX, chkListen As Controls.CheckBoxX
+    Friend WithEvents chkShowProgress As Controls.CheckBoxX
+    Friend WithEvents lbBridges As ZalsaNo.BridgeList
+    Friend WithEvents lblSendRequestForNewBridge As DevComponents.AdvTree.AdvTree
+    Friend WithEvents pbOperation As Controls.CircularProgress
+    Friend WithEvents pnProcTree As System.Windows.Forms.GroupBox, pnSysInfo As System.Windows.Forms.GroupBox
+    Friend WithEvents pnProgDesc As ZalsaNo.ProxyChainingList, pnServiceCnt As ZalsaNo.ProxyChainingList
+    Friend WithEvents stTabControl As SuperTabStrip
+    Friend WithEvents timerAlertSendCheck As System.Windows.Forms.Timer, timerEnableDisable As System.Windows.Forms.Timer, timerErrorLabel As System.Windows.Forms.Timer
+    Friend WithEvents timerGraph As System.Windows.Forms.Timer, timerPacketFilter As System.Windows.Forms.Timer
     Friend WithEvents tv As ZalsaNo.ProcessTree
-    Friend WithEvents txtBridge As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents txtControlPassword As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents txtCtrlAddress As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents txtCtrlPort As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents txtPassword As DevComponents.DotNetBar.Controls.TextBoxX
     Friend WithEvents udTimeBetwPowerChanges As DevComponents.Editors.IntegerInput
     ' Controls the code uses that no part declared; InitializeComponent2 creates them together with
     ' the fields of TorProxyOcx.vb that InitializeComponent does not create.
@@ -129,16 +48,16 @@ Partial Class TorProxyOcx
     Friend WithEvents btnSocksPort As ButtonX, btnSwitchTorSettings As ButtonX, btnTor1 As ButtonX, btnHelp1 As ButtonX, btnHelp2 As ButtonX, btnHelp3 As ButtonX
     Friend WithEvents btnInfo1 As ButtonX, btnInfo2 As ButtonX, btnInfo3 As ButtonX, btnDiagnoseBridges As ButtonX, btnApplyProxy As ButtonX, btnAddExe As ButtonX
     Friend WithEvents Tsc As ButtonX, cmdGenerate_PackageProxies As ButtonX
-    Friend WithEvents cmbPortGenerators As DevComponents.DotNetBar.Controls.ComboBoxEx, cmbThreadNumber As DevComponents.DotNetBar.Controls.ComboBoxEx, cmbRelayMode As DevComponents.DotNetBar.Controls.ComboBoxEx, cmbStartMode As DevComponents.DotNetBar.Controls.ComboBoxEx, cmbTorProxyType As DevComponents.DotNetBar.Controls.ComboBoxEx, cmbProxyMode As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents cmbExitNodes As DevComponents.DotNetBar.Controls.ComboBoxEx, CombozListenerListenerHost As DevComponents.DotNetBar.Controls.ComboBoxEx, CombozListenerListenerHostDev As DevComponents.DotNetBar.Controls.ComboBoxEx, TorRegimeSelector As DevComponents.DotNetBar.Controls.ComboBoxEx, ComboBoxEx2 As DevComponents.DotNetBar.Controls.ComboBoxEx, sgcmbInterval As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents cmbConfigs As DevComponents.DotNetBar.Controls.ComboBoxEx, cmb_Torrc_TransportUDP_Selector As DevComponents.DotNetBar.Controls.ComboBoxEx, cmbGetTorNodestoGetMethods As DevComponents.DotNetBar.Controls.ComboBoxEx, cmbChainMode As DevComponents.DotNetBar.Controls.ComboBoxEx, cmbHowManyProxies As DevComponents.DotNetBar.Controls.ComboBoxEx
-    Friend WithEvents txtTorProxyAddress As DevComponents.DotNetBar.Controls.TextBoxX, txtTorProxyUsername As DevComponents.DotNetBar.Controls.TextBoxX, txtTorProxyPassword As DevComponents.DotNetBar.Controls.TextBoxX, txtTorProxyPort As DevComponents.DotNetBar.Controls.TextBoxX, txtTorQuery As DevComponents.DotNetBar.Controls.TextBoxX, txtCurrentSystProxy As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents txtTorPort As DevComponents.DotNetBar.Controls.TextBoxX, txtTorDns As DevComponents.DotNetBar.Controls.TextBoxX, TextBoxAdv2 As DevComponents.DotNetBar.Controls.TextBoxX, TextBoxAdv14 As DevComponents.DotNetBar.Controls.TextBoxX, IPNetwork_InputCountry As DevComponents.DotNetBar.Controls.TextBoxX
-    Friend WithEvents chkUseForclosedAccessibility As DevComponents.DotNetBar.Controls.CheckBoxX, chkHideInfoCloser As DevComponents.DotNetBar.Controls.CheckBoxX, chkOption1 As DevComponents.DotNetBar.Controls.CheckBoxX, chkOption2 As DevComponents.DotNetBar.Controls.CheckBoxX, chkOption3 As DevComponents.DotNetBar.Controls.CheckBoxX, chkOption4 As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkOption5 As DevComponents.DotNetBar.Controls.CheckBoxX, chkAdvancedSettings As DevComponents.DotNetBar.Controls.CheckBoxX, chkForceToHTTPS_notprocessONION As DevComponents.DotNetBar.Controls.CheckBoxX, chkBlockOCSP As DevComponents.DotNetBar.Controls.CheckBoxX, ChkUseRelays As DevComponents.DotNetBar.Controls.CheckBoxX, EnableProxyOrderChooserCheckBox As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkEnableTranslatedSearch As DevComponents.DotNetBar.Controls.CheckBoxX, chkAllowLocalHostProxy As DevComponents.DotNetBar.Controls.CheckBoxX, chbPasswordIsCaseSensitive As DevComponents.DotNetBar.Controls.CheckBoxX, FxCustomMode As DevComponents.DotNetBar.Controls.CheckBoxX, HskTor As DevComponents.DotNetBar.Controls.CheckBoxX, tglUseBridge As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkAutostartup As DevComponents.DotNetBar.Controls.CheckBoxX, chkBringBackOnClosing As DevComponents.DotNetBar.Controls.CheckBoxX, chkAutostartupWithWindows As DevComponents.DotNetBar.Controls.CheckBoxX, chkBridgeWithBrowserForUser As DevComponents.DotNetBar.Controls.CheckBoxX, chkPreserveNodesBetweenSessions As DevComponents.DotNetBar.Controls.CheckBoxX, chkPrivoxyPreserve As DevComponents.DotNetBar.Controls.CheckBoxX
-    Friend WithEvents chkHtmlProxyPreserve As DevComponents.DotNetBar.Controls.CheckBoxX, pnlClearOnClose As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents cmbPortGenerators As Controls.ComboBoxEx, cmbThreadNumber As Controls.ComboBoxEx, cmbRelayMode As Controls.ComboBoxEx, cmbStartMode As Controls.ComboBoxEx, cmbTorProxyType As Controls.ComboBoxEx, cmbProxyMode As Controls.ComboBoxEx
+    Friend WithEvents cmbExitNodes As Controls.ComboBoxEx, CombozListenerListenerHost As Controls.ComboBoxEx, CombozListenerListenerHostDev As Controls.ComboBoxEx, TorRegimeSelector As Controls.ComboBoxEx, ComboBoxEx2 As Controls.ComboBoxEx, sgcmbInterval As Controls.ComboBoxEx
+    Friend WithEvents cmbConfigs As Controls.ComboBoxEx, cmb_Torrc_TransportUDP_Selector As Controls.ComboBoxEx, cmbGetTorNodestoGetMethods As Controls.ComboBoxEx, cmbChainMode As Controls.ComboBoxEx, cmbHowManyProxies As Controls.ComboBoxEx
+    Friend WithEvents txtTorProxyAddress As Controls.TextBoxX, txtTorProxyUsername As Controls.TextBoxX, txtTorProxyPassword As Controls.TextBoxX, txtTorProxyPort As Controls.TextBoxX, txtTorQuery As Controls.TextBoxX, txtCurrentSystProxy As Controls.TextBoxX
+    Friend WithEvents txtTorPort As Controls.TextBoxX, txtTorDns As Controls.TextBoxX, TextBoxAdv2 As Controls.TextBoxX, TextBoxAdv14 As Controls.TextBoxX, IPNetwork_InputCountry As Controls.TextBoxX
+    Friend WithEvents chkUseForclosedAccessibility As Controls.CheckBoxX, chkHideInfoCloser As Controls.CheckBoxX, chkOption1 As Controls.CheckBoxX, chkOption2 As Controls.CheckBoxX, chkOption3 As Controls.CheckBoxX, chkOption4 As Controls.CheckBoxX
+    Friend WithEvents chkOption5 As Controls.CheckBoxX, chkAdvancedSettings As Controls.CheckBoxX, chkForceToHTTPS_notprocessONION As Controls.CheckBoxX, chkBlockOCSP As Controls.CheckBoxX, ChkUseRelays As Controls.CheckBoxX, EnableProxyOrderChooserCheckBox As Controls.CheckBoxX
+    Friend WithEvents chkEnableTranslatedSearch As Controls.CheckBoxX, chkAllowLocalHostProxy As Controls.CheckBoxX, chbPasswordIsCaseSensitive As Controls.CheckBoxX, FxCustomMode As Controls.CheckBoxX, HskTor As Controls.CheckBoxX, tglUseBridge As Controls.CheckBoxX
+    Friend WithEvents chkAutostartup As Controls.CheckBoxX, chkBringBackOnClosing As Controls.CheckBoxX, chkAutostartupWithWindows As Controls.CheckBoxX, chkBridgeWithBrowserForUser As Controls.CheckBoxX, chkPreserveNodesBetweenSessions As Controls.CheckBoxX, chkPrivoxyPreserve As Controls.CheckBoxX
+    Friend WithEvents chkHtmlProxyPreserve As Controls.CheckBoxX, pnlClearOnClose As Controls.CheckBoxX
     Friend WithEvents lblTitle1 As LabelX, lblTitle2 As LabelX, lblTitle3 As LabelX, lblTitle4 As LabelX, lblCaption1 As LabelX, lblCaption2 As LabelX
     Friend WithEvents lblCaption3 As LabelX, lblCaption4 As LabelX, lblThreadNote As LabelX, lblThreadInfo As LabelX, lblRelayMode As LabelX, lblOption6 As LabelX
     Friend WithEvents lblOption7 As LabelX, lblTranslatedSearch As LabelX, lblBridgeInfo As LabelX, LabelProxyPath As LabelX, TorInfo As LabelX, lblEventLog As LabelX
@@ -150,7 +69,7 @@ Partial Class TorProxyOcx
     Friend WithEvents CountrySuperGridControl1 As DevComponents.AdvTree.AdvTree, ExitCountryTree As DevComponents.AdvTree.AdvTree, torProxyLst As DevComponents.AdvTree.AdvTree, treeBridgesOrTorrcOptions As DevComponents.AdvTree.AdvTree
     Friend WithEvents ProxyOrderChooser As ProxyChainingList, OrderChooserHttpTunnel As ProxyChainingList, ProxyListOcx1 As ProxyChainingList, ProxyListOcx2 As ProxyChainingList, splitProxy As ProxyChainingList, splitProxyChain As ProxyChainingList
     Friend WithEvents intCircuitCount As DevComponents.Editors.IntegerInput, DelayNewIdentity As DevComponents.Editors.IntegerInput, spinnerPortNumber As DevComponents.Editors.IntegerInput, udBridgeUpdateFrequency As DevComponents.Editors.IntegerInput
-    Friend WithEvents AeroCircleTorStatus As DevComponents.DotNetBar.Controls.ProgressBarX
+    Friend WithEvents AeroCircleTorStatus As Controls.ProgressBarX
     Friend WithEvents SuperTabControl1 As SuperTabStrip
     Friend WithEvents Timer1 As System.Windows.Forms.Timer, tmrStart As System.Windows.Forms.Timer
     Friend WithEvents CheckBoxItem1 As ButtonItem, SwitchButtonItem4 As ButtonItem, superTooltip2 As ButtonItem
@@ -160,7 +79,7 @@ Partial Class TorProxyOcx
     Friend WithEvents wwwTestWebSitesInteg As WebBrowser
 
     Friend WithEvents FORCE_STOP_TOR As ButtonX, SWITCH_TOR_SETTINGS As ButtonX, btnSaveRules As ButtonX, btnLockSettings As ButtonX, btnUnlockSettings As ButtonX
-    Friend WithEvents clearLogMessages As ButtonX, resetProxyChanges As ButtonX, ChkSetCustomExit As DevComponents.DotNetBar.Controls.CheckBoxX, ChkEnablePrivateProxy As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents clearLogMessages As ButtonX, resetProxyChanges As ButtonX, ChkSetCustomExit As Controls.CheckBoxX, ChkEnablePrivateProxy As Controls.CheckBoxX
 
     Public Sub New()
         InitializeComponent()
@@ -178,64 +97,64 @@ Partial Class TorProxyOcx
         Me.Panel1 = New Panel : Me.TimerStatrUp = New System.Windows.Forms.Timer(Me.components) : Me.btnWhatIsMyIP = New ButtonX : Me.lblTips = New LabelX
         Me.lblRealCountry = New LabelX : Me.btnRealCountry = New ButtonX : Me.lblRealIP = New LabelX : Me.btnRealIP = New ButtonX
         Me.lblVivibleCountry = New LabelX : Me.btnVivibleCountry = New ButtonX : Me.lblVisibleIP = New LabelX : Me.btnVisibleIP = New ButtonX
-        Me.btnNewTorNetwork = New ButtonX : Me.ProgressBarX1 = New DevComponents.DotNetBar.Controls.ProgressBarX : Me.PanelEx1 = New PanelEx : Me.AdvTree1 = New DevComponents.AdvTree.AdvTree
-        Me.panelStatus = New Panel : Me.lblStatus = New LabelX : Me.btnCancel = New ButtonX : Me.CircularProgress3 = New DevComponents.DotNetBar.Controls.CircularProgress
+        Me.btnNewTorNetwork = New ButtonX : Me.ProgressBarX1 = New Controls.ProgressBarX : Me.PanelEx1 = New PanelEx : Me.AdvTree1 = New DevComponents.AdvTree.AdvTree
+        Me.panelStatus = New Panel : Me.lblStatus = New LabelX : Me.btnCancel = New ButtonX : Me.CircularProgress3 = New Controls.CircularProgress
         Me.TimerTorProcessChecker = New System.Windows.Forms.Timer(Me.components) : Me.PicShowThumbs = New PictureBox : Me.PicHideThumbs = New PictureBox
         Me.btnUncheckAll = New ButtonX : Me.btnCurProxyStatus = New ButtonX : Me.TimerFlicker = New System.Windows.Forms.Timer(Me.components)
-        Me.TimerRegChangedEvent = New System.Windows.Forms.Timer(Me.components) : Me.CheckBoxUseBridge = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.picFlags = New PictureBox
-        Me.lblExitNodes = New LabelX : Me.btnseeLogs = New ButtonX : Me.ComboPreferredCountryOptions = New DevComponents.DotNetBar.Controls.ComboBoxEx
-        Me.lblIPoptions = New LabelX : Me.txtcommand = New DevComponents.DotNetBar.Controls.TextBoxX : Me.btnSendCommand = New ButtonX : Me.btnClearDataDirectory = New ButtonX
-        Me.btnTorCustomSettings = New ButtonX : Me.CheckBoxUseCustomSettings = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.Picchecked = New PictureBox
+        Me.TimerRegChangedEvent = New System.Windows.Forms.Timer(Me.components) : Me.CheckBoxUseBridge = New Controls.CheckBoxX : Me.picFlags = New PictureBox
+        Me.lblExitNodes = New LabelX : Me.btnseeLogs = New ButtonX : Me.ComboPreferredCountryOptions = New Controls.ComboBoxEx
+        Me.lblIPoptions = New LabelX : Me.txtcommand = New Controls.TextBoxX : Me.btnSendCommand = New ButtonX : Me.btnClearDataDirectory = New ButtonX
+        Me.btnTorCustomSettings = New ButtonX : Me.CheckBoxUseCustomSettings = New Controls.CheckBoxX : Me.Picchecked = New PictureBox
         Me.btnGetBridges = New ButtonX : Me.PanelLogSettings = New Panel : Me.btnDeleteTorDataFolder = New ButtonX : Me.ButtonItemGetBridgesWithProxy = New ButtonItem
         Me.ButtonItemGetBridgesWithWebProxy = New ButtonItem : Me.PicElite = New PictureBox : Me.btnie = New ButtonX : Me.lblProxyAddress = New LabelX
-        Me.CheckBoxLogInfo = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.CheckBoxLogDebug = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.btnExpandBridges = New ButtonX
+        Me.CheckBoxLogInfo = New Controls.CheckBoxX : Me.CheckBoxLogDebug = New Controls.CheckBoxX : Me.btnExpandBridges = New ButtonX
         Me.btnAddBridges = New ButtonX : Me.btnCopyBrdiges = New ButtonX : Me.TimerKillSwitchStatus = New System.Windows.Forms.Timer(Me.components)
-        Me.ProgressBarTimeOutnew = New DevComponents.DotNetBar.Controls.ProgressBarX : Me.btnCheckTorBridges = New ButtonX : Me.BridgeTestTimeout = New DevComponents.Editors.IntegerInput
-        Me.lblBridgeTimeout = New LabelX : Me.picFirewallOn = New PictureBox : Me.picExclamation = New PictureBox : Me.CheckOpenTorControlPort = New DevComponents.DotNetBar.Controls.CheckBoxX
+        Me.ProgressBarTimeOutnew = New Controls.ProgressBarX : Me.btnCheckTorBridges = New ButtonX : Me.BridgeTestTimeout = New DevComponents.Editors.IntegerInput
+        Me.lblBridgeTimeout = New LabelX : Me.picFirewallOn = New PictureBox : Me.picExclamation = New PictureBox : Me.CheckOpenTorControlPort = New Controls.CheckBoxX
         Me.BridgeList1 = New BridgeList : Me.btnChooseExitNodes = New ButtonX : Me.ButtonX2 = New ButtonX : Me.SuperTabStrip1 = New SuperTabStrip
         Me.tabTorConnection = New SuperTabItem : Me.TabBridges = New SuperTabItem : Me.TabProxySettings = New SuperTabItem
         Me.panelBridges = New Panel : Me.lblTisBridges = New LabelX : Me.Panel3 = New Panel : Me.PanelProxy = New Panel
-        Me.lblProxyPassword = New LabelX : Me.txtProxyPassword = New DevComponents.DotNetBar.Controls.TextBoxX : Me.lblProxyUserName = New LabelX
-        Me.txtProxyUserName = New DevComponents.DotNetBar.Controls.TextBoxX : Me.lblPort = New LabelX : Me.txtProxyPort = New DevComponents.DotNetBar.Controls.TextBoxX
-        Me.lblProxyAddress1 = New LabelX : Me.txtIPaddressOrHostName = New DevComponents.DotNetBar.Controls.TextBoxX : Me.ComboProxyType = New DevComponents.DotNetBar.Controls.ComboBoxEx
+        Me.lblProxyPassword = New LabelX : Me.txtProxyPassword = New Controls.TextBoxX : Me.lblProxyUserName = New LabelX
+        Me.txtProxyUserName = New Controls.TextBoxX : Me.lblPort = New LabelX : Me.txtProxyPort = New Controls.TextBoxX
+        Me.lblProxyAddress1 = New LabelX : Me.txtIPaddressOrHostName = New Controls.TextBoxX : Me.ComboProxyType = New Controls.ComboBoxEx
         Me.tabManualTORSettings = New SuperTabItem : Me.PanelCustomTorSettings = New Panel : Me.PanelProxySettings = New Panel
         Me.btnSaveTorProxySettings = New ButtonX : Me.lblProxyTips = New LabelX : Me.lblCurrentsystemProxy = New LabelX
-        Me.TabCountry = New SuperTabItem : Me.PanelIPcountry = New Panel : Me.lblCountryIPTips = New LabelX : Me.CheckBoxNOTStrict = New DevComponents.DotNetBar.Controls.CheckBoxX
+        Me.TabCountry = New SuperTabItem : Me.PanelIPcountry = New Panel : Me.lblCountryIPTips = New LabelX : Me.CheckBoxNOTStrict = New Controls.CheckBoxX
         Me.PanelFascistFirewallSettings = New Panel : Me.PanelFascistFirewall = New Panel : Me.bntSaveFascistFirewall = New ButtonX
         Me.TabFirewallPorts = New SuperTabItem : Me.PanelFascistFirewallTips = New LabelX : Me.lblReachableAddresses = New LabelX
-        Me.ComboReachableAddresses = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.txtReachableAddresses = New DevComponents.DotNetBar.Controls.TextBoxX : Me.CheckboxCloneBridges = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.ComboProxyTercihi = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.ComboForceToHTTPS = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.lblProxyOption = New LabelX
-        Me.lblSecurityOption = New LabelX : Me.lblusetor = New LabelX : Me.ComboProxifierChoice = New DevComponents.DotNetBar.Controls.ComboBoxEx
+        Me.ComboReachableAddresses = New Controls.ComboBoxEx : Me.txtReachableAddresses = New Controls.TextBoxX : Me.CheckboxCloneBridges = New Controls.CheckBoxX
+        Me.ComboProxyTercihi = New Controls.ComboBoxEx : Me.ComboForceToHTTPS = New Controls.ComboBoxEx : Me.lblProxyOption = New LabelX
+        Me.lblSecurityOption = New LabelX : Me.lblusetor = New LabelX : Me.ComboProxifierChoice = New Controls.ComboBoxEx
         Me.ProcessTree1 = New ProcessTree : Me.btnAddProcessFromFile = New ButtonX : Me.panelProcessHolder = New Panel : Me.panelProcesses = New Panel
         Me.btnAddProcess = New ButtonX : Me.PanelStop = New Panel : Me.ProxyChainingList1 = New ProxyChainingList : Me.tabProxyChain = New SuperTabItem
         Me.PanelProxyChainner = New Panel : Me.ProxyChainingList2 = New ProxyChainingList : Me.lblPanelProxyChainnerTips = New LabelX
-        Me.lblafterchainwarning = New LabelX : Me.ButtonItem1 = New ButtonItem : Me.CheckAllowOCSPRequests = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.GroupBox1 = New GroupBox : Me.GroupBox2 = New GroupBox : Me.CheckBoxDoNotForceToHTTPS4OnionConnections = New DevComponents.DotNetBar.Controls.CheckBoxX
+        Me.lblafterchainwarning = New LabelX : Me.ButtonItem1 = New ButtonItem : Me.CheckAllowOCSPRequests = New Controls.CheckBoxX
+        Me.GroupBox1 = New GroupBox : Me.GroupBox2 = New GroupBox : Me.CheckBoxDoNotForceToHTTPS4OnionConnections = New Controls.CheckBoxX
         Me.StartTorProxy = New ButtonX : Me.StopTorProxy = New ButtonX : Me.ButtonNewIdentity = New ButtonX : Me.btnBridgeLines = New ButtonX
         Me.ButtonCallPage = New ButtonX : Me.ButtonInfo = New ButtonX : Me.ButtonX5 = New ButtonX : Me.BtnCombo = New ButtonX
         Me.ButtonCustom1 = New ButtonX : Me.ButtonCustom2 = New ButtonX : Me.ButtonCustom12 = New ButtonX : Me.btnSaveOptions = New ButtonX
         Me.btnSocksPort = New ButtonX : Me.btnSwitchTorSettings = New ButtonX : Me.btnTor1 = New ButtonX : Me.btnHelp1 = New ButtonX
         Me.btnHelp2 = New ButtonX : Me.btnHelp3 = New ButtonX : Me.btnInfo1 = New ButtonX : Me.btnInfo2 = New ButtonX : Me.btnInfo3 = New ButtonX
         Me.btnDiagnoseBridges = New ButtonX : Me.btnApplyProxy = New ButtonX : Me.btnAddExe = New ButtonX : Me.Tsc = New ButtonX
-        Me.cmdGenerate_PackageProxies = New ButtonX : Me.cmbPortGenerators = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.cmbThreadNumber = New DevComponents.DotNetBar.Controls.ComboBoxEx
-        Me.cmbRelayMode = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.cmbStartMode = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.cmbTorProxyType = New DevComponents.DotNetBar.Controls.ComboBoxEx
-        Me.cmbProxyMode = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.cmbExitNodes = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.CombozListenerListenerHost = New DevComponents.DotNetBar.Controls.ComboBoxEx
-        Me.CombozListenerListenerHostDev = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.TorRegimeSelector = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.ComboBoxEx2 = New DevComponents.DotNetBar.Controls.ComboBoxEx
-        Me.sgcmbInterval = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.cmbConfigs = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.cmb_Torrc_TransportUDP_Selector = New DevComponents.DotNetBar.Controls.ComboBoxEx
-        Me.cmbGetTorNodestoGetMethods = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.cmbChainMode = New DevComponents.DotNetBar.Controls.ComboBoxEx : Me.cmbHowManyProxies = New DevComponents.DotNetBar.Controls.ComboBoxEx
-        Me.txtTorProxyAddress = New DevComponents.DotNetBar.Controls.TextBoxX : Me.txtTorProxyUsername = New DevComponents.DotNetBar.Controls.TextBoxX : Me.txtTorProxyPassword = New DevComponents.DotNetBar.Controls.TextBoxX
-        Me.txtTorProxyPort = New DevComponents.DotNetBar.Controls.TextBoxX : Me.txtTorQuery = New DevComponents.DotNetBar.Controls.TextBoxX : Me.txtCurrentSystProxy = New DevComponents.DotNetBar.Controls.TextBoxX
-        Me.txtTorPort = New DevComponents.DotNetBar.Controls.TextBoxX : Me.txtTorDns = New DevComponents.DotNetBar.Controls.TextBoxX : Me.TextBoxAdv2 = New DevComponents.DotNetBar.Controls.TextBoxX
-        Me.TextBoxAdv14 = New DevComponents.DotNetBar.Controls.TextBoxX : Me.IPNetwork_InputCountry = New DevComponents.DotNetBar.Controls.TextBoxX : Me.chkUseForclosedAccessibility = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.chkHideInfoCloser = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkOption1 = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkOption2 = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.chkOption3 = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkOption4 = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkOption5 = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.chkAdvancedSettings = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkForceToHTTPS_notprocessONION = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkBlockOCSP = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.ChkUseRelays = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.EnableProxyOrderChooserCheckBox = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkEnableTranslatedSearch = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.chkAllowLocalHostProxy = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chbPasswordIsCaseSensitive = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.FxCustomMode = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.HskTor = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.tglUseBridge = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkAutostartup = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.chkBringBackOnClosing = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkAutostartupWithWindows = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkBridgeWithBrowserForUser = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.chkPreserveNodesBetweenSessions = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkPrivoxyPreserve = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.chkHtmlProxyPreserve = New DevComponents.DotNetBar.Controls.CheckBoxX
-        Me.pnlClearOnClose = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.lblTitle1 = New LabelX : Me.lblTitle2 = New LabelX : Me.lblTitle3 = New LabelX
+        Me.cmdGenerate_PackageProxies = New ButtonX : Me.cmbPortGenerators = New Controls.ComboBoxEx : Me.cmbThreadNumber = New Controls.ComboBoxEx
+        Me.cmbRelayMode = New Controls.ComboBoxEx : Me.cmbStartMode = New Controls.ComboBoxEx : Me.cmbTorProxyType = New Controls.ComboBoxEx
+        Me.cmbProxyMode = New Controls.ComboBoxEx : Me.cmbExitNodes = New Controls.ComboBoxEx : Me.CombozListenerListenerHost = New Controls.ComboBoxEx
+        Me.CombozListenerListenerHostDev = New Controls.ComboBoxEx : Me.TorRegimeSelector = New Controls.ComboBoxEx : Me.ComboBoxEx2 = New Controls.ComboBoxEx
+        Me.sgcmbInterval = New Controls.ComboBoxEx : Me.cmbConfigs = New Controls.ComboBoxEx : Me.cmb_Torrc_TransportUDP_Selector = New Controls.ComboBoxEx
+        Me.cmbGetTorNodestoGetMethods = New Controls.ComboBoxEx : Me.cmbChainMode = New Controls.ComboBoxEx : Me.cmbHowManyProxies = New Controls.ComboBoxEx
+        Me.txtTorProxyAddress = New Controls.TextBoxX : Me.txtTorProxyUsername = New Controls.TextBoxX : Me.txtTorProxyPassword = New Controls.TextBoxX
+        Me.txtTorProxyPort = New Controls.TextBoxX : Me.txtTorQuery = New Controls.TextBoxX : Me.txtCurrentSystProxy = New Controls.TextBoxX
+        Me.txtTorPort = New Controls.TextBoxX : Me.txtTorDns = New Controls.TextBoxX : Me.TextBoxAdv2 = New Controls.TextBoxX
+        Me.TextBoxAdv14 = New Controls.TextBoxX : Me.IPNetwork_InputCountry = New Controls.TextBoxX : Me.chkUseForclosedAccessibility = New Controls.CheckBoxX
+        Me.chkHideInfoCloser = New Controls.CheckBoxX : Me.chkOption1 = New Controls.CheckBoxX : Me.chkOption2 = New Controls.CheckBoxX
+        Me.chkOption3 = New Controls.CheckBoxX : Me.chkOption4 = New Controls.CheckBoxX : Me.chkOption5 = New Controls.CheckBoxX
+        Me.chkAdvancedSettings = New Controls.CheckBoxX : Me.chkForceToHTTPS_notprocessONION = New Controls.CheckBoxX : Me.chkBlockOCSP = New Controls.CheckBoxX
+        Me.ChkUseRelays = New Controls.CheckBoxX : Me.EnableProxyOrderChooserCheckBox = New Controls.CheckBoxX : Me.chkEnableTranslatedSearch = New Controls.CheckBoxX
+        Me.chkAllowLocalHostProxy = New Controls.CheckBoxX : Me.chbPasswordIsCaseSensitive = New Controls.CheckBoxX : Me.FxCustomMode = New Controls.CheckBoxX
+        Me.HskTor = New Controls.CheckBoxX : Me.tglUseBridge = New Controls.CheckBoxX : Me.chkAutostartup = New Controls.CheckBoxX
+        Me.chkBringBackOnClosing = New Controls.CheckBoxX : Me.chkAutostartupWithWindows = New Controls.CheckBoxX : Me.chkBridgeWithBrowserForUser = New Controls.CheckBoxX
+        Me.chkPreserveNodesBetweenSessions = New Controls.CheckBoxX : Me.chkPrivoxyPreserve = New Controls.CheckBoxX : Me.chkHtmlProxyPreserve = New Controls.CheckBoxX
+        Me.pnlClearOnClose = New Controls.CheckBoxX : Me.lblTitle1 = New LabelX : Me.lblTitle2 = New LabelX : Me.lblTitle3 = New LabelX
         Me.lblTitle4 = New LabelX : Me.lblCaption1 = New LabelX : Me.lblCaption2 = New LabelX : Me.lblCaption3 = New LabelX
         Me.lblCaption4 = New LabelX : Me.lblThreadNote = New LabelX : Me.lblThreadInfo = New LabelX : Me.lblRelayMode = New LabelX
         Me.lblOption6 = New LabelX : Me.lblOption7 = New LabelX : Me.lblTranslatedSearch = New LabelX : Me.lblBridgeInfo = New LabelX
@@ -253,13 +172,13 @@ Partial Class TorProxyOcx
         Me.ProxyListOcx2 = New ProxyChainingList : Me.splitProxy = New ProxyChainingList : Me.splitProxyChain = New ProxyChainingList
         Me.intCircuitCount = New DevComponents.Editors.IntegerInput : Me.DelayNewIdentity = New DevComponents.Editors.IntegerInput
         Me.spinnerPortNumber = New DevComponents.Editors.IntegerInput : Me.udBridgeUpdateFrequency = New DevComponents.Editors.IntegerInput
-        Me.AeroCircleTorStatus = New DevComponents.DotNetBar.Controls.ProgressBarX : Me.SuperTabControl1 = New SuperTabStrip : Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
+        Me.AeroCircleTorStatus = New Controls.ProgressBarX : Me.SuperTabControl1 = New SuperTabStrip : Me.Timer1 = New System.Windows.Forms.Timer(Me.components)
         Me.tmrStart = New System.Windows.Forms.Timer(Me.components) : Me.CheckBoxItem1 = New ButtonItem : Me.SwitchButtonItem4 = New ButtonItem
         Me.superTooltip2 = New ButtonItem : Me.LabelItem1 = New LabelItem : Me.LabelItem8 = New LabelItem : Me.pb1 = New PictureBox
         Me.ccBrowserHost = New ControlContainerItem : Me.wwwTestWebSitesInteg = New WebBrowser
         Me.FORCE_STOP_TOR = New ButtonX : Me.SWITCH_TOR_SETTINGS = New ButtonX : Me.btnSaveRules = New ButtonX : Me.btnLockSettings = New ButtonX
         Me.btnUnlockSettings = New ButtonX : Me.clearLogMessages = New ButtonX : Me.resetProxyChanges = New ButtonX
-        Me.ChkSetCustomExit = New DevComponents.DotNetBar.Controls.CheckBoxX : Me.ChkEnablePrivateProxy = New DevComponents.DotNetBar.Controls.CheckBoxX
+        Me.ChkSetCustomExit = New Controls.CheckBoxX : Me.ChkEnablePrivateProxy = New Controls.CheckBoxX
         Me.SuspendLayout()
         For Each t In {"Tor", "Exit countries", "IP", "Bridges", "Log and control", "Custom torrc", "Proxy chains"}
             Me.SuperTabControl1.Tabs.Add(New SuperTabItem With {.Text = t})
