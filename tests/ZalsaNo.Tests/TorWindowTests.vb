@@ -148,6 +148,16 @@ Public Class TorWindowTests
         Assert.False(Directory.Exists(data))
     End Sub
 
+    ' When the trial countdown ends, the window cancels Tor, gives the proxy back and hides the control.
+    <Fact>
+    Public Sub TrialTimeUp_CancelsTorAndHidesTheControl()
+        StartTor()
+        GetType(frmTorProxySwitcher).GetMethod("CountTimeOCX_TimeIsUp", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Form, {Nothing, EventArgs.Empty})
+        Assert.False(Ocx.Visible)
+        Assert.Null(Ocx.ProxyHubLocalProxy_)
+        Assert.Equal(PreviousProxy, WinINETProxyInfo.CreateFromNamedConnection("").HttpProxy)
+    End Sub
+
     ' Without a running Tor, new identity does nothing and stop leaves the user's proxy alone.
     <Fact>
     Public Sub NewIdentityAndStop_WithoutTor_ChangeNothing()
