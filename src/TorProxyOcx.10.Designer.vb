@@ -84,6 +84,15 @@ Partial Class TorProxyOcx
     Public Sub New()
         InitializeComponent()
         InitializeComponent2()
+        ' The other names of one control (TorProxyOcx.10.vb).
+        ButtonX1 = StartTorProxy : btnStartTor = StartTorProxy : btnStart1 = StartTorProxy : btnStart2 = StartTorProxy : btnStart3 = StartTorProxy
+        btnStart4 = StartTorProxy : btnStartMain = StartTorProxy : StartStopButton = StartTorProxy : btnTorStop = StopTorProxy
+        ButtonX7 = btnCancel : ProgressStatus = CircularProgress3 : CircularProgressTor = CircularProgress3 : ProgressBarTor = AeroCircleTorStatus
+        pbTorProgress = AeroCircleTorStatus : RichTextBoxEx2 = RichTextBoxEx1 : tabSettings = SuperTabControl1 : TabStripTorButtons = SuperTabStrip1
+        dtcTor = ProcessTree1 : SelectedApplications = ProcessTree1 : BridgesCtrl1 = BridgeList1 : TorCustomBridges = BridgeList1
+        txtBridgeLines = BridgeList1 : ONOFF_ENABLE_TORCONTROLPORT = CheckOpenTorControlPort : chbEnableTorControlPort = CheckOpenTorControlPort
+        torcontrolport = CheckOpenTorControlPort : GetEnableTorBridge = CheckBoxUseBridge : tmrRegistryChanged = TimerRegChangedEvent
+        Flags = FlagsOcx1 : LocalProxyChainSettings = ProxyChainingList1
         InitLoggerConsole()
         JoinHandlers()
     End Sub

@@ -7,118 +7,30 @@ Imports ZalsaNo.MM
 ''' </summary>
 Partial Public Class TorProxyOcx
 
-#Region "Other names of one control"
+#Region "Other names of one control (set in Sub New, TorProxyOcx.10.Designer.vb)"
     Friend ReadOnly Property ButtonX1 As ButtonX
-        Get
-            Return StartTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property btnStartTor As ButtonX
-        Get
-            Return StartTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property btnStart1 As ButtonX
-        Get
-            Return StartTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property btnStart2 As ButtonX
-        Get
-            Return StartTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property btnStart3 As ButtonX
-        Get
-            Return StartTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property btnStart4 As ButtonX
-        Get
-            Return StartTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property btnStartMain As ButtonX
-        Get
-            Return StartTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property StartStopButton As ButtonX
-        Get
-            Return StartTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property btnTorStop As ButtonX
-        Get
-            Return StopTorProxy
-        End Get
-    End Property
     Friend ReadOnly Property ButtonX7 As ButtonX
-        Get
-            Return btnCancel
-        End Get
-    End Property
     Friend ReadOnly Property ProgressStatus As DevComponents.DotNetBar.Controls.CircularProgress
-        Get
-            Return CircularProgress3
-        End Get
-    End Property
     Friend ReadOnly Property CircularProgressTor As DevComponents.DotNetBar.Controls.CircularProgress
-        Get
-            Return CircularProgress3
-        End Get
-    End Property
     Friend ReadOnly Property ProgressBarTor As DevComponents.DotNetBar.Controls.ProgressBarX
-        Get
-            Return AeroCircleTorStatus
-        End Get
-    End Property
     ''' <summary>The Tor bootstrap percentage (frmTorMulti waits for 100).</summary>
     Friend ReadOnly Property pbTorProgress As DevComponents.DotNetBar.Controls.ProgressBarX
-        Get
-            Return AeroCircleTorStatus
-        End Get
-    End Property
     Friend ReadOnly Property RichTextBoxEx2 As DevComponents.DotNetBar.Controls.RichTextBoxEx
-        Get
-            Return RichTextBoxEx1
-        End Get
-    End Property
     Friend ReadOnly Property tabSettings As SuperTabStrip
-        Get
-            Return SuperTabControl1
-        End Get
-    End Property
     Friend ReadOnly Property TabStripTorButtons As SuperTabStrip
-        Get
-            Return SuperTabStrip1
-        End Get
-    End Property
     Friend ReadOnly Property dtcTor As ProcessTree
-        Get
-            Return ProcessTree1
-        End Get
-    End Property
     Friend ReadOnly Property SelectedApplications As ProcessTree
-        Get
-            Return ProcessTree1
-        End Get
-    End Property
     Friend ReadOnly Property BridgesCtrl1 As BridgeList
-        Get
-            Return BridgeList1
-        End Get
-    End Property
     Friend ReadOnly Property TorCustomBridges As BridgeList
-        Get
-            Return BridgeList1
-        End Get
-    End Property
     Friend ReadOnly Property txtBridgeLines As BridgeList
-        Get
-            Return BridgeList1
-        End Get
-    End Property
     ''' <summary>TorHub1.Tor.Bridges: the bridge list of this control's Tor.</summary>
     Friend ReadOnly Property TorHub1 As Object
         Get
@@ -126,41 +38,13 @@ Partial Public Class TorProxyOcx
         End Get
     End Property
     Friend ReadOnly Property ONOFF_ENABLE_TORCONTROLPORT As DevComponents.DotNetBar.Controls.CheckBoxX
-        Get
-            Return CheckOpenTorControlPort
-        End Get
-    End Property
     Friend ReadOnly Property chbEnableTorControlPort As DevComponents.DotNetBar.Controls.CheckBoxX
-        Get
-            Return CheckOpenTorControlPort
-        End Get
-    End Property
     Friend ReadOnly Property torcontrolport As DevComponents.DotNetBar.Controls.CheckBoxX
-        Get
-            Return CheckOpenTorControlPort
-        End Get
-    End Property
     Friend ReadOnly Property GetEnableTorBridge As DevComponents.DotNetBar.Controls.CheckBoxX
-        Get
-            Return CheckBoxUseBridge
-        End Get
-    End Property
     Friend ReadOnly Property tmrRegistryChanged As System.Windows.Forms.Timer
-        Get
-            Return TimerRegChangedEvent
-        End Get
-    End Property
     Friend ReadOnly Property Flags As FlagsOcx
-        Get
-            Return FlagsOcx1
-        End Get
-    End Property
     ''' <summary>The chain of proxies behind the local listener.</summary>
     Friend ReadOnly Property LocalProxyChainSettings As ProxyChainingList
-        Get
-            Return ProxyChainingList1
-        End Get
-    End Property
     Friend ReadOnly Property GetUpstreamProxy As ProxyHub.ProxyInfo
         Get
             Return igGetUpstreamStaticProxy()
@@ -171,6 +55,7 @@ Partial Public Class TorProxyOcx
             Return BridgeList1.Bridges()
         End Get
     End Property
+
 #End Region
 
     ''' <summary>Joins each handler of the parts to its control and event.</summary>
