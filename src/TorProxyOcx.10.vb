@@ -111,6 +111,7 @@ Partial Public Class TorProxyOcx
         AddHandler grp_SmartproxyChains.SizeChanged, AddressOf grp_SmartproxyChains_SizeChanged
         AddHandler panelmaskIPtop.SizeChanged, AddressOf panelmaskIPtop_SizeChanged
         AddHandler cmbExitNodes.SelectedIndexChanged, AddressOf cmbExitNodes_SelectedIndexChanged
+        AddHandler cmbExitNodes.SelectedIndexChanged, AddressOf cmbExitNodes_SelectedIndexChanged_1
         AddHandler txtTorQuery.TextChanged, AddressOf txtQuery_TextChanged
         AddHandler FORCE_STOP_TOR.Click, AddressOf FORCE_STOP_TOR_Click
         AddHandler SWITCH_TOR_SETTINGS.Click, AddressOf SWITCH_TOR_SETTINGS_Click
