@@ -1,6 +1,3 @@
-Imports System.Text.RegularExpressions
-Imports ZalsaNo.MM
-
 ''' <summary>
 ''' The members of TorProxyOcx its other parts call and no part declared: other names of the one
 ''' control per purpose, the handler joins, and the missing methods, written from their callers.
@@ -170,7 +167,7 @@ Partial Public Class TorProxyOcx
         End If
         Logger.WriteLine(ResponseStr, LoggerConsole.DebugCode.None, True)
         lblEventLog.Text = ResponseStr
-        Dim m = Regex.Match(ResponseStr, "Bootstrapped (\d+)%")
+        Dim m = System.Text.RegularExpressions.Regex.Match(ResponseStr, "Bootstrapped (\d+)%")
         If m.Success Then
             AeroCircleTorStatus.Value = CInt(m.Groups(1).Value)
             UpdateTorProgress()
