@@ -13,6 +13,8 @@ Public Class TorWindowFixture
     Implements IDisposable
     Public ReadOnly Home As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
     Private ReadOnly Made As Boolean
+    ' The user's system proxy, put back at the end (the tests set their own "previous" one).
+    Private ReadOnly UserProxy As WinINETProxyInfo = WinINETProxyInfo.CreateFromNamedConnection("")
 
     Public Sub New()
         If String.IsNullOrEmpty(Home) OrElse Not Home.StartsWith(Path.GetTempPath().TrimEnd("/"c)) Then
@@ -25,6 +27,7 @@ Public Class TorWindowFixture
 
     Public Sub Dispose() Implements IDisposable.Dispose
         TorManager.StopAllTorInstances()
+        UserProxy.SetNamedConnection("")
         Try
             If Made Then Directory.Delete(Home, True)
         Catch
