@@ -8,6 +8,11 @@ Public Class frmMain
         Me.MainTopMenu1.Init()
         DonateButtonOcx.initBuyOrDonation(Me, True, Me.DonateButtonOcx1)
         Me.MyAdsBox1.initShareButtons(UIText.WebsiteUrl, A.H.AppName)
+        AddOpener("Tor Proxy Switcher", Sub() Call New frmTorProxySwitcher().Show(Me))
+        AddOpener("Chain Tor", Sub() Call New frmTorMulti With {.TorMode = TorProxyOcx.TorModes.ChainTor}.Show(Me))
+        AddOpener("Multiple Tor", Sub() Call New frmTorMulti With {.TorMode = TorProxyOcx.TorModes.MultipleTor}.Show(Me))
+        AddOpener("Proxy Checker", Sub() Call New frmProxyChecker With {.StartUpMode_ = frmProxyChecker.StartUpMode.ProxyChecker}.Show(Me))
+        AddOpener("Proxy Chain", Sub() Call New frmProxyChecker With {.StartUpMode_ = frmProxyChecker.StartUpMode.ProxyChain}.Show(Me))
         AddOpener("VPN", Sub() Call New frmVpn().Show(Me))
     End Sub
 
