@@ -113,7 +113,7 @@ Public Class KillSwitchTests
         Assert.Contains("advfirewall set allprofiles firewallpolicy blockinbound,allowoutbound", NetshCalls())
     End Sub
 
-    ' Closing while it is on asks first; the answer No keeps the window open and the switch on.
+    ' Closing while it is on asks first; closing the prompt (Cancel, its default) keeps the window open and the switch on.
     <Fact>
     Public Sub Close_WhileOn_AsksFirst()
         C(Ks, "btnStartKillswitch").PerformClick()
@@ -132,7 +132,7 @@ Public Class KillSwitchTests
         Assert.True(Ks.isKillSwitchOn)
     End Sub
 
-    ' Without the Windows firewall tool the switch stays off and its label and log say why.
+    ' Without the Windows firewall tool the switch stays off and its label says why.
     <Fact>
     Public Sub Start_WithoutNetsh_StaysOffAndReportsTheError()
         Environment.SetEnvironmentVariable("PATH", "/nonexistent")
