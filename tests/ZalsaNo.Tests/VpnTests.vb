@@ -31,7 +31,9 @@ Public Class VpnTests
             Pump(300)
             Dim ocx = FindAll(f).OfType(Of VpnOcx).First()
             Dim client = ocx.VpnClient
+            Dim kept = If(File.Exists(VpnClient.ListPath), File.ReadAllBytes(VpnClient.ListPath), Nothing)
             client.ImportCsv(csv)
+            If kept Is Nothing Then File.Delete(VpnClient.ListPath) Else File.WriteAllBytes(VpnClient.ListPath, kept)
             Pump(200)
             Assert.Equal({"public-vpn-2", "public-vpn-1"}, client.Servers.Select(Function(s) s.HostName).ToArray())
             Dim grid = FindAll(ocx).OfType(Of SuperGridControl).First()
