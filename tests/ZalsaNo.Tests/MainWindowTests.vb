@@ -66,6 +66,27 @@ Public Class MainWindowTests
             Assert.NotEmpty(box)
         End Using
     End Sub
+    ' Settings → a language item saves the choice and shows the restart alert.
+    <Fact>
+    Public Sub LanguageItem_ShowsTheRestartAlert()
+        Using main As New frmMain()
+            main.Show()
+            Pump(300)
+            Dim strip = main.Controls.Find("ToolStrip1", True).Cast(Of ToolStrip).First()
+            Dim settings = CType(strip.Items(UIText.LanguageMenuName), ToolStripDropDownButton)
+            Dim languages = settings.DropDownItems.OfType(Of ToolStripMenuItem).First(Function(i) i.DropDownItems.Count = 2)
+            Dim before = OpenForms()
+            languages.DropDownItems(0).PerformClick()
+            Pump(2000, Function() OpenForms().Except(before).Any())
+            Dim alert = OpenForms().Except(before).Single()
+            Assert.Contains(AppInfo.ProductName, FindTexts(alert))
+            alert.Close()
+        End Using
+    End Sub
+
+    Private Shared Function FindTexts(c As Control) As String
+        Return c.Text & String.Concat(c.Controls.Cast(Of Control).Select(AddressOf FindTexts))
+    End Function
 End Class
 
 Public Class MainWindowBrowserTests
