@@ -66,6 +66,7 @@ Public Class MainWindowTests
             Assert.NotEmpty(box)
         End Using
     End Sub
+
     ' Settings → a language item saves the choice and shows the restart alert.
     <Fact>
     Public Sub LanguageItem_ShowsTheRestartAlert()
