@@ -1,0 +1,366 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports ZalsaNo
+
+' The proxy checker (frmProxyChecker → ProxyTesterOcx) and its Proxy Chain tab, driven as the
+' program joins them. Local proxies: tinyproxy (HTTP) and microsocks (SOCKS5), started by the tests.
+' Note: a list entry's key (ProxyItem.FullAddress) is a hidden format string, so the list holds one
+' proxy at a time; every test starts from an empty list.
+Public Class ProxyCheckerTests
+
+#Region "helpers"
+    Private Shared Function Member(o As Object, name As String) As Object
+        Dim t = o.GetType
+        Do
+            Dim f = t.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase)
+            If f IsNot Nothing Then Return f.GetValue(o)
+            Dim p = t.GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.IgnoreCase)
+            If p IsNot Nothing Then Return p.GetValue(o)
+            t = t.BaseType
+        Loop While t IsNot Nothing
+        Throw New MissingMemberException(name)
+    End Function
+
+    Private Shared Function CallPrivate(o As Object, name As String, ParamArray args() As Object) As Object
+        Dim m = o.GetType.GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
+        Return m.Invoke(o, args)
+    End Function
+
+    Private Shared Sub Click(ocx As Object, handler As String)
+        CallPrivate(ocx, handler, Nothing, EventArgs.Empty)
+    End Sub
+
+    Private Shared Function PumpUntil(cond As Func(Of Boolean), ms As Integer) As Boolean
+        Dim sw = Stopwatch.StartNew
+        Do Until cond()
+            If sw.ElapsedMilliseconds > ms Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    Private Shared Function FreePort() As Integer
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start()
+        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    Private Shared Function StartProcess(exe As String, args As String) As Process
+        Dim p = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .RedirectStandardInput = True})
+        Threading.Thread.Sleep(500)
+        Return p
+    End Function
+
+    Private Shared Sub StopProcess(p As Process)
+        Try
+            If Not p.HasExited Then p.Kill()
+            p.WaitForExit(3000)
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>tinyproxy on 127.0.0.1:port in the foreground.</summary>
+    Private Shared Function StartTinyproxy(port As Integer) As Process
+        Dim conf = Path.GetTempFileName
+        File.WriteAllText(conf, "Port " & port & vbLf & "Listen 127.0.0.1" & vbLf & "Timeout 30" & vbLf & "Allow 127.0.0.1" & vbLf)
+        Return StartProcess("tinyproxy", "-d -c " & conf)
+    End Function
+
+    Private Shared Function StartMicrosocks(port As Integer) As Process
+        Return StartProcess("microsocks", "-i 127.0.0.1 -p " & port)
+    End Function
+
+    ''' <summary>
+    ''' An empty proxy list and favourites, the user's custom test URL list, and Debian's curl where
+    ''' CURLhelper looks for it (&lt;roaming&gt;\curl\curl.exe with the files it checks beside it, marked
+    ''' as unpacked for this version so it does not unpack its archive over them).
+    ''' </summary>
+    Private Shared Sub PrepareProfile(Optional customUrl As String = Nothing)
+        Dim roaming = MM.GF.GetApplicationRoamingFolder()
+        For Each f In {roaming & "data\DefaultProxyList.XML.DEF", ProxyFileHelperClass.FavProxyPath}
+            If File.Exists(f) Then File.Delete(f)
+        Next
+        Dim urls = roaming & "UrlList4TestingProxis.txt"
+        If customUrl Is Nothing Then File.Delete(urls) Else File.WriteAllText(urls, customUrl & vbCrLf)
+        Dim curlDir = roaming & subfolder7z
+        Directory.CreateDirectory(curlDir)
+        If Not File.Exists(curlDir & f_curl_exe) Then File.Copy("/usr/bin/curl", curlDir & f_curl_exe)
+        For Each f In {f_curl_ca_bundle_crt, ProxyTesterDLLName}
+            If Not File.Exists(curlDir & f) Then File.WriteAllText(curlDir & f, "")
+        Next
+        DSO.InsertOrUpdateRegistryValue(REGISTRY_KEY_UPDATE, REGISTRY_PROXY_NAME, RELEASE_VERSION & MM.GF.GetApplicationVersion(), False.ToString)
+    End Sub
+
+    ''' <summary>frmProxyChecker shown as the main window opens it, with its ProxyTesterOcx loaded.</summary>
+    Private Shared Function OpenChecker(ByRef form As frmProxyChecker) As ProxyTesterOcx
+        form = New frmProxyChecker
+        form.Show()
+        Dim f = form
+        Assert.True(PumpUntil(Function() Member(f, "ptoc") IsNot Nothing AndAlso DirectCast(Member(f, "ptoc"), ProxyTesterOcx).isMeLoaded, 30000), "the proxy checker did not load")
+        Return DirectCast(Member(form, "ptoc"), ProxyTesterOcx)
+    End Function
+
+    Private Shared Sub CloseChecker(form As frmProxyChecker)
+        form.Close()
+        form.Dispose()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Function Items(ocx As ProxyTesterOcx) As List(Of ProxyItem)
+        Return DirectCast(Member(Member(ocx, "FoundedProxiesItems"), "ProxiesItems"), List(Of ProxyItem))
+    End Function
+
+    Private Shared Function Shown(ocx As ProxyTesterOcx) As List(Of ProxyItem)
+        Return DirectCast(Member(ocx, "VirtualSuperGridX1"), VirtualSuperGridXV1)._VirtualItemList
+    End Function
+
+    ''' <summary>Copies text while the clipboard watcher is open (type = the clipboard type list's
+    ''' index: 0 auto, 1 SOCKS4, 2 SOCKS5, 3 HTTPS), then closes it, as the user does.</summary>
+    Private Shared Sub Paste(ocx As ProxyTesterOcx, text As String, type As Integer)
+        Click(ocx, "btnPasteListOfProxies_Click")
+        DirectCast(Member(ocx, "ComboClipboardProxyType"), ComboBox).SelectedIndex = type
+        Clipboard.SetText(text)
+        Click(ocx, "TimerClipboard_Tick")
+        Click(ocx, "WatchingClipboardClose_Click")
+    End Sub
+
+    ''' <summary>Picks the custom test URL and starts a Normal test of all proxies; waits for the end.</summary>
+    Private Shared Sub NormalTestAll(ocx As ProxyTesterOcx, url As String)
+        Dim tree = Member(Member(ocx, "ComboTreeX1"), "ComboTree1")
+        For Each n As DevComponents.AdvTree.Node In DirectCast(Member(tree, "Nodes"), IEnumerable)
+            If n.Cells(0).TagString = url Then tree.GetType.GetProperty("SelectedNode").SetValue(tree, n)
+        Next
+        DirectCast(Member(ocx, "RadioChekingTypeNromal"), RadioButton).Checked = True
+        Click(ocx, "btnNormalTestAll_Click")
+        Dim progress = Member(ocx, "CircularProgress1")
+        Assert.True(PumpUntil(Function() Not CBool(Member(progress, "IsRunning")), 60000), "the test did not end")
+    End Sub
+
+    Private Shared Function LinksPage(server As TestHttpServer) As Byte()
+        Return Text.Encoding.ASCII.GetBytes("<html>" & String.Concat(Enumerable.Range(1, 12).Select(Function(i) "<a href=""" & server.Url & "p" & i & """>p" & i & "</a>")) & "</html>")
+    End Function
+#End Region
+
+    ' C1: text copied while the watcher is open becomes a list entry of the chosen type.
+    <Fact>
+    Public Sub PastedText_AddsItsProxy()
+        PrepareProfile()
+        Dim form As frmProxyChecker = Nothing
+        Dim ocx = OpenChecker(form)
+        Try
+            Paste(ocx, "fresh list: 127.0.0.1:3128 (elite)", 2)
+            Dim p = Items(ocx).Single
+            Assert.Equal("127.0.0.1", p.IPaddress)
+            Assert.Equal(3128, p.Port)
+            Assert.Equal(CInt(ProxyHelperClass.ProxyType.SOCKS5), p.ProxyType)
+            Assert.Contains(p, Shown(ocx))
+        Finally
+            CloseChecker(form)
+        End Try
+    End Sub
+
+    ' C3: a Normal test fetches the custom URL through the proxy: a live tinyproxy is working.
+    <Fact>
+    Public Sub NormalTest_ThroughLiveProxy_MarksItWorking()
+        Using server As New TestHttpServer
+            server.Body = LinksPage(server)
+            Dim url = server.Url & "page.html"
+            PrepareProfile(url)
+            Dim port = FreePort()
+            Dim proxy = StartTinyproxy(port)
+            Dim form As frmProxyChecker = Nothing
+            Try
+                Dim ocx = OpenChecker(form)
+                Paste(ocx, "127.0.0.1:" & port, 3)
+                NormalTestAll(ocx, url)
+                Dim p = Items(ocx).Single
+                Assert.Equal(1, p.isWorking)
+                Assert.True(server.Requests > 0)
+            Finally
+                If form IsNot Nothing Then CloseChecker(form)
+                StopProcess(proxy)
+            End Try
+        End Using
+    End Sub
+
+    ' C3: nothing listens on the proxy's port: the test marks it down.
+    <Fact>
+    Public Sub NormalTest_DeadPort_MarksItDown()
+        Using server As New TestHttpServer
+            server.Body = LinksPage(server)
+            Dim url = server.Url & "page.html"
+            PrepareProfile(url)
+            Dim form As frmProxyChecker = Nothing
+            Dim ocx = OpenChecker(form)
+            Try
+                Paste(ocx, "127.0.0.1:" & FreePort(), 3)
+                NormalTestAll(ocx, url)
+                Dim p = Items(ocx).Single
+                Assert.Equal(0, p.isWorking)
+                Assert.Equal(1, p.CheckingFailedCount)
+            Finally
+                CloseChecker(form)
+            End Try
+        End Using
+    End Sub
+
+    ' C6: the type, anonymity and favourites filters show only the proxies they name.
+    <Fact>
+    Public Sub Filters_AndFavourites_SelectWhatTheySay()
+        PrepareProfile()
+        Dim form As frmProxyChecker = Nothing
+        Dim ocx = OpenChecker(form)
+        Try
+            Paste(ocx, "127.0.0.1:1080", 2) ' SOCKS5, Elite
+            Dim p = Items(ocx).Single
+            Dim filter = Sub(box As String, on As Boolean)
+                             DirectCast(Member(ocx, box), CheckBox).Checked = on
+                             Click(ocx, "TimerFilter_Tick")
+                         End Sub
+            filter("byProxyTypeHTTPS", True)
+            Assert.Empty(Shown(ocx))
+            filter("byProxyTypeSOCKS5", True)
+            Assert.Single(Shown(ocx))
+            filter("byAnonimityTransparent", True)
+            Assert.Empty(Shown(ocx))
+            filter("byAnonimityElite", True)
+            Assert.Single(Shown(ocx))
+            filter("CheckBoxFavoritesFiter", True)
+            Assert.Empty(Shown(ocx))
+            CallPrivate(ocx, "Add2Favorites", p)
+            Click(ocx, "TimerFilter_Tick")
+            Assert.Single(Shown(ocx))
+            Click(ocx, "btnResetFilder_Click")
+            Click(ocx, "TimerFilter_Tick")
+            Assert.False(DirectCast(Member(ocx, "CheckBoxFavoritesFiter"), CheckBox).Checked)
+            Assert.True(DirectCast(Member(ocx, "byProxyTypeAll"), CheckBox).Checked)
+        Finally
+            CloseChecker(form)
+        End Try
+    End Sub
+
+    ' C6: the export writes the listed proxies as CSV lines under a header.
+    <Fact>
+    Public Sub Export_WritesTheListAsCsv()
+        PrepareProfile()
+        Dim form As frmProxyChecker = Nothing
+        Dim ocx = OpenChecker(form)
+        Try
+            Paste(ocx, "127.0.0.1:8080", 3)
+            Dim csv = Path.GetTempFileName
+            CallPrivate(ocx, "ExportCsv", csv)
+            Dim lines = File.ReadAllLines(csv)
+            Assert.Equal(2, lines.Length)
+            Assert.StartsWith("IP,Port,Type,", lines(0))
+            Assert.StartsWith("127.0.0.1,8080,HTTPS,", lines(1))
+        Finally
+            CloseChecker(form)
+        End Try
+    End Sub
+
+    ' C7: a backup (.gz) restored into an emptied list gives the same list back.
+    <Fact>
+    Public Sub Backup_ThenRestore_GivesTheSameList()
+        PrepareProfile()
+        Dim form As frmProxyChecker = Nothing
+        Dim ocx = OpenChecker(form)
+        Try
+            Paste(ocx, "127.0.0.1:9050", 2)
+            Dim before = Items(ocx).Select(Function(x) x.IPaddress & ":" & x.Port & ":" & x.ProxyType).ToList
+            Dim gz = Path.GetTempFileName & ".gz"
+            CallPrivate(ocx, "BackupProxies", gz)
+            DirectCast(Member(ocx, "VirtualSuperGridX1"), VirtualSuperGridXV1).PrimaryGrid.SelectAll()
+            CallPrivate(ocx, "deleteSelectedProxies")
+            Assert.Empty(Items(ocx))
+            CallPrivate(ocx, "LoadWorkingProxies", gz)
+            Assert.Equal(before, Items(ocx).Select(Function(x) x.IPaddress & ":" & x.Port & ":" & x.ProxyType).ToList)
+        Finally
+            CloseChecker(form)
+        End Try
+    End Sub
+
+    ' C5: "Set to System Proxy" writes the LAN proxy; "No Proxy / Restore Defaults" puts the old one back.
+    <Fact>
+    Public Sub SetSystemProxy_ThenNoProxy_RestoresTheSetting()
+        PrepareProfile()
+        Dim original = WinINETProxyInfo.CreateFromStrings("127.0.0.1:3999", "")
+        original.SetNamedConnection("")
+        Dim form As frmProxyChecker = Nothing
+        Dim ocx = OpenChecker(form)
+        Try
+            DirectCast(Member(ocx, "txtProxy"), Control).Text = "127.0.0.1"
+            Member(ocx, "proxyPort").GetType.GetProperty("Value").SetValue(Member(ocx, "proxyPort"), 3128)
+            Click(ocx, "btnSetProxy_Click")
+            Dim now = WinINETProxyInfo.CreateFromNamedConnection("")
+            Assert.True(now.isProxiesSpecified)
+            Assert.Equal("127.0.0.1:3128", now.HttpProxy)
+            Click(ocx, "btnUseNoProxy_Click")
+            Assert.Equal("127.0.0.1:3999", WinINETProxyInfo.CreateFromNamedConnection("").HttpProxy)
+        Finally
+            CloseChecker(form)
+            original.Reset2NoProxy("")
+        End Try
+    End Sub
+
+    ' C2: the list update downloads the list server's newer list and merges its proxies.
+    <Fact>
+    Public Sub ListUpdate_FromTheListServer_MergesItsProxies()
+        PrepareProfile()
+        Dim dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N"))).FullName
+        Dim list As New ProxyItemsClass With {.Version = 7, .ProxiesItems = New List(Of ProxyItem) From {New ProxyItem With {.IPaddress = "127.0.0.1", .Port = 8118, .ProxyType = 8, .isWorking = 1}}}
+        ' The server's copy: XML, gzip, encrypted with the server list's password (ProxyFileHelperClass.ChagePasswrd).
+        Dim xml = Text.Encoding.UTF8.GetBytes(MM.XMLx.Serialize2XMLStringUTF8(list))
+        File.WriteAllBytes(Path.Combine(dir, "list"), MM.Kripto.EncryptByteArray(MM.GF.gZipCompress(xml), "SERVER_LIST_PASSWORD_PLACEHOLDER", MM.Kripto.SymmetricAlgorithms.RijndaelManagedi))
+        File.WriteAllText(Path.Combine(dir, "version"), "7")
+        Dim server = StartProcess("mono", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ProxyListServer.exe") & " """ & dir & """")
+        Dim form As frmProxyChecker = Nothing
+        Try
+            Dim baseUrl = server.StandardOutput.ReadLine
+            ProxyHubSettings.WorkingProxyListOnlineLocation = baseUrl & "list"
+            ProxyHubSettings.WorkingProxyListOnlineVersionFile = baseUrl & "version"
+            Dim ocx = OpenChecker(form)
+            Assert.True(PumpUntil(Function() Items(ocx).Any(Function(x) x.Port = 8118), 60000), "the server's proxy was not merged")
+            Assert.Contains(Shown(ocx), Function(x) x.Port = 8118)
+        Finally
+            If form IsNot Nothing Then CloseChecker(form)
+            server.StandardInput.Close()
+            StopProcess(server)
+        End Try
+    End Sub
+
+    ' Issue 18: the Proxy Chain tab chains tinyproxy and microsocks to a local web server; Stop
+    ' closes the listener.
+    <Fact>
+    Public Sub ProxyChainTab_CarriesARequestThroughTwoProxies_StopClosesIt()
+        PrepareProfile()
+        Dim tinyPort = FreePort(), socksPort = FreePort()
+        Dim tiny = StartTinyproxy(tinyPort), socks = StartMicrosocks(socksPort)
+        Dim form As New frmProxyChecker With {.StartUpMode_ = frmProxyChecker.StartUpMode.ProxyChain}
+        Try
+            Using server As New TestHttpServer
+                form.Show()
+                Assert.True(PumpUntil(Function() Member(form, "pc") IsNot Nothing, 30000), "the Proxy Chain tab did not open")
+                Dim pc = DirectCast(Member(form, "pc"), ProxyChain)
+                pc.AddProxy(New ProxyHub.ProxyInfo("127.0.0.1", socksPort, ProxyHub.ProxyType.SOCKS5, False))
+                pc.AddProxy(New ProxyHub.ProxyInfo("127.0.0.1", tinyPort, ProxyHub.ProxyType.HTTP_CONNECT, False))
+                pc.btnStartStop.PerformClick()
+                Dim address = pc.txtAddress.Text
+                Assert.Equal("127.0.0.1:" & pc.txtPort.Value, address)
+                Dim wc As New Net.WebClient With {.Proxy = New Net.WebProxy("http://" & address)}
+                Assert.Equal("hello from the test server", wc.DownloadString(server.Url & "x"))
+                Assert.True(server.Requests > 0)
+                pc.btnStartStop.PerformClick()
+                Assert.Throws(Of Net.Sockets.SocketException)(Sub() Call New Net.Sockets.TcpClient("127.0.0.1", CInt(pc.txtPort.Value)))
+            End Using
+        Finally
+            form.Close()
+            form.Dispose()
+            StopProcess(tiny)
+            StopProcess(socks)
+        End Try
+    End Sub
+
+End Class
