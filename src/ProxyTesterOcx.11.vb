@@ -7,6 +7,25 @@ Partial Public Class ProxyTesterOcx
 
     Private ReadOnly UserProxyList_locker As New Object
 
+    ''' <summary>The designer's controls, then the lists and helpers the other parts use before
+    ''' anything fills them (the list itself is loaded in MeLoad).</summary>
+    Public Sub New()
+        InitializeComponent()
+        ResName = "ProxyMaskRes"
+        MeFriendlyName = AppTitle
+        FoundedProxiesHashSet = New HashSet(Of String)
+        FavoriteProxiesHashSet = New HashSet(Of String)
+        FoundedProxiesItems = New ProxyItemsClass With {.ProxiesItems = New List(Of ProxyItem)}
+        FavoriteProxiesItems = New ProxyItemsClass With {.ProxiesItems = New List(Of ProxyItem)}
+        CountriesDic = New Dictionary(Of String, ComboCountryItem)
+        ProcessPathCache = New Concurrent.ConcurrentDictionary(Of String, String)
+        PleaseWaitOcx1 = New PleaseWaitOcx
+        ' Without a custom URL a Normal test expects the what-is-my-IP page's address.
+        DefaultTestURL = ProxyCheckerSingleClass.WhatIsMyIPURL
+        AddProxyTipsTitle = Localization.GetLocalString("How to add proxies", ResName, Nothing)
+        AddProxyTipsContent = Localization.GetLocalString("Click 'Add Proxy', then copy text holding proxies (IP:port) from a web page or a file: the copied proxies are added when you close the clipboard window. Or download a list with 'Update Proxy List'.", ResName, Nothing)
+    End Sub
+
     Private ReadOnly Property AppTitle As String
         Get
             Return AppInfo.Title
@@ -144,8 +163,11 @@ Partial Public Class ProxyTesterOcx
     ''' <summary>The proxies the grid shows (the filters apply), one CSV line each.</summary>
     Private Sub ExportCsv(path As String)
         Dim sb As New System.Text.StringBuilder("IP,Port,Type,Anonymity,Country,Working,ServerUp,Failed,Success,LastChecked" & vbCrLf)
+        ' Types as the grid's Type column shows them.
+        Dim types = {"?", "?", "socks4", "socks4a", "socks5", "socks45", "socks4a5", "http", "https"}
         For Each p In VirtualSuperGridX1._VirtualItemList
-            sb.AppendLine(String.Join(",", p.IPaddress, p.Port, CType(p.ProxyType, ProxyHelperClass.ProxyType), CType(p.Anonymity, ProxyHelperClass.ProxyAnonymity),
+            sb.AppendLine(String.Join(",", p.IPaddress, p.Port, If(p.ProxyType >= 0 AndAlso p.ProxyType < types.Length, types(p.ProxyType), "?"),
+                                      CType(p.Anonymity, ProxyHelperClass.ProxyAnonymity).ToString.ToLowerInvariant,
                                       """" & Convert.ToString(p.Country).Replace("""", """""") & """", p.isWorking, p.isServerUP, p.CheckingFailedCount, p.CheckingSuccessCount, p.LastCheckedDate))
         Next
         IO.File.WriteAllText(path, sb.ToString)

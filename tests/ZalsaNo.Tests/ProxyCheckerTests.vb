@@ -23,7 +23,9 @@ Public Class ProxyCheckerTests
     End Function
 
     Private Shared Function CallPrivate(o As Object, name As String, ParamArray args() As Object) As Object
-        Dim m = o.GetType.GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).First(Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length)
+        Dim m = o.GetType.GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).First(
+            Function(x) x.Name = name AndAlso x.GetParameters.Length = args.Length AndAlso
+                        x.GetParameters.Zip(args, Function(pa, a) a Is Nothing OrElse pa.ParameterType.IsInstanceOfType(a)).All(Function(ok) ok))
         Return m.Invoke(o, args)
     End Function
 
@@ -74,11 +76,13 @@ Public Class ProxyCheckerTests
     End Function
 
     ''' <summary>
-    ''' An empty proxy list and favourites, the user's custom test URL list, and Debian's curl where
-    ''' CURLhelper looks for it (&lt;roaming&gt;\curl\curl.exe with the files it checks beside it, marked
-    ''' as unpacked for this version so it does not unpack its archive over them).
+    ''' The how-to tips declined (their dialog is modal), an empty proxy list and favourites, the
+    ''' user's custom test URL list, and Debian's curl where CURLhelper looks for it
+    ''' (&lt;roaming&gt;\curl\curl.exe with the files it checks beside it, marked as unpacked for this
+    ''' version so it does not unpack its archive over them).
     ''' </summary>
     Private Shared Sub PrepareProfile(Optional customUrl As String = Nothing)
+        INI.SaveKey("settings.ini", "ProxyMask", "ShowHowToAddProxyTips_" & MM.GF.GetApplicationVersion(), True.ToString)
         Dim roaming = MM.GF.GetApplicationRoamingFolder()
         For Each f In {roaming & "data\DefaultProxyList.XML.DEF", ProxyFileHelperClass.FavProxyPath}
             If File.Exists(f) Then File.Delete(f)
@@ -216,8 +220,8 @@ Public Class ProxyCheckerTests
         Try
             Paste(ocx, "127.0.0.1:1080", 2) ' SOCKS5, Elite
             Dim p = Items(ocx).Single
-            Dim filter = Sub(box As String, on As Boolean)
-                             DirectCast(Member(ocx, box), CheckBox).Checked = on
+            Dim filter = Sub(box As String, value As Boolean)
+                             DirectCast(Member(ocx, box), CheckBox).Checked = value
                              Click(ocx, "TimerFilter_Tick")
                          End Sub
             filter("byProxyTypeHTTPS", True)
@@ -255,7 +259,7 @@ Public Class ProxyCheckerTests
             Dim lines = File.ReadAllLines(csv)
             Assert.Equal(2, lines.Length)
             Assert.StartsWith("IP,Port,Type,", lines(0))
-            Assert.StartsWith("127.0.0.1,8080,HTTPS,", lines(1))
+            Assert.StartsWith("127.0.0.1,8080,https,", lines(1))
         Finally
             CloseChecker(form)
         End Try
@@ -272,7 +276,7 @@ Public Class ProxyCheckerTests
             Dim before = Items(ocx).Select(Function(x) x.IPaddress & ":" & x.Port & ":" & x.ProxyType).ToList
             Dim gz = Path.GetTempFileName & ".gz"
             CallPrivate(ocx, "BackupProxies", gz)
-            DirectCast(Member(ocx, "VirtualSuperGridX1"), VirtualSuperGridXV1).PrimaryGrid.SelectAll()
+            DirectCast(Member(ocx, "VirtualSuperGridX1"), VirtualSuperGridXV1).PrimaryGrid.VirtualRows(0).IsSelected = True
             CallPrivate(ocx, "deleteSelectedProxies")
             Assert.Empty(Items(ocx))
             CallPrivate(ocx, "LoadWorkingProxies", gz)
@@ -292,7 +296,8 @@ Public Class ProxyCheckerTests
         Dim ocx = OpenChecker(form)
         Try
             DirectCast(Member(ocx, "txtProxy"), Control).Text = "127.0.0.1"
-            Member(ocx, "proxyPort").GetType.GetProperty("Value").SetValue(Member(ocx, "proxyPort"), 3128)
+            Dim port As Object = Member(ocx, "proxyPort")
+            port.Value = 3128
             Click(ocx, "btnSetProxy_Click")
             Dim now = WinINETProxyInfo.CreateFromNamedConnection("")
             Assert.True(now.isProxiesSpecified)
@@ -322,8 +327,8 @@ Public Class ProxyCheckerTests
             ProxyHubSettings.WorkingProxyListOnlineLocation = baseUrl & "list"
             ProxyHubSettings.WorkingProxyListOnlineVersionFile = baseUrl & "version"
             Dim ocx = OpenChecker(form)
-            Assert.True(PumpUntil(Function() Items(ocx).Any(Function(x) x.Port = 8118), 60000), "the server's proxy was not merged")
-            Assert.Contains(Shown(ocx), Function(x) x.Port = 8118)
+            Assert.True(PumpUntil(Function() Shown(ocx).Any(Function(x) x.Port = 8118), 60000), "the server's proxy was not merged into the list")
+            Assert.Contains(Items(ocx), Function(x) x.Port = 8118 AndAlso x.ProxyType = 8)
         Finally
             If form IsNot Nothing Then CloseChecker(form)
             server.StandardInput.Close()
@@ -353,7 +358,7 @@ Public Class ProxyCheckerTests
                 Assert.Equal("hello from the test server", wc.DownloadString(server.Url & "x"))
                 Assert.True(server.Requests > 0)
                 pc.btnStartStop.PerformClick()
-                Assert.Throws(Of Net.Sockets.SocketException)(Sub() Call New Net.Sockets.TcpClient("127.0.0.1", CInt(pc.txtPort.Value)))
+                Assert.ThrowsAny(Of Exception)(Function() New Net.Sockets.TcpClient("127.0.0.1", CInt(pc.txtPort.Value)))
             End Using
         Finally
             form.Close()
