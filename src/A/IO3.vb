@@ -22,7 +22,7 @@ Namespace Global.A
         ''' </summary>
         Public ReadOnly Property ShowProBasicUsage As Boolean
             Get
-                Return H.CurrentProduct = frmKayit.ProductType.FreeWareWithLiteUpgradeToPro
+                Return H.CurrentProduct = Global.ZalsaNo.frmKayit.ProductType.FreeWareWithLiteUpgradeToPro
             End Get
         End Property
 
