@@ -9,6 +9,8 @@ Public Class frmMain
         DonateButtonOcx.initBuyOrDonation(Me, True, Me.DonateButtonOcx1)
         Me.MyAdsBox1.initShareButtons(UIText.WebsiteUrl, A.H.AppName)
         AddOpener("VPN", Sub() Call New frmVpn().Show(Me))
+        AddOpener("Proxy Checker", Sub() Call New frmProxyChecker().Show(Me))
+        AddOpener("Proxy Chain", Sub() Call New frmProxyChecker With {.StartUpMode_ = frmProxyChecker.StartUpMode.ProxyChain}.Show(Me))
     End Sub
 
     Private Sub AddOpener(ByVal text As String, ByVal open As Action)
