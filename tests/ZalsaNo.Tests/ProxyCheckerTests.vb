@@ -107,9 +107,13 @@ Public Class ProxyCheckerTests
         Return DirectCast(Member(form, "ptoc"), ProxyTesterOcx)
     End Function
 
-    Private Shared Sub CloseChecker(form As frmProxyChecker)
+    ''' <summary>Closes the window and the alerts it left open (they would close by themselves later).</summary>
+    Private Shared Sub CloseChecker(form As Form)
         form.Close()
         form.Dispose()
+        For Each openAlert As Form In Application.OpenForms.OfType(Of AlertCustom).ToList
+            openAlert.Close()
+        Next
         Application.DoEvents()
     End Sub
 
@@ -290,6 +294,7 @@ Public Class ProxyCheckerTests
     <Fact>
     Public Sub SetSystemProxy_ThenNoProxy_RestoresTheSetting()
         PrepareProfile()
+        Dim users = WinINETProxyInfo.CreateFromNamedConnection("")
         Dim original = WinINETProxyInfo.CreateFromStrings("127.0.0.1:3999", "")
         original.SetNamedConnection("")
         Dim form As frmProxyChecker = Nothing
@@ -306,7 +311,7 @@ Public Class ProxyCheckerTests
             Assert.Equal("127.0.0.1:3999", WinINETProxyInfo.CreateFromNamedConnection("").HttpProxy)
         Finally
             CloseChecker(form)
-            original.Reset2NoProxy("")
+            users.SetNamedConnection("")
         End Try
     End Sub
 
@@ -361,8 +366,7 @@ Public Class ProxyCheckerTests
                 Assert.ThrowsAny(Of Exception)(Function() New Net.Sockets.TcpClient("127.0.0.1", CInt(pc.txtPort.Value)))
             End Using
         Finally
-            form.Close()
-            form.Dispose()
+            CloseChecker(form)
             StopProcess(tiny)
             StopProcess(socks)
         End Try
