@@ -98,10 +98,22 @@ Public Class ProxyCheckerTests
         DSO.InsertOrUpdateRegistryValue(REGISTRY_KEY_UPDATE, REGISTRY_PROXY_NAME, RELEASE_VERSION & MM.GF.GetApplicationVersion(), False.ToString)
     End Sub
 
+    Private Shared MainWindow As frmMain
+
+    ''' <summary>The main window's button of that text opens frmProxyChecker.</summary>
+    Private Shared Function OpenFromMain(button As String) As frmProxyChecker
+        MainWindow = New frmMain
+        MainWindow.Show()
+        Application.DoEvents()
+        Dim b = MainWindow.Controls.Find("PanelTools", True)(0).Controls.Cast(Of Control).First(Function(c) c.Text = button)
+        DirectCast(b, DevComponents.DotNetBar.ButtonX).PerformClick()
+        Assert.True(PumpUntil(Function() Application.OpenForms.OfType(Of frmProxyChecker).Any, 10000), "the main window did not open the proxy checker")
+        Return Application.OpenForms.OfType(Of frmProxyChecker).Single
+    End Function
+
     ''' <summary>frmProxyChecker shown as the main window opens it, with its ProxyTesterOcx loaded.</summary>
     Private Shared Function OpenChecker(ByRef form As frmProxyChecker) As ProxyTesterOcx
-        form = New frmProxyChecker
-        form.Show()
+        form = OpenFromMain("Proxy Checker")
         Dim f = form
         Assert.True(PumpUntil(Function() Member(f, "ptoc") IsNot Nothing AndAlso DirectCast(Member(f, "ptoc"), ProxyTesterOcx).isMeLoaded, 30000), "the proxy checker did not load")
         Return DirectCast(Member(form, "ptoc"), ProxyTesterOcx)
@@ -111,6 +123,8 @@ Public Class ProxyCheckerTests
     Private Shared Sub CloseChecker(form As Form)
         form.Close()
         form.Dispose()
+        MainWindow.Close()
+        MainWindow.Dispose()
         For Each openAlert As Form In Application.OpenForms.OfType(Of AlertCustom).ToList
             openAlert.Close()
         Next
@@ -348,10 +362,9 @@ Public Class ProxyCheckerTests
         PrepareProfile()
         Dim tinyPort = FreePort(), socksPort = FreePort()
         Dim tiny = StartTinyproxy(tinyPort), socks = StartMicrosocks(socksPort)
-        Dim form As New frmProxyChecker With {.StartUpMode_ = frmProxyChecker.StartUpMode.ProxyChain}
+        Dim form = OpenFromMain("Proxy Chain")
         Try
             Using server As New TestHttpServer
-                form.Show()
                 Assert.True(PumpUntil(Function() Member(form, "pc") IsNot Nothing, 30000), "the Proxy Chain tab did not open")
                 Dim pc = DirectCast(Member(form, "pc"), ProxyChain)
                 pc.AddProxy(New ProxyHub.ProxyInfo("127.0.0.1", socksPort, ProxyHub.ProxyType.SOCKS5, False))
