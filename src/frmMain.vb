@@ -14,8 +14,6 @@ Public Class frmMain
         AddOpener("Proxy Checker", Sub() Call New frmProxyChecker With {.StartUpMode_ = frmProxyChecker.StartUpMode.ProxyChecker}.Show(Me))
         AddOpener("Proxy Chain", Sub() Call New frmProxyChecker With {.StartUpMode_ = frmProxyChecker.StartUpMode.ProxyChain}.Show(Me))
         AddOpener("VPN", Sub() Call New frmVpn().Show(Me))
-        AddOpener("Proxy Checker", Sub() Call New frmProxyChecker().Show(Me))
-        AddOpener("Proxy Chain", Sub() Call New frmProxyChecker With {.StartUpMode_ = frmProxyChecker.StartUpMode.ProxyChain}.Show(Me))
     End Sub
 
     Private Sub AddOpener(ByVal text As String, ByVal open As Action)
