@@ -37,8 +37,9 @@ Partial Public Class Strings
     Public Const aWc As String = "SOCKS5"
     Public Const aWd As String = "HTTP/HTTPS"
     Public Const a103 As String = "_TorNetworkProxy.xml"
-    Public Const bu As String = "_bridges.bin"
-    Public Const bh As String = xConstants.XhVr
+    ''' <summary>The saved bridges file and its key: MeLoad reads "<name>.TorBridgeLines" with BridgeLinesEncKey.</summary>
+    Public Const bu As String = ".TorBridgeLines"
+    Public Shared ReadOnly bh As String = My.Resources.BridgeLinesEncKey
     Public Const bW As String = ";"
     Public Const aWe As String = "UseBridges"
     Public Const rg As String = GlobalNames.pp_AppName

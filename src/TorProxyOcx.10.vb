@@ -129,7 +129,8 @@ Partial Public Class TorProxyOcx
 #Region "Start, stop, new identity"
     ''' <summary>
     ''' Backs up the system proxy, starts this profile's Tor through TorManager (it returns once Tor
-    ''' has bootstrapped), then the local listener that points the system proxy at Tor.
+    ''' has bootstrapped), then the local listener that points the system proxy at Tor. The upstream
+    ''' proxy of the Tor network settings goes into the torrc as its HTTPSProxy/Socks4Proxy/Socks5Proxy lines.
     ''' </summary>
     Private Sub StartTorInstances()
         Try
@@ -137,7 +138,7 @@ Partial Public Class TorProxyOcx
             AeroCircleTorStatus.Value = 0
             If Not proxyWasSet Then proxyWasSet = ProxySettingsBackupRestore.BackUpProxySettingsToMemory()
             Dim logMode = TorSettings.LogMode.LogNotice Or If(CheckBoxLogInfo.Checked, TorSettings.LogMode.LogInfo, 0) Or If(CheckBoxLogDebug.Checked, TorSettings.LogMode.LogDebug, 0)
-            Dim ti = TorManager.CreateTorInstance(Me, AddressOf gotresponse, AddressOf vmSetProgreesBarByPass, logMode, mGetFilterList(), BridgeList1.GetBridgeLines(), TorSettings.NodesType.Auto, "", CheckBoxUseCustomSettings.Checked, Not CheckBoxNOTStrict.Checked)
+            Dim ti = TorManager.CreateTorInstance(Me, AddressOf gotresponse, AddressOf vmSetProgreesBarByPass, logMode, mGetFilterList(), BridgeList1.GetBridgeLines(), TorSettings.NodesType.Auto, "", CheckBoxUseCustomSettings.Checked, Not CheckBoxNOTStrict.Checked, GetLocalProxyToUse_STRING())
             If ti Is Nothing OrElse ti.TorProcess Is Nothing OrElse ti.TorProcess.HasExited Then Throw New Exception(Form1.Text_Tor_Proxy_not_running)
             MyTorInstance = ti : mCurTorInstance = ti : dlk = ti : currentTor = ti
             AeroCircleTorStatus.Value = 100
@@ -287,6 +288,7 @@ Partial Public Class TorProxyOcx
 
     Private Sub LoadTorrcSettings()
         CheckBoxUseCustomSettings.Checked = IO.File.Exists(TorManager.Torrc_Custom_Settings_File_Path(meFriendlyName))
+        igLoadTorNetWorkOptionsXML()
     End Sub
 
     Private Sub LoadCircuitSettings()
@@ -339,9 +341,9 @@ Partial Public Class TorProxyOcx
         btnNewTorNetwork.Enabled = StopTorProxy.Enabled
     End Sub
 
+    ''' <summary>The upstream proxy types and the saved Tor network proxy, back in their controls.</summary>
     Private Sub FillProxyChainTypesInGrid()
-        cmbTorProxyType.Items.Clear()
-        cmbTorProxyType.Items.AddRange([Enum].GetNames(GetType(ProxyHub.ProxyType)))
+        igLoadTorNetWorkOptionsXML()
     End Sub
 
     Private Sub OptimizeFormCloseEvent()
@@ -415,8 +417,11 @@ Partial Public Class TorProxyOcx
         DrawCurrentProxyPath()
     End Sub
 
+    ''' <summary>The silent Tor update is over (info is Nothing when there was none): the wait box goes;
+    ''' the downloaded latest.7z is unpacked on the next start.</summary>
     Private Sub Updating(info As MM.Updater.ProductInfo)
-        Logger.WriteLine(info.ToString, LoggerConsole.DebugCode.Good, True)
+        m_Wait.Hide()
+        If info IsNot Nothing Then Logger.WriteLine(info.ToString, LoggerConsole.DebugCode.Good, True)
     End Sub
 
     ''' <summary>Loads the country list of the web-site test browser.</summary>

@@ -1,16 +1,17 @@
 ''' <summary>
 ''' Data files of the country lookup, Privoxy's files and config lines, and the HTTPS reminder
-''' texts. Paths are appended to folders that end with a separator.
+''' texts. The lookup's files follow the start-up folder (no trailing separator), Privoxy's a folder
+''' that ends with one.
 ''' </summary>
 Public Class UIBlackAndWhiteList
     Public Const BlankString As String = Strings.Empty
-    Public Const ip2country_gz_FileXML As String = "ip2country.xml"
+    Public Const ip2country_gz_FileXML As String = "\ip2country.xml"
     Public Const ip2country_gz_File As String = ip2country_gz_FileXML & ".gz"
-    Public Const GeoLite2_Country_locations_en_csv As String = "GeoLite2-Country-Locations-en.csv"
-    Public Const GeoLite2_Country_Blocks_IPv4_csv As String = "GeoLite2-Country-Blocks-IPv4.csv"
-    Public Const GeoLite2_Country_Blocks_IPv6_csv As String = "GeoLite2-Country-Blocks-IPv6.csv"
-    Public Const IPv4_export_csv As String = "IPv4_export.csv"
-    Public Const IPv6_export_csv As String = "IPv6_export.csv"
+    Public Const GeoLite2_Country_locations_en_csv As String = "\GeoLite2-Country-Locations-en.csv"
+    Public Const GeoLite2_Country_Blocks_IPv4_csv As String = "\GeoLite2-Country-Blocks-IPv4.csv"
+    Public Const GeoLite2_Country_Blocks_IPv6_csv As String = "\GeoLite2-Country-Blocks-IPv6.csv"
+    Public Const IPv4_export_csv As String = "\IPv4_export.csv"
+    Public Const IPv6_export_csv As String = "\IPv6_export.csv"
     Public Const CSVFormat_IP2country_mini As String = "{0},{1},{2}"
     ''' <summary>Commas outside double quotes.</summary>
     Public Const CsvParser As String = ",(?=(?:[^""]*""[^""]*"")*[^""]*$)"

@@ -1,0 +1,167 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports ZalsaNo
+
+''' <summary>
+''' The settings of the single Tor window as frmTorProxySwitcher builds it (profile Tor-1, roaming
+''' folder in a temporary XDG_CONFIG_HOME). Start runs against the Tor stand-in and stops at the
+''' local proxy (its listen address is hidden text); the instance's torrc is written before that.
+''' </summary>
+Public Class TorSettingsTests
+    Implements IClassFixture(Of TorRoamingFixture), IDisposable
+
+    Private Form As frmTorProxySwitcher
+    Private Ocx As TorProxyOcx
+    Private ReadOnly Name As String = fs.appNames.tor1_browser
+
+    Public Sub New(fx As TorRoamingFixture)
+        ' The trial countdown rings its bell through Mono's SoundPlayer, which spins a core for good
+        ' when ALSA has no device: sound goes to ALSA's null device instead.
+        Dim asound = Path.Combine(Path.GetTempPath(), "asound-null.conf")
+        File.WriteAllText(asound, "pcm.!default { type null }" & vbLf)
+        Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", asound)
+        Open()
+    End Sub
+
+    Private Sub Open()
+        Form = New frmTorProxySwitcher With {.meFriendlyName = Name}
+        Form.Show()
+        Dim f = GetType(frmTorProxySwitcher).GetField("TorOcx", BindingFlags.Instance Or BindingFlags.NonPublic)
+        Pump(Function() f.GetValue(Form) IsNot Nothing)
+        Ocx = CType(f.GetValue(Form), TorProxyOcx)
+        Pump(Function() Ocx.isMeLoaded)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Form.Dispose()
+        TorManager.StopAllTorInstances()
+        File.Delete(TorManager.Torrc_Custom_Settings_File_Path(Name))
+        File.Delete(MM.GF.GetApplicationRoamingFolder() & Name & "_TorNetworkProxy.xml")
+    End Sub
+
+    Friend Shared Sub Pump(done As Func(Of Boolean), Optional seconds As Integer = 20)
+        Dim t = Date.Now.AddSeconds(seconds)
+        Do Until done() OrElse Date.Now > t
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Private Function C(field As String) As Object
+        Return GetType(TorProxyOcx).GetProperty(field, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Ocx)
+    End Function
+
+    ''' <summary>Shows the tab (of SuperTabControl1) that holds the button and presses it.</summary>
+    Private Sub Click(button As String, tab As Integer)
+        C("SuperTabControl1").SelectedTabIndex = tab
+        Application.DoEvents()
+        C(button).PerformClick()
+    End Sub
+
+    ''' <summary>Start as the user presses it; returns the torrc Tor was started with.</summary>
+    Private Function StartAndReadTorrc() As String()
+        Click("StartTorProxy", 0)
+        Return File.ReadAllLines(Path.Combine(TorManager.TorRoamingPath, Name, fs.appNames.data_directory, fs.appNames.Temp_torrc_Filename))
+    End Function
+
+    Private Function BridgeRows() As List(Of DevComponents.AdvTree.Node)
+        Dim tree = GetType(BridgeList).GetProperty("AdvTree1", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(C("BridgeList1"))
+        Return CType(tree, DevComponents.AdvTree.AdvTree).Nodes.Cast(Of DevComponents.AdvTree.Node).ToList()
+    End Function
+
+    ' Strict nodes is on unless "not strict" is ticked.
+    <Fact>
+    Public Sub Strictness_ReachesTheTorrc()
+        C("CheckBoxNOTStrict").Checked = False
+        Assert.Contains("StrictNodes 1", StartAndReadTorrc())
+    End Sub
+
+    ' A pasted valid bridge is listed with its country, an invalid line is dropped, and the list is
+    ' saved encrypted when the window closes and read back when it opens again.
+    <Fact>
+    Public Sub PastedBridges_ValidKeptInvalidDropped_AndSurviveReopen()
+        ' A German address from Tor's geoip table, which the country table is built from.
+        Dim n = CLng(File.ReadLines("/usr/share/tor/geoip").First(Function(l) l.EndsWith(",DE")).Split(","c)(0))
+        Dim bridge = "obfs4 " & String.Join(".", {n >> 24, (n >> 16) And 255, (n >> 8) And 255, n And 255}.Select(Function(b) b.ToString())) & ":443 0123456789ABCDEF0123456789ABCDEF01234567 cert=abc iat-mode=0"
+        Clipboard.SetText(bridge & Environment.NewLine & "obfs4 no-address-here cert=abc")
+        Click("btnAddBridges", 3)
+        Assert.Equal(bridge & Environment.NewLine, C("BridgeList1").GetBridgeLines())
+        Assert.Equal("Germany", BridgeRows().Single().Cells(2).Text)
+        Form.Close()
+        Form.Dispose()
+        Open()
+        Assert.Equal(bridge & Environment.NewLine, C("BridgeList1").GetBridgeLines())
+        Assert.Contains("Bridge " & bridge, StartAndReadTorrc())
+        ' No bridges left: the saved file goes on close.
+        C("BridgeList1").Clear()
+        Form.Close()
+    End Sub
+
+    ' SOCKS5 upstream proxy saved in the profile's XML goes into the torrc, and the stand-in starts with it.
+    <Fact>
+    Public Sub UpstreamSocks5Proxy_ReachesTheTorrc()
+        C("cmbTorProxyType").SelectedIndex = 3
+        C("txtTorProxyAddress").Text = "localhost"
+        C("txtTorProxyPort").Text = "1080"
+        C("txtTorProxyUsername").Text = "user"
+        Click("btnSaveOptions", 4)
+        Assert.Contains("<ProxyPort>1080</ProxyPort>", File.ReadAllText(MM.GF.GetApplicationRoamingFolder() & Name & "_TorNetworkProxy.xml"))
+        Dim torrc = StartAndReadTorrc()
+        Assert.Contains("Socks5Proxy localhost:1080", torrc)
+        Assert.Contains("Socks5ProxyUsername user", torrc)
+        Assert.Contains("Bootstrapped 100%", C("RichTextBoxEx1").RichTextBox.Text)
+    End Sub
+
+    ' A setting saved in the custom torrc editor is merged into the torrc when custom settings are on.
+    <Fact>
+    Public Sub SavedCustomSetting_ReachesTheTorrc()
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim dlg = Application.OpenForms.OfType(Of frmTORcustomsettings).FirstOrDefault()
+                               If dlg Is Nothing OrElse Not dlg.Visible Then Return
+                               t.Stop()
+                               dlg.Controls.Find("TextBoxX1", True)(0).Parent.Controls.OfType(Of FastColoredTextBoxNS.FastColoredTextBox).Single().Text = "MaxCircuitDirtiness 600"
+                               CType(dlg.Controls.Find("btnSave", True)(0), Button).PerformClick()
+                               dlg.Close()
+                           End Sub
+        t.Start()
+        Click("btnTorCustomSettings", 4)
+        Assert.Equal("MaxCircuitDirtiness 600", File.ReadAllText(TorManager.Torrc_Custom_Settings_File_Path(Name)))
+        C("CheckBoxUseCustomSettings").Checked = True
+        Assert.Contains("MaxCircuitDirtiness 600", StartAndReadTorrc())
+    End Sub
+End Class
+
+''' <summary>The Tor window's silent Tor update against the update-server stand-in (offering 9.9.9).</summary>
+Public Class TorSelfUpdateTests
+    Implements IClassFixture(Of TorRoamingFixture), IClassFixture(Of UpdateServerFixture)
+    Private ReadOnly Server As UpdateServerFixture
+
+    Public Sub New(fx As TorRoamingFixture, server As UpdateServerFixture)
+        Me.Server = server
+    End Sub
+
+    <Fact>
+    Public Sub NewerTor_IsDownloadedToTheRoamingFolder()
+        Using form As New frmTorProxySwitcher With {.meFriendlyName = fs.appNames.tor1_browser}
+            form.Show()
+            Dim f = GetType(frmTorProxySwitcher).GetField("TorOcx", BindingFlags.Instance Or BindingFlags.NonPublic)
+            TorSettingsTests.Pump(Function() f.GetValue(form) IsNot Nothing)
+            Dim ocx = f.GetValue(form)
+            TorSettingsTests.Pump(Function() CType(ocx, TorProxyOcx).isMeLoaded)
+            Try
+                ' No setting turns the automatic update on in this program: the test sets its flag.
+                GetType(TorProxyOcx).GetField("m_AutoUpdaterWork", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(ocx, True)
+                GetType(TorProxyOcx).GetMethod("AutoUpdaterCheck", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ocx, Nothing)
+                TorSettingsTests.Pump(Function() File.Exists(TorManager.TorLatestRoamingPath7z), 30)
+                ' When the updater is done, the window's wait box goes.
+                TorSettingsTests.Pump(Function() Not form.Controls.Find("WaitGrp", True).Any(Function(w) w.Visible), 10)
+                Assert.DoesNotContain(form.Controls.Find("WaitGrp", True), Function(w) w.Visible)
+                Assert.Equal(File.ReadAllBytes(Path.Combine(Server.Dir, "ProxyMask-9.9.9.zip")), File.ReadAllBytes(TorManager.TorLatestRoamingPath7z))
+            Finally
+                File.Delete(TorManager.TorLatestRoamingPath7z)
+            End Try
+        End Using
+    End Sub
+End Class
