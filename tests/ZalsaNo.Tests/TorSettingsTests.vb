@@ -131,6 +131,25 @@ Public Class TorSettingsTests
         C("CheckBoxUseCustomSettings").Checked = True
         Assert.Contains("MaxCircuitDirtiness 600", StartAndReadTorrc())
     End Sub
+
+    ' Getting bridges through a web proxy: the web-proxy list's public address can't be reached
+    ' here, so updating the list shows the error in a balloon and the dialog stays open.
+    <Fact>
+    Public Sub GetBridgesWithWebProxy_UnreachableListUpdate_ShowsTheErrorAndStaysOpen()
+        C("ButtonItemGetBridgesWithWebProxy").RaiseClick()
+        Dim dlg = Application.OpenForms.OfType(Of frmGetTorBridgeWithWebProxy).Single()
+        Try
+            CType(dlg.Controls.Find("btnUpdateWebProxyList", True)(0), Object).PerformClick()
+            Pump(Function() Application.OpenForms.OfType(Of AlertCustom).Any(), 10)
+            Assert.NotEmpty(Application.OpenForms.OfType(Of AlertCustom))
+            Assert.False(dlg.IsDisposed)
+        Finally
+            dlg.Close()
+            For Each b In Application.OpenForms.OfType(Of AlertCustom).ToList()
+                b.Close()
+            Next
+        End Try
+    End Sub
 End Class
 
 ''' <summary>The Tor window's silent Tor update against the update-server stand-in (offering 9.9.9).</summary>
