@@ -3,12 +3,15 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports ZalsaNo
 
-' Held out of the test build (ZalsaNo.Tests.vbproj) until module A.H (A/H.vb), which AlertCustom,
-' A.d, ComboTreeX and DNShelper reach, is in the program's build.
 Public Class RemainingAlertTests
     Private Shared Function Balloons() As List(Of AlertCustom)
         Return Application.OpenForms.OfType(Of AlertCustom)().ToList()
     End Function
+
+    ''' <summary>Balloons other tests' jobs left open (they close by themselves later).</summary>
+    Public Sub New()
+        Balloons().ForEach(Sub(b) b.Dispose())
+    End Sub
 
     ' An error alert shows one balloon with the message; the next alert replaces it.
     <Fact>
