@@ -48,14 +48,6 @@ Public Class KillSwitchTests
         Return owner.GetType().GetProperty(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(owner)
     End Function
 
-    Private Shared Sub Pump(done As Func(Of Boolean), Optional seconds As Integer = 10)
-        Dim t = Date.Now.AddSeconds(seconds)
-        Do Until done() OrElse Date.Now > t
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     Private Function NetshCalls() As String
         Return If(File.Exists(NetshLog), File.ReadAllText(NetshLog), String.Empty)
     End Function

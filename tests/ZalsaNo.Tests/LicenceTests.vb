@@ -5,13 +5,6 @@ Imports System.Windows.Forms
 Imports ZalsaNo
 
 Public Class LicenceTests
-    Private Shared Sub Pump(ms As Integer, Optional until As Func(Of Boolean) = Nothing)
-        Dim sw = Stopwatch.StartNew()
-        While sw.ElapsedMilliseconds < ms AndAlso (until Is Nothing OrElse Not until())
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
 
     Private Shared Function Ctl(f As Control, name As String) As Control
         Return f.Controls.Find(name, True)(0)

@@ -2,13 +2,6 @@ Imports System.Windows.Forms
 Imports ZalsaNo
 
 Public Class MainWindowTests
-    Private Shared Sub Pump(ms As Integer, Optional until As Func(Of Boolean) = Nothing)
-        Dim sw = Stopwatch.StartNew()
-        While sw.ElapsedMilliseconds < ms AndAlso (until Is Nothing OrElse Not until())
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
 
     Private Shared Function OpenForms() As List(Of Form)
         Return Application.OpenForms.Cast(Of Form).ToList()

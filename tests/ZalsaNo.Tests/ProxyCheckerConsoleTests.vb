@@ -4,37 +4,6 @@ Imports ZalsaNo
 ' The proxy checker's console tester (tools/ProxyTester, built beside ZalsaNo), through a live
 ' tinyproxy to a local page. (ProxyCheckerTests.vb holds the tests through frmProxyChecker.)
 Public Class ProxyCheckerConsoleTests
-    Private Shared Function FreePort() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-    End Function
-
-    Private Shared Function StartProcess(exe As String, args As String) As Process
-        Dim p = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .RedirectStandardInput = True})
-        Threading.Thread.Sleep(500)
-        Return p
-    End Function
-
-    Private Shared Sub StopProcess(p As Process)
-        Try
-            If Not p.HasExited Then p.Kill()
-            p.WaitForExit(3000)
-        Catch
-        End Try
-    End Sub
-
-    Private Shared Function StartTinyproxy(port As Integer) As Process
-        Dim conf = Path.GetTempFileName
-        File.WriteAllText(conf, "Port " & port & vbLf & "Listen 127.0.0.1" & vbLf & "Timeout 30" & vbLf & "Allow 127.0.0.1" & vbLf)
-        Return StartProcess("tinyproxy", "-d -c " & conf)
-    End Function
-
-    Private Shared Function LinksPage(server As TestHttpServer) As Byte()
-        Return Text.Encoding.ASCII.GetBytes("<html>" & String.Concat(Enumerable.Range(1, 12).Select(Function(i) "<a href=""" & server.Url & "p" & i & """>p" & i & "</a>")) & "</html>")
-    End Function
-
     ' The console tester answers the tested ProxyItem for the ListOfProxyToCheck it reads.
     <Fact>
     Public Sub ConsoleTester_AnswersTheTestedProxy()

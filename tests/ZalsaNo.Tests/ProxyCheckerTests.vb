@@ -43,38 +43,6 @@ Public Class ProxyCheckerTests
         Return True
     End Function
 
-    Private Shared Function FreePort() As Integer
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        FreePort = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-    End Function
-
-    Private Shared Function StartProcess(exe As String, args As String) As Process
-        Dim p = Process.Start(New ProcessStartInfo(exe, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .RedirectStandardInput = True})
-        Threading.Thread.Sleep(500)
-        Return p
-    End Function
-
-    Private Shared Sub StopProcess(p As Process)
-        Try
-            If Not p.HasExited Then p.Kill()
-            p.WaitForExit(3000)
-        Catch
-        End Try
-    End Sub
-
-    ''' <summary>tinyproxy on 127.0.0.1:port in the foreground.</summary>
-    Private Shared Function StartTinyproxy(port As Integer) As Process
-        Dim conf = Path.GetTempFileName
-        File.WriteAllText(conf, "Port " & port & vbLf & "Listen 127.0.0.1" & vbLf & "Timeout 30" & vbLf & "Allow 127.0.0.1" & vbLf)
-        Return StartProcess("tinyproxy", "-d -c " & conf)
-    End Function
-
-    Private Shared Function StartMicrosocks(port As Integer) As Process
-        Return StartProcess("microsocks", "-i 127.0.0.1 -p " & port)
-    End Function
-
     ''' <summary>
     ''' The how-to tips declined (their dialog is modal), an empty proxy list and favourites, the
     ''' user's custom test URL list, and Debian's curl where CURLhelper looks for it
@@ -161,9 +129,6 @@ Public Class ProxyCheckerTests
         Assert.True(PumpUntil(Function() Not CBool(Member(progress, "IsRunning")), 60000), "the test did not end")
     End Sub
 
-    Private Shared Function LinksPage(server As TestHttpServer) As Byte()
-        Return Text.Encoding.ASCII.GetBytes("<html>" & String.Concat(Enumerable.Range(1, 12).Select(Function(i) "<a href=""" & server.Url & "p" & i & """>p" & i & "</a>")) & "</html>")
-    End Function
 #End Region
 
     ' C1: text copied while the watcher is open becomes a list entry of the chosen type.

@@ -4,13 +4,6 @@ Imports ZalsaNo
 Imports ZalsaNo.ProxyHub
 
 Public Class ProxyHubTests
-    Private Shared Function FreePort() As Integer
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
-        l.Start()
-        Dim p = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
-        Return p
-    End Function
 
     Private Shared Sub WaitForPort(port As Integer)
         Dim sw = Stopwatch.StartNew()

@@ -40,14 +40,6 @@ Public Class TorSettingsTests
         File.Delete(MM.GF.GetApplicationRoamingFolder() & Name & "_TorNetworkProxy.xml")
     End Sub
 
-    Friend Shared Sub Pump(done As Func(Of Boolean), Optional seconds As Integer = 20)
-        Dim t = Date.Now.AddSeconds(seconds)
-        Do Until done() OrElse Date.Now > t
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     Private Function C(field As String) As Object
         Return GetType(TorProxyOcx).GetProperty(field, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(Ocx)
     End Function
@@ -166,16 +158,16 @@ Public Class TorSelfUpdateTests
         Using form As New frmTorProxySwitcher With {.meFriendlyName = fs.appNames.tor1_browser}
             form.Show()
             Dim f = GetType(frmTorProxySwitcher).GetField("TorOcx", BindingFlags.Instance Or BindingFlags.NonPublic)
-            TorSettingsTests.Pump(Function() f.GetValue(form) IsNot Nothing)
+            Pump(Function() f.GetValue(form) IsNot Nothing)
             Dim ocx = f.GetValue(form)
-            TorSettingsTests.Pump(Function() CType(ocx, TorProxyOcx).isMeLoaded)
+            Pump(Function() CType(ocx, TorProxyOcx).isMeLoaded)
             Try
                 ' No setting turns the automatic update on in this program: the test sets its flag.
                 GetType(TorProxyOcx).GetField("m_AutoUpdaterWork", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(ocx, True)
                 GetType(TorProxyOcx).GetMethod("AutoUpdaterCheck", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(ocx, Nothing)
-                TorSettingsTests.Pump(Function() File.Exists(TorManager.TorLatestRoamingPath7z), 30)
+                Pump(Function() File.Exists(TorManager.TorLatestRoamingPath7z), 30)
                 ' When the updater is done, the window's wait box goes.
-                TorSettingsTests.Pump(Function() Not form.Controls.Find("WaitGrp", True).Any(Function(w) w.Visible), 10)
+                Pump(Function() Not form.Controls.Find("WaitGrp", True).Any(Function(w) w.Visible), 10)
                 Assert.DoesNotContain(form.Controls.Find("WaitGrp", True), Function(w) w.Visible)
                 Assert.Equal(File.ReadAllBytes(Path.Combine(Server.Dir, "ProxyMask-9.9.9.zip")), File.ReadAllBytes(TorManager.TorLatestRoamingPath7z))
             Finally

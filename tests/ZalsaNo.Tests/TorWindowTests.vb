@@ -62,15 +62,6 @@ Public Class TorWindowTests
         TorManager.StopAllTorInstances()
     End Sub
 
-    Private Shared Sub Pump(done As Func(Of Boolean), Optional seconds As Integer = 20)
-        Dim t = Date.Now.AddSeconds(seconds)
-        Do Until done() OrElse Date.Now > t
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>Start, as the user presses it; returns the local listener's port.</summary>
     Private Function StartTor() As Integer
         C("StartTorProxy").PerformClick()

@@ -5,13 +5,6 @@ Imports DevComponents.DotNetBar.SuperGrid
 Imports ZalsaNo
 
 Public Class VpnTests
-    Private Shared Sub Pump(ms As Integer, Optional until As Func(Of Boolean) = Nothing)
-        Dim sw = Stopwatch.StartNew()
-        While sw.ElapsedMilliseconds < ms AndAlso (until Is Nothing OrElse Not until())
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
 
     ''' <summary>A server list in the VPN Gate CSV form: two heading lines, CRLF, the OpenVPN config in Base64.</summary>
     Private Shared Function Row(host As String, ip As String, score As Integer, port As Integer) As String
@@ -55,7 +48,4 @@ Public Class VpnTests
         End Using
     End Sub
 
-    Private Shared Function FindAll(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(FindAll(x)))
-    End Function
 End Class
