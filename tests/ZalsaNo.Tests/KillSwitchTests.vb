@@ -52,12 +52,8 @@ Public Class KillSwitchTests
         Return If(File.Exists(NetshLog), File.ReadAllText(NetshLog), String.Empty)
     End Function
 
-    ''' <summary>
-    ''' The user's upstream proxy in the Tor control's settings. The control's own settings load
-    ''' (igLoadTorNetWorkOptionsXML, joined to the window by the Tor settings job) fills the type list.
-    ''' </summary>
+    ''' <summary>The user's upstream proxy in the Tor control's settings.</summary>
     Private Sub SetUpstreamProxy(host As String, port As Integer)
-        GetType(TorProxyOcx).GetMethod("igLoadTorNetWorkOptionsXML", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Tor, Nothing)
         C(Tor, "cmbTorProxyType").SelectedIndex = TorNetworkProxy.TorProxyType.SOCKS5
         C(Tor, "txtTorProxyAddress").Text = host
         C(Tor, "txtTorProxyPort").Text = port.ToString()
