@@ -7,7 +7,7 @@ Imports ZalsaNo.MM.WebHeaders
 ''' </summary>
 Public Class CURL
 
-    Private Shared ReadOnly CurlExe As String = MM.ProcessH.FindTool("curl", Path.Combine(Application.StartupPath, "curl.exe"))
+    Private Shared ReadOnly CurlExe As String = MM.ProcessH.FindTool("curl", Path.Combine(Application.StartupPath, f_curl_exe))
 
     Private Shared Function Q(s As String) As String
         Return """" & s.Replace("""", "\""") & """"

@@ -51,10 +51,6 @@ Partial Public Module GlobalNames
     Public Const REGISTRY_PROXY_NAME As String = "ProxyTester"
     Public Const RELEASE_VERSION As String = "Release_"
 
-    ' HTTP methods, compared with lower-cased text.
-    Public Const GET_ As String = "get"
-    Public Const HEAD_ As String = "head"
-
     ' MM.Registery: "ControlSet" and the number formatted to three digits.
     Public Function ControlSetPrefix() As String
         Return "ControlSet"

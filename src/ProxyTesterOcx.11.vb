@@ -33,7 +33,7 @@ Partial Public Class ProxyTesterOcx
     End Property
 
     Private Shared Function IsTurkishCulture() As Boolean
-        Return Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName = "tr"
+        Return MM.Language.IsTurkish()
     End Function
 
     ''' <summary>The settings.ini values the closing and tips code reads and writes (INI's).</summary>

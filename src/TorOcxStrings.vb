@@ -122,7 +122,7 @@ Partial Public Class Form1
     Public Const Text_Tor_switched_back_to_direct_proxy As String = misc.Empty
     Public Const TorNamedConnectionName_Original As String = strings.SingleTor
     Public Const TorNamedConnectionName_Chained As String = strings.SingleTor
-    Public Const WinHttpAutoProxyString As String = "WinHttpAutoProxySvc"
+    Public Const WinHttpAutoProxyString As String = MM.WindowsConstants.WinHTTPAutoProxySvc
     Public Const LocalSocks4AndsocksPatternNotOnReady As String = "Tor SOCKS port {0}, local proxy port {1}, HTTP tunnel port {2} (not ready yet)"
     Public Const SocksOnly As String = "SOCKS5 and HTTP proxy: " & RM.LocalHostPortPattern
     Public Const SocksHttpPortExtended As String = "Tor SOCKS port: {0}, local proxy port: {1}, HTTP tunnel port: {2}"

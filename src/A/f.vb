@@ -5,7 +5,7 @@ Namespace Global.A
         ''' English.
         ''' </summary>
         Function A() As Boolean
-            Return Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName = "tr"
+            Return Global.ZalsaNo.MM.Language.IsTurkish()
         End Function
 
         ''' <summary>

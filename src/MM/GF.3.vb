@@ -91,7 +91,7 @@ Partial Public Class GF
     ''' <summary>True when the user interface language is Turkish.</summary>
     Public Shared ReadOnly Property TR As Boolean
         Get
-            Return Globalization.CultureInfo.CurrentUICulture.TwoLetterISOLanguageName = "tr"
+            Return Language.IsTurkish()
         End Get
     End Property
     ''' <summary>True when the UI language is one the program has its own texts in (English, also for the

@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 
 Namespace MM
 
-Partial Public Class Registery
+Public Class Registery
 
     ''' <summary>
     ''' Auto tries the 64-bit view first, then the 32-bit view.
