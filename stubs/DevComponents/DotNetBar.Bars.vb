@@ -98,7 +98,6 @@ Namespace DevComponents.DotNetBar
 
     Public Class SuperTabStripSelectedTabChangedEventArgs
         Inherits EventArgs
-        Public Property OldValue As BaseItem
         Public Property NewValue As BaseItem
     End Class
 
@@ -147,12 +146,11 @@ Namespace DevComponents.DotNetBar
             End Get
             Set(value As SuperTabItem)
                 If value Is _selected Then Return
-                Dim old = _selected
                 _selected = value
                 For Each it In Entries
                     If it.Changed IsNot Nothing Then it.Changed()
                 Next
-                RaiseEvent SelectedTabChanged(Me, New SuperTabStripSelectedTabChangedEventArgs With {.OldValue = old, .NewValue = value})
+                RaiseEvent SelectedTabChanged(Me, New SuperTabStripSelectedTabChangedEventArgs With {.NewValue = value})
             End Set
         End Property
         ''' <summary>Index of the selected tab in Tabs; a value set before the tabs exist applies when they are added.</summary>

@@ -126,13 +126,10 @@ Namespace DevComponents.DotNetBar
         Public Property Icon As eTaskDialogIcon
         Public Property Buttons As eTaskDialogButton
         Public Property DialogColor As eTaskDialogBackgroundColor
-        Public Property RadioButtons As Command()
-        Public Property CommandButtons As Command()
         Public Property CheckBoxCommand As Command
-        Public Property FooterImage As Image
         Public Sub New(title As String, icon As eTaskDialogIcon, header As String, text As String, buttons As eTaskDialogButton, color As eTaskDialogBackgroundColor, radioButtons As Command(), commandButtons As Command(), checkBoxCommand As Command, footerText As String, footerImage As Image)
             Me.Title = title : Me.Icon = icon : Me.Header = header : Me.Text = text : Me.Buttons = buttons : DialogColor = color
-            Me.RadioButtons = radioButtons : Me.CommandButtons = commandButtons : Me.CheckBoxCommand = checkBoxCommand : Me.FooterText = footerText : Me.FooterImage = footerImage
+            Me.CheckBoxCommand = checkBoxCommand : Me.FooterText = footerText
         End Sub
     End Class
 

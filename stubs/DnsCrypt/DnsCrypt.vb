@@ -9,7 +9,6 @@ Namespace DnsCrypt.Models
     End Enum
 
     Public Class StampProperties
-        Public DnsSec As Boolean
         Public NoLog As Boolean
         Public NoFilter As Boolean
     End Class
@@ -36,7 +35,6 @@ Namespace DnsCrypt.Stamps
                 Dim s As New Models.DnsStamp With {.Protocol = CType(bin(0), Models.StampProtocol)}
                 If s.Protocol > Models.StampProtocol.DoH Then Return s
                 Dim props = BitConverter.ToUInt64(bin, 1)
-                s.Properties.DnsSec = (props And 1UL) <> 0
                 s.Properties.NoLog = (props And 2UL) <> 0
                 s.Properties.NoFilter = (props And 4UL) <> 0
                 Dim i = 9

@@ -113,9 +113,6 @@ Public Class ProductInfo
     Public Product_Updatemode As Integer
     Public WhatIsNew As List(Of DataHolder)
     Public HomePage As List(Of DataHolder)
-    Public MinOSversion As String
-    Public MaxOSversion As String
-    Public OSName As String
 End Class
 
 Public Class DataHolder
