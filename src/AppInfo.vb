@@ -30,11 +30,8 @@ Public Class ApplicationNameConsts
 End Class
 
 Partial Public Class vngas
-    Public Shared ReadOnly Property cor As String
-        Get
-            Return AppInfo.Title
-        End Get
-    End Property
+    ' The table's data is not part of this program: cor is empty.
+    Public Shared ReadOnly Property cor As String = ""
 End Class
 
 ''' <summary>Markup helpers of frmVirtuallicense.</summary>
@@ -78,11 +75,8 @@ Partial Public Module GlobalNames
             Return AppInfo.ApplicationName
         End Get
     End Property
-    Public ReadOnly Property cor As String
-        Get
-            Return AppInfo.Title
-        End Get
-    End Property
+    ' The table's data is not part of this program: cor is empty.
+    Public ReadOnly Property cor As String = ""
     Public ReadOnly Property AppTitle As String
         Get
             Return AppInfo.Title

@@ -25,18 +25,19 @@ Partial Public Module GlobalNames
     ' Settings (Config, AppSettings, registry) of the program.
     Public Const pp_AppName As String = "ProxyMask"
     Public Const pp_ParallelJobSection As String = "ParallelJobs"
-    Public Const N_ As String = pp_ParallelJobSection
+    ' The table's data is not part of this program: N_, aYouCan, aneresinote, aErr38nu_TxT, aErr38nuAlt_TxT and cup001 are empty.
+    Public Const N_ As String = ""
 
     ' Updater (MM.Updater.UpdateChecker). The update reply is a serialized ProductInfo.
-    Public Const aYouCan As String = "<ProductInfo"
+    Public Const aYouCan As String = ""
     Public Const aupdate As String = "Update"
-    Public Const aneresinote As String = "<br>"
+    Public Const aneresinote As String = ""
     Public Const aDownloadpackage As String = "{0} {1} ({3})" & Strings.NewLine & "Download: {2}" & Strings.NewLine
     Public Const a_IsPaNew As String = ": a new version is available"
-    Public Const aErr38nu_TxT As String = "You are using the latest version."
-    Public Const aErr38nuAlt_TxT As String = aErr38nu_TxT
+    Public Const aErr38nu_TxT As String = ""
+    Public Const aErr38nuAlt_TxT As String = ""
     Public Const aModes As Integer = 0
-    Public Const cup001 As String = "Software\" & pp_AppName & "\Updater"
+    Public Const cup001 As String = ""
     Public Const BeardInstallLabel As String = "LastCheck_"
     Public Const DateFormatPattern001 As String = "D"
 

@@ -3,11 +3,8 @@
 ''' those with it, since this class is found first) reach A.H's members through it.
 ''' </summary>
 Public Class H
-    Public Shared ReadOnly Property cor As String
-        Get
-            Return Global.A.H.cor
-        End Get
-    End Property
+    ' The table's data is not part of this program: cor is empty.
+    Public Shared ReadOnly Property cor As String = ""
     Public Const Do_not_show_this_Window_again As String = Global.A.H.Do_not_show_this_Window_again
     Public Const Merhaba_Ismail As String = Global.A.H.Merhaba_Ismail
     Public Shared Function u(text As String) As String

@@ -19,32 +19,20 @@ End Class
 
 Public Class helpers
     Public Class aa
-        Public Const ep As String = "http_proxy"
-        Public Const er As String = "https_proxy"
-        Public Const eo As String = "all_proxy"
-        Public Const et As String = "no_proxy"
-        ''' <summary>Process name of the program (its executable without extension).</summary>
-        Public Const cor As String = "ZalsaNo"
+        ' The table's data is not part of this program: each named entry is empty.
+        Public Const ep As String = ""
+        Public Const er As String = ""
+        Public Const eo As String = ""
+        Public Const et As String = ""
+        Public Const cor As String = ""
     End Class
 End Class
 
-''' <summary>Per-product registry paths: prefix &amp; product id in hex &amp; suffix.</summary>
+' The table's data is not part of this program: each named entry is empty.
 Public Class sbc
-    Public Shared ReadOnly Property M As String
-        Get
-            Return "Software\"
-        End Get
-    End Property
-    Public Shared ReadOnly Property LM As String
-        Get
-            Return "SOFTWARE\"
-        End Get
-    End Property
-    Public Shared ReadOnly Property Su As String
-        Get
-            Return "\Settings"
-        End Get
-    End Property
+    Public Shared ReadOnly Property M As String = ""
+    Public Shared ReadOnly Property LM As String = ""
+    Public Shared ReadOnly Property Su As String = ""
 End Class
 
 ''' <summary>Windows version values under HKLM.</summary>

@@ -1,9 +1,8 @@
 Namespace My_Namespace1
     Friend Class My_Class11
-        ''' <summary>File name (in the common application folder) of ProxySettingsBackupRestore's backup
-        ''' of the user's proxy settings.</summary>
+        ' The table's data is not part of this program: sI is empty.
         Friend Shared Function sI() As String
-            Return "ProxySettingsBackup.xml"
+            Return ""
         End Function
     End Class
 End Namespace

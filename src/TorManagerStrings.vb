@@ -114,41 +114,38 @@ Public Class cu
 End Class
 
 Namespace Global
-''' <summary>
-''' TorInstance's texts (Imports [Shared] = MaskShared resolves from the global namespace): the tor command line, the control-port commands and the markers searched
-''' in tor's (lower-cased) output.
-''' </summary>
+''' <summary>TorInstance's holder (Imports [Shared] = MaskShared resolves from the global namespace).</summary>
+' The table's data is not part of this program: each named entry is empty.
 Public Class MaskShared
     Public Class LangHelper
-        Public Const d As String = "TorInstance"
-        Public Const [aS] As String = "Tor's control port refused the authentication."
+        Public Const d As String = ""
+        Public Const [aS] As String = ""
     End Class
     Public Class OP
-        Public Const Message As String = "Tor could not be started."
+        Public Const Message As String = ""
     End Class
     Public Class CommandLine
-        ''' <summary>{0} SOCKS port, {1} control port, {2} data directory, {5} instance torrc.</summary>
-        Public Const a As String = "-f ""{5}"" --SocksPort {0} --ControlPort {1} --DataDirectory ""{2}"""
-        Public Const ba As String = "AUTHENTICATE ""{0}"""
-        Public Const bb As String = "AUTHENTICATE {0}"
-        Public Const bc As String = "AUTHENTICATE"
+        Public Const a As String = ""
+        Public Const ba As String = ""
+        Public Const bb As String = ""
+        Public Const bc As String = ""
     End Class
     Public Class HashGenerator
-        Public Const bf As String = "control_auth_cookie"
+        Public Const bf As String = ""
     End Class
     Public Class HO
-        Public Const BB As String = "bootstrapped"
-        Public Const CC As String = "bootstrapped 100%"
-        Public Const DD As String = "(done)"
+        Public Const BB As String = ""
+        Public Const CC As String = ""
+        Public Const DD As String = ""
     End Class
     Public Class LT
-        Public Const bd As String = " "
+        Public Const bd As String = ""
     End Class
     Public Class CR
-        Public Const bc As String = "Unrecognized"
+        Public Const bc As String = ""
     End Class
     Public Class TLSHello
-        Public Shared ReadOnly bt As String = Net.IPAddress.Loopback.ToString()
+        Public Shared ReadOnly bt As String = ""
     End Class
 End Class
 End Namespace

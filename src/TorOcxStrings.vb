@@ -1,66 +1,65 @@
 ''' <summary>
-''' strings.* of TorProxyOcx (.2): VB ignores case, so they are members of Strings. The
-''' upstream-proxy lines are torrc lines. aVW/aVw, aVX/aVx, aVY/aVy, aVZ/aVz and BU/bu are one
-''' member each; the torrc line or the file name wins over the label text.
+''' strings.* of TorProxyOcx: VB ignores case, so they are members of Strings (aVW/aVw, BU/bu ... are one
+''' member each).
 ''' </summary>
 Partial Public Class Strings
     Public Const a99 As String = Empty
     ''' <summary>The first Tor of a chain, the one that uses the proxy chosen in the control.</summary>
     Public Const SingleTor As String = fs.appNames.tor1_browser
-    Public Const RK As String = SingleTor
-    Public Const a100 As String = "HTTP(S) proxy: {0}"
-    Public Const a83 As String = "SOCKS proxy: {0}"
-    Public Const a101 As String = "No system proxy"
-    Public Const a5 As String = "System proxy: {0}"
-    Public Const a102 As String = a5
-    Public Const aVI As String = "Socks5Proxy {0}:{1}"
-    Public Const aVJ As String = "Socks5ProxyUsername {0}"
-    Public Const aVK As String = "Socks5ProxyPassword {0}"
-    Public Const aVw As String = "HTTPSProxy {0}"
-    Public Const aVx As String = "Socks4Proxy {0}"
-    Public Const aVy As String = "Socks4Proxy {0}:{1}"
-    Public Const aVz As String = "HTTPSProxy {0}:{1}"
-    Public Const aVL As String = "HTTPSProxyAuthenticator {0}:{1}"
-    Public Const aHX As String = " to reach the Tor network."
-    Public Const aVM As String = "Enter the address of the proxy."
-    Public Const aVN As String = "Enter a port number from 1 to 65535."
-    Public Const aVO As String = "Save"
-    Public Const aXm As String = aVO
-    Public Const aVQ As String = "Proxy type:"
-    Public Const aVR As String = "IP or address:"
-    Public Const aVS As String = "User name:"
-    Public Const aVT As String = "Password:"
-    Public Const aVU As String = "optional"
-    Public Const aVV As String = "proxy address"
-    Public Const aWa As String = "System proxy"
-    Public Const aWb As String = "SOCKS4"
-    Public Const aWc As String = "SOCKS5"
-    Public Const aWd As String = "HTTP/HTTPS"
-    Public Const a103 As String = "_TorNetworkProxy.xml"
-    ''' <summary>The saved bridges file and its key: MeLoad reads "<name>.TorBridgeLines" with BridgeLinesEncKey.</summary>
-    Public Const bu As String = ".TorBridgeLines"
-    Public Shared ReadOnly bh As String = My.Resources.BridgeLinesEncKey
-    Public Const bW As String = ";"
-    Public Const aWe As String = "UseBridges"
-    Public Const rg As String = GlobalNames.pp_AppName
-    Public Const bg As String = "TorrcOptions"
-    Public Const QE As String = "AutoStart"
-    Public Const PH As String = "BringBackOnClosing"
-    Public Const bf As String = "AutoStartWithWindows"
-    Public Const aQ6 As String = "UseBridge"
-    Public Const bk As String = "TransportSelector"
-    Public Const Lv As String = "NewIdentityInterval"
-    Public Const dQ As String = "NodesMethod"
-    Public Const h As String = "BridgeWithBrowser"
-    Public Const aCd As String = "PreserveNodes"
-    Public Const bi As String = "BridgeUpdateFrequency"
-    Public Const BY As String = "PrivoxyPreserve"
-    Public Const QV As String = "donate"
-    Public Const QW As String = "rate"
-    Public Const QX As String = "website"
+    ' The table's data is not part of this program: each named entry (one per name, case ignored) is empty.
+    Public Const RK As String = ""
+    Public Const a100 As String = ""
+    Public Const a83 As String = ""
+    Public Const a101 As String = ""
+    Public Const a5 As String = ""
+    Public Const a102 As String = ""
+    Public Const aVI As String = ""
+    Public Const aVJ As String = ""
+    Public Const aVK As String = ""
+    Public Const aVw As String = ""
+    Public Const aVx As String = ""
+    Public Const aVy As String = ""
+    Public Const aVz As String = ""
+    Public Const aVL As String = ""
+    Public Const aHX As String = ""
+    Public Const aVM As String = ""
+    Public Const aVN As String = ""
+    Public Const aVO As String = ""
+    Public Const aXm As String = ""
+    Public Const aVQ As String = ""
+    Public Const aVR As String = ""
+    Public Const aVS As String = ""
+    Public Const aVT As String = ""
+    Public Const aVU As String = ""
+    Public Const aVV As String = ""
+    Public Const aWa As String = ""
+    Public Const aWb As String = ""
+    Public Const aWc As String = ""
+    Public Const aWd As String = ""
+    Public Const a103 As String = ""
+    Public Const bu As String = ""
+    Public Shared ReadOnly bh As String = ""
+    Public Const bW As String = ""
+    Public Const aWe As String = ""
+    Public Const rg As String = ""
+    Public Const bg As String = ""
+    Public Const QE As String = ""
+    Public Const PH As String = ""
+    Public Const bf As String = ""
+    Public Const aQ6 As String = ""
+    Public Const bk As String = ""
+    Public Const Lv As String = ""
+    Public Const dQ As String = ""
+    Public Const h As String = ""
+    Public Const aCd As String = ""
+    Public Const bi As String = ""
+    Public Const BY As String = ""
+    Public Const QV As String = ""
+    Public Const QW As String = ""
+    Public Const QX As String = ""
     Public Const PZ As String = Strings.Empty
     Public Const aQ0 As String = Strings.Empty
-    Public Const Ql As String = UIText.WebsiteUrl
+    Public Const Ql As String = ""
 End Class
 
 Public Class clsTranslationHelper
@@ -182,8 +181,8 @@ Public Class xConstants
     Public Const BridgesTargetfilename As String = "{0}{1}"
     Public Const BridgesAllowedMaster As String = "SendBridges"
     Public Const BridgesAllowedKey As String = "LastSentUtcTicks"
-    ''' <summary>Key of the bridge files (encrypted, gzip inside).</summary>
-    Public Const XhVr As String = "ProxyMask.Bridges"
+    ' The table's data is not part of this program: XhVr is empty.
+    Public Const XhVr As String = ""
     Public Const txtResetPasswordCode As String = "RESET"
     Public Const MsgPasswordReset As String = "Enter the reset code:"
     Public Const MyUseragent As String = "Mozilla/5.0 (Windows NT 10.0; Win64; x64; rv:115.0) Gecko/20100101 Firefox/115.0"
@@ -261,14 +260,14 @@ Public Class ApplicationWideSettings
     Public Const NewLineString As String = Strings.NewLine
     Public Const VpnFixedFontFamily As String = "Courier New"
     Public Const VpnName As String = "Vpn"
-    ''' <summary>The commented sample torrc beside the executable; its comments become the help.</summary>
-    Public Const sh138 As String = "torrc.sample"
-    Public Const sh132 As String = sh138
-    Public Const sh133 As String = " (see the Tor manual)"
-    Public Const sh134 As String = "## {0} {1}"
-    Public Const sh135 As String = "#"
-    Public Const sh136 As String = "#"
-    Public Const sh137 As String = "## End of help"
-    Public Const sh139 As String = "#"
-    Public Const sh140 As String = "  "
+    ' The table's data is not part of this program: sh132 ... sh140 are empty.
+    Public Const sh138 As String = ""
+    Public Const sh132 As String = ""
+    Public Const sh133 As String = ""
+    Public Const sh134 As String = ""
+    Public Const sh135 As String = ""
+    Public Const sh136 As String = ""
+    Public Const sh137 As String = ""
+    Public Const sh139 As String = ""
+    Public Const sh140 As String = ""
 End Class

@@ -130,7 +130,7 @@ Partial Public Class TorProxyOcx
     ''' <summary>
     ''' Backs up the system proxy, starts this profile's Tor through TorManager (it returns once Tor
     ''' has bootstrapped), then the local listener that points the system proxy at Tor. The upstream
-    ''' proxy of the Tor network settings goes into the torrc as its HTTPSProxy/Socks4Proxy/Socks5Proxy lines.
+    ''' proxy lines (GetLocalProxyToUse_STRING) go into the torrc.
     ''' </summary>
     Private Sub StartTorInstances()
         Try

@@ -1,11 +1,7 @@
 Namespace Global.A
 Partial Module H
-    ''' <summary>The product name (AppName): captions, the settings folder, the licence section.</summary>
-    Public ReadOnly Property cor As String
-        Get
-            Return AppName
-        End Get
-    End Property
+    ' The table's data is not part of this program: cor is empty.
+    Public ReadOnly Property cor As String = ""
     ''' <summary>True keeps the settings beside the executable instead of under AppData.</summary>
     Public cow As Boolean = Global.ZalsaNo.Portable
     Public Const Do_not_show_this_Window_again As String = "Do not show this window again"

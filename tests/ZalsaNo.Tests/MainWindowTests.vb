@@ -60,7 +60,7 @@ Public Class MainWindowTests
         End Using
     End Sub
 
-    ' Settings → a language item saves the choice and shows the restart alert.
+    ' Settings → a language item shows the restart alert (its texts are hidden).
     <Fact>
     Public Sub LanguageItem_ShowsTheRestartAlert()
         Using main As New frmMain()
@@ -73,14 +73,10 @@ Public Class MainWindowTests
             languages.DropDownItems(0).PerformClick()
             Pump(2000, Function() OpenForms().Except(before).Any())
             Dim alert = OpenForms().Except(before).Single()
-            Assert.Contains(AppInfo.ProductName, FindTexts(alert))
+            Assert.IsType(Of AlertCustom)(alert)
             alert.Close()
         End Using
     End Sub
-
-    Private Shared Function FindTexts(c As Control) As String
-        Return c.Text & String.Concat(c.Controls.Cast(Of Control).Select(AddressOf FindTexts))
-    End Function
 End Class
 
 Public Class MainWindowBrowserTests

@@ -5,8 +5,8 @@ Imports ZalsaNo
 
 ''' <summary>
 ''' The settings of the single Tor window as frmTorProxySwitcher builds it (profile Tor-1, roaming
-''' folder in a temporary XDG_CONFIG_HOME). Start runs against the Tor stand-in and stops at the
-''' local proxy (its listen address is hidden text); the instance's torrc is written before that.
+''' folder in a temporary XDG_CONFIG_HOME). Start writes the instance's torrc, then stops at Tor's control
+''' connection (its address is hidden text).
 ''' </summary>
 Public Class TorSettingsTests
     Implements IClassFixture(Of TorRoamingFixture), IDisposable
@@ -37,7 +37,6 @@ Public Class TorSettingsTests
         Form.Dispose()
         TorManager.StopAllTorInstances()
         File.Delete(TorManager.Torrc_Custom_Settings_File_Path(Name))
-        File.Delete(MM.GF.GetApplicationRoamingFolder() & Name & "_TorNetworkProxy.xml")
     End Sub
 
     Private Function C(field As String) As Object
@@ -69,10 +68,10 @@ Public Class TorSettingsTests
         Assert.Contains("StrictNodes 1", StartAndReadTorrc())
     End Sub
 
-    ' A pasted valid bridge is listed with its country, an invalid line is dropped, and the list is
-    ' saved encrypted when the window closes and read back when it opens again.
+    ' A pasted valid bridge is listed with its country, an invalid line is dropped, and the bridge goes
+    ' into the torrc.
     <Fact>
-    Public Sub PastedBridges_ValidKeptInvalidDropped_AndSurviveReopen()
+    Public Sub PastedBridges_ValidKeptInvalidDropped_AndReachTheTorrc()
         ' A German address from Tor's geoip table, which the country table is built from.
         Dim n = CLng(File.ReadLines("/usr/share/tor/geoip").First(Function(l) l.EndsWith(",DE")).Split(","c)(0))
         Dim bridge = "obfs4 " & String.Join(".", {n >> 24, (n >> 16) And 255, (n >> 8) And 255, n And 255}.Select(Function(b) b.ToString())) & ":443 0123456789ABCDEF0123456789ABCDEF01234567 cert=abc iat-mode=0"
@@ -80,29 +79,7 @@ Public Class TorSettingsTests
         Click("btnAddBridges", 3)
         Assert.Equal(bridge & Environment.NewLine, C("BridgeList1").GetBridgeLines())
         Assert.Equal("Germany", BridgeRows().Single().Cells(2).Text)
-        Form.Close()
-        Form.Dispose()
-        Open()
-        Assert.Equal(bridge & Environment.NewLine, C("BridgeList1").GetBridgeLines())
         Assert.Contains("Bridge " & bridge, StartAndReadTorrc())
-        ' No bridges left: the saved file goes on close.
-        C("BridgeList1").Clear()
-        Form.Close()
-    End Sub
-
-    ' SOCKS5 upstream proxy saved in the profile's XML goes into the torrc, and the stand-in starts with it.
-    <Fact>
-    Public Sub UpstreamSocks5Proxy_ReachesTheTorrc()
-        C("cmbTorProxyType").SelectedIndex = 3
-        C("txtTorProxyAddress").Text = "localhost"
-        C("txtTorProxyPort").Text = "1080"
-        C("txtTorProxyUsername").Text = "user"
-        Click("btnSaveOptions", 4)
-        Assert.Contains("<ProxyPort>1080</ProxyPort>", File.ReadAllText(MM.GF.GetApplicationRoamingFolder() & Name & "_TorNetworkProxy.xml"))
-        Dim torrc = StartAndReadTorrc()
-        Assert.Contains("Socks5Proxy localhost:1080", torrc)
-        Assert.Contains("Socks5ProxyUsername user", torrc)
-        Assert.Contains("Bootstrapped 100%", C("RichTextBoxEx1").RichTextBox.Text)
     End Sub
 
     ' A setting saved in the custom torrc editor is merged into the torrc when custom settings are on.

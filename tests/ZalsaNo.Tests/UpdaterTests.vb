@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Windows.Forms
 Imports ZalsaNo
 Imports ZalsaNo.MM.Updater
 
@@ -53,33 +52,15 @@ Public Class UpdaterTests
         server = f
     End Sub
 
-    ' Settings → "Check for updates..." against a server offering a newer version shows the new-version dialog.
+    ' The check the update menu makes (product name H.cor) against a server offering a newer version reads
+    ' its product info; the new-version dialog then stops at a hidden string (GlobalNames.aneresinote).
     <Fact>
-    Public Sub CheckForUpdates_NewerVersion_ShowsTheNewVersionDialog()
-        Using main As New frmMain()
-            main.Show()
-            Application.DoEvents()
-            Dim strip = main.Controls.Find("ToolStrip1", True).Cast(Of ToolStrip).First()
-            Dim settings = CType(strip.Items(UIText.LanguageMenuName), ToolStripDropDownButton)
-            Dim check = settings.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = "Check for updates...")
-            Dim shown As String = Nothing
-            Dim t As New Timer With {.Interval = 300}
-            AddHandler t.Tick, Sub()
-                                   For Each f In Application.OpenForms.Cast(Of Form).ToList()
-                                       Dim lx = f.Controls.OfType(Of LabelXX).FirstOrDefault()
-                                       If lx IsNot Nothing Then
-                                           shown = lx._DocumentText
-                                           f.Close()
-                                       End If
-                                   Next
-                               End Sub
-            t.Start()
-            check.PerformClick()
-            t.Stop()
-            Assert.NotNull(shown)
-            Assert.Contains("9.9.9", shown)
-            Assert.Contains("https://updates.example/ProxyMask-9.9.9.zip", shown)
-        End Using
+    Public Sub CheckForUpdates_NewerVersion_ReadsTheProductInfo()
+        Dim err As Exception = Nothing
+        Dim pi = New UpdateChecker(Nothing, H.cor, "1.0.0").TryGetNewProductInfo(err)
+        Assert.Null(err)
+        Assert.Equal("9.9.9", pi.Version)
+        Assert.Equal("https://updates.example/ProxyMask-9.9.9.zip", pi.Download_URL)
     End Sub
 
     ' The same version on the server is no update: no product info and no error.
