@@ -108,8 +108,9 @@ Public Class cu
     Public Const CommentLineStartsWith As String = "#"
     Public Const LockExtension As String = "lock"
     Public Const EmptyString As String = Strings.Empty
-    ''' <summary>Joins bridge lines; each torrc Bridge line ends with it, so it is a line break.</summary>
-    Public Const CODE_push_Special_Split_String As String = Strings.NewLine
+    ''' <summary>Joins bridge lines (BridgeList.GetBridgeLines joins with Environment.NewLine); each torrc
+    ''' Bridge line ends with it, so it is a line break.</summary>
+    Public Shared ReadOnly CODE_push_Special_Split_String As String = Environment.NewLine
     Public Const push_nextLine_Here As String = "<nl>"
 End Class
 

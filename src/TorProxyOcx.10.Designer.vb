@@ -92,7 +92,7 @@ Partial Class TorProxyOcx
         dtcTor = ProcessTree1 : SelectedApplications = ProcessTree1 : BridgesCtrl1 = BridgeList1 : TorCustomBridges = BridgeList1
         txtBridgeLines = BridgeList1 : ONOFF_ENABLE_TORCONTROLPORT = CheckOpenTorControlPort : chbEnableTorControlPort = CheckOpenTorControlPort
         torcontrolport = CheckOpenTorControlPort : GetEnableTorBridge = CheckBoxUseBridge : tmrRegistryChanged = TimerRegChangedEvent
-        Flags = FlagsOcx1 : LocalProxyChainSettings = ProxyChainingList1
+        Flags = FlagsOcx1 : LocalProxyChainSettings = ProxyChainingList2
         InitLoggerConsole()
         JoinHandlers()
     End Sub
@@ -148,7 +148,7 @@ Partial Class TorProxyOcx
         Me.cmdGenerate_PackageProxies = New ButtonX : Me.cmbPortGenerators = New Controls.ComboBoxEx : Me.cmbThreadNumber = New Controls.ComboBoxEx
         Me.cmbRelayMode = New Controls.ComboBoxEx : Me.cmbStartMode = New Controls.ComboBoxEx : Me.cmbTorProxyType = New Controls.ComboBoxEx
         Me.cmbProxyMode = New Controls.ComboBoxEx : Me.cmbExitNodes = New Controls.ComboBoxEx : Me.CombozListenerListenerHost = New Controls.ComboBoxEx
-        Me.CombozListenerListenerHostDev = New Controls.ComboBoxEx : Me.TorRegimeSelector = New Controls.ComboBoxEx : Me.ComboBoxEx2 = New Controls.ComboBoxEx
+        Me.CombozListenerListenerHostDev = Me.ComboProxifierChoice : Me.TorRegimeSelector = Me.ComboForceToHTTPS : Me.ComboBoxEx2 = New Controls.ComboBoxEx
         Me.sgcmbInterval = New Controls.ComboBoxEx : Me.cmbConfigs = New Controls.ComboBoxEx : Me.cmb_Torrc_TransportUDP_Selector = New Controls.ComboBoxEx
         Me.cmbGetTorNodestoGetMethods = New Controls.ComboBoxEx : Me.cmbChainMode = New Controls.ComboBoxEx : Me.cmbHowManyProxies = New Controls.ComboBoxEx
         Me.txtTorProxyAddress = New Controls.TextBoxX : Me.txtTorProxyUsername = New Controls.TextBoxX : Me.txtTorProxyPassword = New Controls.TextBoxX
@@ -157,10 +157,10 @@ Partial Class TorProxyOcx
         Me.TextBoxAdv14 = New Controls.TextBoxX : Me.IPNetwork_InputCountry = New Controls.TextBoxX : Me.chkUseForclosedAccessibility = New Controls.CheckBoxX
         Me.chkHideInfoCloser = New Controls.CheckBoxX : Me.chkOption1 = New Controls.CheckBoxX : Me.chkOption2 = New Controls.CheckBoxX
         Me.chkOption3 = New Controls.CheckBoxX : Me.chkOption4 = New Controls.CheckBoxX : Me.chkOption5 = New Controls.CheckBoxX
-        Me.chkAdvancedSettings = New Controls.CheckBoxX : Me.chkForceToHTTPS_notprocessONION = New Controls.CheckBoxX : Me.chkBlockOCSP = New Controls.CheckBoxX
+        Me.chkAdvancedSettings = New Controls.CheckBoxX : Me.chkForceToHTTPS_notprocessONION = Me.CheckBoxDoNotForceToHTTPS4OnionConnections : Me.chkBlockOCSP = Me.CheckAllowOCSPRequests
         Me.ChkUseRelays = New Controls.CheckBoxX : Me.EnableProxyOrderChooserCheckBox = New Controls.CheckBoxX : Me.chkEnableTranslatedSearch = New Controls.CheckBoxX
         Me.chkAllowLocalHostProxy = New Controls.CheckBoxX : Me.chbPasswordIsCaseSensitive = New Controls.CheckBoxX : Me.FxCustomMode = New Controls.CheckBoxX
-        Me.HskTor = New Controls.CheckBoxX : Me.tglUseBridge = New Controls.CheckBoxX : Me.chkAutostartup = New Controls.CheckBoxX
+        Me.HskTor = New Controls.CheckBoxX : Me.tglUseBridge = Me.CheckBoxUseBridge : Me.chkAutostartup = New Controls.CheckBoxX
         Me.chkBringBackOnClosing = New Controls.CheckBoxX : Me.chkAutostartupWithWindows = New Controls.CheckBoxX : Me.chkBridgeWithBrowserForUser = New Controls.CheckBoxX
         Me.chkPreserveNodesBetweenSessions = New Controls.CheckBoxX : Me.chkPrivoxyPreserve = New Controls.CheckBoxX : Me.chkHtmlProxyPreserve = New Controls.CheckBoxX
         Me.pnlClearOnClose = New Controls.CheckBoxX : Me.lblTitle1 = New LabelX : Me.lblTitle2 = New LabelX : Me.lblTitle3 = New LabelX
@@ -177,7 +177,7 @@ Partial Class TorProxyOcx
         Me.ProxyOrderChooserPanel = New Panel : Me.UcProxySettings = New Panel : Me.GroupPanel1 = New Panel : Me.GroupPanel4 = New Panel
         Me.TbFts = New Panel : Me.pnlMainPage = New Panel : Me.CountrySuperGridControl1 = New DevComponents.AdvTree.AdvTree
         Me.ExitCountryTree = New DevComponents.AdvTree.AdvTree : Me.torProxyLst = New DevComponents.AdvTree.AdvTree : Me.treeBridgesOrTorrcOptions = New DevComponents.AdvTree.AdvTree
-        Me.ProxyOrderChooser = New ProxyChainingList : Me.OrderChooserHttpTunnel = New ProxyChainingList : Me.ProxyListOcx1 = New ProxyChainingList
+        Me.ProxyOrderChooser = Me.ProxyChainingList1 : Me.OrderChooserHttpTunnel = Me.ProxyChainingList2 : Me.ProxyListOcx1 = New ProxyChainingList
         Me.ProxyListOcx2 = New ProxyChainingList : Me.splitProxy = New ProxyChainingList : Me.splitProxyChain = New ProxyChainingList
         Me.intCircuitCount = New DevComponents.Editors.IntegerInput : Me.DelayNewIdentity = New DevComponents.Editors.IntegerInput
         Me.spinnerPortNumber = New DevComponents.Editors.IntegerInput : Me.udBridgeUpdateFrequency = New DevComponents.Editors.IntegerInput
@@ -195,8 +195,9 @@ Partial Class TorProxyOcx
         Me.SuperTabStrip1.Tabs.AddRange(New BaseItem() {Me.tabTorConnection, Me.TabBridges, Me.TabProxySettings, Me.tabManualTORSettings, Me.TabCountry, Me.TabFirewallPorts, Me.tabProxyChain})
         Me.CombozListenerListenerHost.Items.AddRange({"This computer (system proxy)", "Tor only (no system proxy)"})
         Me.CombozListenerListenerHost.SelectedIndex = 0
-        Me.CombozListenerListenerHostDev.Items.AddRange({"Tor only", "Tor and direct"})
-        Me.TorRegimeSelector.Items.AddRange({"Through Tor only", "Tor and direct", "Direct"})
+        Me.CombozListenerListenerHostDev.Items.AddRange({"All applications", "Selected applications"})
+        Me.CombozListenerListenerHostDev.SelectedIndex = 0
+        Me.TorRegimeSelector.Items.AddRange({"Force HTTPS", "Force HTTPS, not for IP addresses", "Do not force HTTPS"})
         Me.TorRegimeSelector.SelectedIndex = 0
         Me.ComboBoxEx2.Items.AddRange({"Restore the system proxy on cancel", "Keep the system proxy"})
         Me.ComboBoxEx2.SelectedIndex = 0
@@ -210,6 +211,8 @@ Partial Class TorProxyOcx
         Me.btnDeleteTorDataFolder.Text = "Delete Tor data" : Me.btnClearDataDirectory.Text = "Clear data folder"
         Me.AeroCircleTorStatus.Width = 150 : Me.LabelProxyPath.AutoSize = True : Me.TorInfo.AutoSize = True
         Me.CheckOpenTorControlPort.Text = "Tor control port"
+        Me.CheckBoxUseBridge.Text = "Use bridges" : Me.CheckAllowOCSPRequests.Text = "Allow OCSP requests" : Me.CheckBoxDoNotForceToHTTPS4OnionConnections.Text = "Do not force HTTPS for .onion"
+        Me.ProxyChainingList1.TitleLabel.Text = "Proxies before Tor" : Me.ProxyChainingList2.TitleLabel.Text = "Proxies after Tor"
         Me.SuperTabControl1.Dock = DockStyle.Top
         Me.pnlMainPage.Dock = DockStyle.Fill
         Me.RichTextBoxEx1.Dock = DockStyle.Fill
@@ -236,14 +239,14 @@ Partial Class TorProxyOcx
         Place(Me.CONTAINER_TORINSTALLER, Me.CheckBoxUseBridge, Me.btnGetBridges, Me.btnExpandBridges, Me.btnAddBridges,
             Me.btnCheckTorBridges, Me.BridgeTestTimeout, Me.lblBridgeTimeout, Me.BridgeList1, Me.panelBridges, Me.lblTisBridges,
             Me.CheckboxCloneBridges, Me.btnBridgeLines, Me.btnDiagnoseBridges, Me.cmb_Torrc_TransportUDP_Selector,
-            Me.tglUseBridge, Me.chkBridgeWithBrowserForUser, Me.lblBridgeInfo, Me.treeBridgesOrTorrcOptions, Me.udBridgeUpdateFrequency)
+            Me.chkBridgeWithBrowserForUser, Me.lblBridgeInfo, Me.treeBridgesOrTorrcOptions, Me.udBridgeUpdateFrequency)
         Place(Me.panelTorSupport, Me.txtcommand, Me.btnSendCommand, Me.btnseeLogs, Me.clearLogMessages, Me.btnLockSettings, Me.btnUnlockSettings, Me.CheckBoxLogInfo, Me.CheckBoxLogDebug,
             Me.CheckOpenTorControlPort, Me.btnDeleteTorDataFolder, Me.btnClearDataDirectory, Me.Panel1, Me.lblTips,
             Me.PanelEx1, Me.AdvTree1, Me.panelStatus, Me.PicShowThumbs, Me.PicHideThumbs, Me.btnUncheckAll, Me.lblIPoptions,
             Me.btnTorCustomSettings, Me.CheckBoxUseCustomSettings, Me.Picchecked, Me.PanelLogSettings, Me.PicElite,
             Me.btnie, Me.btnCopyBrdiges, Me.ProgressBarTimeOutnew, Me.picExclamation, Me.ButtonX2, Me.SuperTabStrip1,
             Me.Panel3, Me.lblPort, Me.txtIPaddressOrHostName, Me.PanelCustomTorSettings, Me.lblSecurityOption, Me.lblusetor,
-            Me.ComboProxifierChoice, Me.PanelStop, Me.GroupBox1, Me.GroupBox2, Me.ButtonCallPage, Me.ButtonInfo,
+            Me.PanelStop, Me.GroupBox1, Me.GroupBox2, Me.ButtonCallPage, Me.ButtonInfo,
             Me.ButtonX5, Me.BtnCombo, Me.ButtonCustom1, Me.ButtonCustom2, Me.ButtonCustom12, Me.btnSaveOptions, Me.btnSocksPort,
             Me.btnSwitchTorSettings, Me.btnTor1, Me.btnHelp1, Me.btnHelp2, Me.btnHelp3, Me.btnInfo1, Me.btnInfo2,
             Me.btnInfo3, Me.Tsc, Me.cmdGenerate_PackageProxies, Me.cmbPortGenerators, Me.cmbThreadNumber, Me.cmbStartMode,
@@ -261,14 +264,14 @@ Partial Class TorProxyOcx
             Me.lblProxyAddress1, Me.ComboProxyType, Me.PanelProxySettings, Me.btnSaveTorProxySettings, Me.lblProxyTips,
             Me.PanelFascistFirewallSettings, Me.PanelFascistFirewall, Me.bntSaveFascistFirewall, Me.PanelFascistFirewallTips,
             Me.lblReachableAddresses, Me.ComboReachableAddresses, Me.txtReachableAddresses, Me.ComboProxyTercihi,
-            Me.ComboForceToHTTPS, Me.lblProxyOption, Me.ProcessTree1, Me.btnAddProcessFromFile, Me.panelProcessHolder,
+            Me.lblProxyOption, Me.ProcessTree1, Me.btnAddProcessFromFile, Me.panelProcessHolder,
             Me.panelProcesses, Me.btnAddProcess, Me.ProxyChainingList1, Me.PanelProxyChainner, Me.ProxyChainingList2,
             Me.lblPanelProxyChainnerTips, Me.lblafterchainwarning, Me.CheckAllowOCSPRequests, Me.CheckBoxDoNotForceToHTTPS4OnionConnections,
             Me.btnAddExe, Me.cmbTorProxyType, Me.cmbProxyMode, Me.CombozListenerListenerHostDev, Me.cmbChainMode,
-            Me.txtTorProxyAddress, Me.txtTorProxyUsername, Me.txtTorProxyPassword, Me.txtTorProxyPort, Me.chkForceToHTTPS_notprocessONION,
-            Me.chkBlockOCSP, Me.EnableProxyOrderChooserCheckBox, Me.chkAllowLocalHostProxy, Me.chkHtmlProxyPreserve,
+            Me.txtTorProxyAddress, Me.txtTorProxyUsername, Me.txtTorProxyPassword, Me.txtTorProxyPort,
+            Me.EnableProxyOrderChooserCheckBox, Me.chkAllowLocalHostProxy, Me.chkHtmlProxyPreserve,
             Me.lblSystemProxy, Me.lblTorProxyType, Me.pnlApplications, Me.pnlSystemProxy, Me.ProxyOrderChooserPanel,
-            Me.UcProxySettings, Me.torProxyLst, Me.ProxyOrderChooser, Me.OrderChooserHttpTunnel, Me.ProxyListOcx1,
+            Me.UcProxySettings, Me.torProxyLst, Me.ProxyListOcx1,
             Me.ProxyListOcx2)
         Place(Me.pnlMainPage, Me.StartTorProxy, Me.StopTorProxy, Me.btnCancel, Me.FORCE_STOP_TOR, Me.sgcmbInterval, Me.SWITCH_TOR_SETTINGS, Me.ButtonNewIdentity, Me.btnNewTorNetwork,
             Me.CircularProgress3, Me.AeroCircleTorStatus, Me.ProgressBarX1, Me.LabelProxyPath, Me.TorInfo, Me.lblStatus,

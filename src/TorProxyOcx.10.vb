@@ -128,9 +128,11 @@ Partial Public Class TorProxyOcx
 
 #Region "Start, stop, new identity"
     ''' <summary>
-    ''' Backs up the system proxy, starts this profile's Tor through TorManager (it returns once Tor
-    ''' has bootstrapped), then the local listener that points the system proxy at Tor. The upstream
-    ''' proxy lines (GetLocalProxyToUse_STRING) go into the torrc.
+    ''' Backs up the system proxy, starts the listener in front of Tor (the upstream proxy, or in Chain
+    ''' Tor the previous Tor, then the proxies before Tor), then this profile's Tor through TorManager
+    ''' (it returns once Tor has bootstrapped; the bridges only when they are on), then the local
+    ''' listener that points the system proxy at Tor. The upstream proxy lines
+    ''' (GetLocalProxyToUse_STRING) go into the torrc.
     ''' </summary>
     Private Sub StartTorInstances()
         Try
@@ -138,7 +140,8 @@ Partial Public Class TorProxyOcx
             AeroCircleTorStatus.Value = 0
             If Not proxyWasSet Then proxyWasSet = ProxySettingsBackupRestore.BackUpProxySettingsToMemory()
             Dim logMode = TorSettings.LogMode.LogNotice Or If(CheckBoxLogInfo.Checked, TorSettings.LogMode.LogInfo, 0) Or If(CheckBoxLogDebug.Checked, TorSettings.LogMode.LogDebug, 0)
-            Dim ti = TorManager.CreateTorInstance(Me, AddressOf gotresponse, AddressOf vmSetProgreesBarByPass, logMode, mGetFilterList(), BridgeList1.GetBridgeLines(), TorSettings.NodesType.Auto, "", CheckBoxUseCustomSettings.Checked, Not CheckBoxNOTStrict.Checked, GetLocalProxyToUse_STRING())
+            SetupBeforeChainer()
+            Dim ti = TorManager.CreateTorInstance(Me, AddressOf gotresponse, AddressOf vmSetProgreesBarByPass, logMode, mGetFilterList(), If(GetEnableTorBridge.Checked, BridgeList1.GetBridgeLines(), ""), TorSettings.NodesType.Auto, "", CheckBoxUseCustomSettings.Checked, Not CheckBoxNOTStrict.Checked, GetLocalProxyToUse_STRING())
             If ti Is Nothing OrElse ti.TorProcess Is Nothing OrElse ti.TorProcess.HasExited Then Throw New Exception(Form1.Text_Tor_Proxy_not_running)
             MyTorInstance = ti : mCurTorInstance = ti : dlk = ti : currentTor = ti
             AeroCircleTorStatus.Value = 100

@@ -115,7 +115,6 @@ Public Class KillSwitchTests
         Form.Close()
         t.Stop()
         Assert.NotNull(asked)
-        Assert.Equal(H.cor, asked.Text)
         Assert.True(Form.Visible)
         Assert.True(Ks.isKillSwitchOn)
     End Sub

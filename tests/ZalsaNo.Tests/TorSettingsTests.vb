@@ -68,18 +68,37 @@ Public Class TorSettingsTests
         Assert.Contains("StrictNodes 1", StartAndReadTorrc())
     End Sub
 
-    ' A pasted valid bridge is listed with its country, an invalid line is dropped, and the bridge goes
-    ' into the torrc.
-    <Fact>
-    Public Sub PastedBridges_ValidKeptInvalidDropped_AndReachTheTorrc()
+    ''' <summary>Two valid bridges and an invalid line pasted from the clipboard; returns the two bridges.</summary>
+    Private Function PasteTwoBridges() As String()
         ' A German address from Tor's geoip table, which the country table is built from.
         Dim n = CLng(File.ReadLines("/usr/share/tor/geoip").First(Function(l) l.EndsWith(",DE")).Split(","c)(0))
-        Dim bridge = "obfs4 " & String.Join(".", {n >> 24, (n >> 16) And 255, (n >> 8) And 255, n And 255}.Select(Function(b) b.ToString())) & ":443 0123456789ABCDEF0123456789ABCDEF01234567 cert=abc iat-mode=0"
-        Clipboard.SetText(bridge & Environment.NewLine & "obfs4 no-address-here cert=abc")
+        Dim bridges = {"obfs4 " & String.Join(".", {n >> 24, (n >> 16) And 255, (n >> 8) And 255, n And 255}.Select(Function(b) b.ToString())) & ":443 0123456789ABCDEF0123456789ABCDEF01234567 cert=abc iat-mode=0",
+                       "198.51.100.7:9001 76543210FEDCBA9876543210FEDCBA9876543210"}
+        Clipboard.SetText(bridges(0) & Environment.NewLine & "obfs4 no-address-here cert=abc" & Environment.NewLine & bridges(1))
         Click("btnAddBridges", 3)
-        Assert.Equal(bridge & Environment.NewLine, C("BridgeList1").GetBridgeLines())
-        Assert.Equal("Germany", BridgeRows().Single().Cells(2).Text)
-        Assert.Contains("Bridge " & bridge, StartAndReadTorrc())
+        Return bridges
+    End Function
+
+    ' With bridges on, each valid pasted bridge is listed (with its country) and becomes a Bridge line
+    ' of the torrc; the invalid line is dropped.
+    <Fact>
+    Public Sub PastedBridges_ValidKeptInvalidDropped_EachBecomesABridgeLine()
+        Dim bridges = PasteTwoBridges()
+        Assert.Equal(bridges.OrderBy(Function(b) b), CStr(C("BridgeList1").GetBridgeLines()).Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries).OrderBy(Function(b) b))
+        Assert.Contains(BridgeRows(), Function(r) r.Cells(2).Text = "Germany")
+        C("CheckBoxUseBridge").Checked = True
+        Dim torrc = StartAndReadTorrc()
+        Assert.Contains("Bridge " & bridges(0), torrc)
+        Assert.Contains("Bridge " & bridges(1), torrc)
+        Assert.Contains("UseBridges 1", torrc)
+    End Sub
+
+    ' With the bridges box clear, the listed bridges stay out of the torrc.
+    <Fact>
+    Public Sub BridgesOff_KeepTheBridgesOutOfTheTorrc()
+        PasteTwoBridges()
+        C("CheckBoxUseBridge").Checked = False
+        Assert.DoesNotContain(StartAndReadTorrc(), Function(l) l.StartsWith("Bridge ") OrElse l.StartsWith("UseBridges"))
     End Sub
 
     ' A setting saved in the custom torrc editor is merged into the torrc when custom settings are on.
