@@ -23,6 +23,8 @@ Public Class ProxyChain
         txtPort.Value = CType(l.LocalEndpoint, Net.IPEndPoint).Port
         l.Stop()
         AddHandler btnStartStop.Click, Sub() If Listener Is Nothing Then StartChain() Else StopChain()
+        ' A ticked proxy is left out of the chain, as TorProxyOcx does with its lists.
+        AddHandler ChainingList.PreviewCheckChanged, Sub(sender, node) If node.Checked Then ChainingList.AddMustDisabledIndex(node) Else ChainingList.RemoveMustDisabledIndex(node)
         AddHandler HandleDestroyed, Sub() StopChain()
         FillFromWorkingProxies()
     End Sub

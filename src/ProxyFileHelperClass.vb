@@ -7,7 +7,15 @@ Public Class ProxyFileHelperClass
     Shared xFiOrg As String = MM.GF.ApplicationStartupPath() & "\data\DefaultProxyList.basic"
     Shared _File As String = MM.GF.ApplicationStartupPath() & "\data\DefaultProxyList.XML.DEF"
     Shared _FileCompressed As String = MM.GF.GetApplicationRoamingFolder() & "\data\DefaultProxyList.XML.DEF"
-    Public Shared FavProxyPath As String = MM.GF.AppDataOrStartupPath() & "\Data\fav2Proxy.xml"
+    Public Shared FavProxyPath As String = MM.GF.AppDataOrStartupPath() & "\data\fav2Proxy.xml"
+
+    ''' <summary>The roaming data folder the list and the favourites are written to.</summary>
+    Shared Sub New()
+        On Error Resume Next
+        For Each f In {_FileCompressed, FavProxyPath}
+            IO.Directory.CreateDirectory(f.Substring(0, f.LastIndexOf("\"c)))
+        Next
+    End Sub
 
     ''' <summary>
     ''' On first use, seeds the roaming copy from the install folder copy. A failed copy is ignored

@@ -15,13 +15,14 @@ Public Class ProxyHelperClass
         SOCKS45 = 5
         SOCKS4a5 = 6
         HTTP = 7
+        ''' <summary>The HTTPS entry of the clipboard's proxy type list. Declared before HTTPS: the value's
+        ''' name (ToString, the grid's Type column) is then "HTTPS".</summary>
+        HongKongProxy = 8
         HTTPS = 8
         HTTP_HTTPS = 9
         SOCKS = SOCKS45
         SOCKS5_SOCKS4 = SOCKS45
         SOCKS5_SOCKS4A = SOCKS4a5
-        ''' <summary>The HTTPS entry of the clipboard's proxy type list.</summary>
-        HongKongProxy = HTTPS
     End Enum
 
     Public Enum ProxyAnonymityType

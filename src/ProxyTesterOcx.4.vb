@@ -213,6 +213,14 @@ Partial Public Class ProxyTesterOcx
         btnPopupmenu.SubItems.Add(bnSetSystemProxy)
 
         bnSetSystemProxy = New DevComponents.DotNetBar.ButtonItem
+        bnSetSystemProxy.Name = "b_testanonymity"
+        bnSetSystemProxy.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText
+        bnSetSystemProxy.Text = Localization.GetLocalString("Check Anonymity", ResName, Nothing)
+
+        AddHandler bnSetSystemProxy.Click, AddressOf b_click
+        btnPopupmenu.SubItems.Add(bnSetSystemProxy)
+
+        bnSetSystemProxy = New DevComponents.DotNetBar.ButtonItem
         bnSetSystemProxy.Name = "b_add2favorites"
         bnSetSystemProxy.BeginGroup = True
         bnSetSystemProxy.ButtonStyle = DevComponents.DotNetBar.eButtonStyle.ImageAndText

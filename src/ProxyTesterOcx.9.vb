@@ -515,15 +515,15 @@ Partial Public Class ProxyTesterOcx
             prx.Port = iph.Port
 
             ' These type codes match the ComboClipboardProxyType indexes. Code 0 leaves the
-            ' ProxyItem defaults, 1 and 2 mark the proxy SOCKS4 or SOCKS5 with Elite
+            ' ProxyItem defaults, 1 and 2 mark the proxy SOCKS5 or SOCKS4 with Elite
             ' anonymity, and 3 sets HongKongProxy.
             If iph.ProxyType = 0 Then
 
             ElseIf iph.ProxyType = 1 Then
-                prx.ProxyType = ProxyHelperClass.ProxyType.Socks4
+                prx.ProxyType = ProxyHelperClass.ProxyType.Socks5
                 prx.Anonymity = ProxyHelperClass.ProxyAnonymityType.Elite
             ElseIf iph.ProxyType = 2 Then
-                prx.ProxyType = ProxyHelperClass.ProxyType.Socks5
+                prx.ProxyType = ProxyHelperClass.ProxyType.Socks4
                 prx.Anonymity = ProxyHelperClass.ProxyAnonymityType.Elite
             ElseIf iph.ProxyType = 3 Then
                 prx.ProxyType = ProxyHelperClass.ProxyType.HongKongProxy

@@ -332,6 +332,11 @@ Namespace DevComponents.DotNetBar
         Public Sub New()
             SubItems.Changed = AddressOf Invalidate
         End Sub
+        ''' <summary>Raises Click while enabled, also when the button is not shown (the proxy checker's grid menu
+        ''' clicks its hidden anonymity button); a WinForms Button clicks only a selectable one.</summary>
+        Public Shadows Sub PerformClick()
+            If Enabled Then OnClick(EventArgs.Empty)
+        End Sub
         Public Property TextColor As Color
             Get
                 Return ForeColor

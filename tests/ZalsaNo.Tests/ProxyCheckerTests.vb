@@ -108,7 +108,7 @@ Public Class ProxyCheckerTests
     End Function
 
     ''' <summary>Copies text while the clipboard watcher is open (type = the clipboard type list's
-    ''' index: 0 auto, 1 SOCKS4, 2 SOCKS5, 3 HTTPS), then closes it, as the user does.</summary>
+    ''' index: 0 auto, 1 SOCKS5, 2 SOCKS4, 3 HTTPS), then closes it, as the user does.</summary>
     Private Shared Sub Paste(ocx As ProxyTesterOcx, text As String, type As Integer)
         Click(ocx, "btnPasteListOfProxies_Click")
         DirectCast(Member(ocx, "ComboClipboardProxyType"), ComboBox).SelectedIndex = type
@@ -131,19 +131,31 @@ Public Class ProxyCheckerTests
 
 #End Region
 
-    ' C1: text copied while the watcher is open becomes a list entry of the chosen type.
+    ''' <summary>The text the grid's Type column shows for the first row.</summary>
+    Private Shared Function TypeShown(ocx As ProxyTesterOcx) As String
+        Dim view = DirectCast(Member(ocx, "VirtualSuperGridX1"), Control).Controls.OfType(Of DataGridView).Single
+        Return CStr(view("col_ProxyType", 0).Value)
+    End Function
+
+    ' C1: text copied while the watcher is open becomes a list entry of the chosen type, and the
+    ' grid's Type column names that type.
     <Fact>
-    Public Sub PastedText_AddsItsProxy()
+    Public Sub PastedText_AddsItsProxy_WithTheChosenType()
         PrepareProfile()
         Dim form As frmProxyChecker = Nothing
         Dim ocx = OpenChecker(form)
         Try
-            Paste(ocx, "fresh list: 127.0.0.1:3128 (elite)", 2)
+            Paste(ocx, "fresh list: 127.0.0.1:3128 (elite)", 1)
             Dim p = Items(ocx).Single
             Assert.Equal("127.0.0.1", p.IPaddress)
             Assert.Equal(3128, p.Port)
             Assert.Equal(CInt(ProxyHelperClass.ProxyType.SOCKS5), p.ProxyType)
             Assert.Contains(p, Shown(ocx))
+            Assert.Equal("socks5", TypeShown(ocx))
+            DirectCast(Member(ocx, "VirtualSuperGridX1"), VirtualSuperGridXV1).PrimaryGrid.VirtualRows(0).IsSelected = True
+            CallPrivate(ocx, "deleteSelectedProxies")
+            Paste(ocx, "127.0.0.1:8080", 3)
+            Assert.Equal("https", TypeShown(ocx))
         Finally
             CloseChecker(form)
         End Try
@@ -201,7 +213,7 @@ Public Class ProxyCheckerTests
         Dim form As frmProxyChecker = Nothing
         Dim ocx = OpenChecker(form)
         Try
-            Paste(ocx, "127.0.0.1:1080", 2) ' SOCKS5, Elite
+            Paste(ocx, "127.0.0.1:1080", 1) ' SOCKS5, Elite
             Dim p = Items(ocx).Single
             Dim filter = Sub(box As String, value As Boolean)
                              DirectCast(Member(ocx, box), CheckBox).Checked = value
@@ -265,6 +277,56 @@ Public Class ProxyCheckerTests
             CallPrivate(ocx, "LoadWorkingProxies", gz)
             Assert.Equal(before, Items(ocx).Select(Function(x) x.IPaddress & ":" & x.Port & ":" & x.ProxyType).ToList)
         Finally
+            CloseChecker(form)
+        End Try
+    End Sub
+
+    ' Issue 25: the list and the favourites are saved and a new checker reads them back.
+    <Fact>
+    Public Sub ListAndFavourites_AreKeptForTheNextChecker()
+        PrepareProfile()
+        Dim form As frmProxyChecker = Nothing
+        Dim ocx = OpenChecker(form)
+        Try
+            Paste(ocx, "127.0.0.1:3128", 1)
+            CallPrivate(ocx, "Add2Favorites", Items(ocx).Single)
+        Finally
+            CloseChecker(form)
+        End Try
+        ocx = OpenChecker(form)
+        Try
+            Dim p = Items(ocx).Single
+            Assert.Equal(3128, p.Port)
+            Assert.True(p.isFavorites)
+        Finally
+            CloseChecker(form)
+        End Try
+    End Sub
+
+    ' Issue 25: on a fresh profile (no saved list) Restore reads the chosen backup into the list.
+    <Fact>
+    Public Sub Restore_OnAFreshProfile_LoadsTheBackup()
+        PrepareProfile()
+        Dim gz = Path.GetTempFileName & ".gz"
+        ProxyFileHelperClass.XMLiSifrele(New ProxyItemsClass With {.Version = 1, .ProxiesItems = New List(Of ProxyItem) From {New ProxyItem With {.IPaddress = "127.0.0.1", .Port = 1080, .ProxyType = 4}}}, gz)
+        Dim form As frmProxyChecker = Nothing
+        Dim ocx = OpenChecker(form)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               Dim dlg = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) FindAll(f).OfType(Of Button).Any(Function(b) b.Text.Replace("&", "") = "Open"))
+                               If dlg Is Nothing Then Return
+                               t.Stop()
+                               Dim cs = FindAll(dlg).ToList
+                               cs.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = gz
+                               cs.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick()
+                           End Sub
+        Try
+            Assert.Empty(Items(ocx))
+            t.Start()
+            Click(ocx, "btnRestore_Click")
+            Assert.Equal(1080, Items(ocx).Single.Port)
+        Finally
+            t.Stop()
             CloseChecker(form)
         End Try
     End Sub
@@ -346,6 +408,45 @@ Public Class ProxyCheckerTests
         Finally
             CloseChecker(form)
             StopProcess(tiny)
+            StopProcess(socks)
+        End Try
+    End Sub
+
+    ' Issue 25: a ticked proxy of the Proxy Chain tab is left out of the chain; unticked, it is back.
+    <Fact>
+    Public Sub ProxyChainTab_SkipsATickedProxy()
+        PrepareProfile()
+        Dim socksPort = FreePort()
+        Dim socks = StartMicrosocks(socksPort)
+        Dim form = OpenFromMain("Proxy Chain")
+        Try
+            Using server As New TestHttpServer
+                Assert.True(PumpUntil(Function() Member(form, "pc") IsNot Nothing, 30000), "the Proxy Chain tab did not open")
+                Dim pc = DirectCast(Member(form, "pc"), ProxyChain)
+                pc.AddProxy(New ProxyHub.ProxyInfo("127.0.0.1", FreePort(), ProxyHub.ProxyType.SOCKS5, False))
+                pc.AddProxy(New ProxyHub.ProxyInfo("127.0.0.1", socksPort, ProxyHub.ProxyType.SOCKS5, False))
+                Dim tree = DirectCast(Member(pc.ChainingList, "Tree"), DevComponents.AdvTree.AdvTree)
+                Dim toggleDead = Sub()
+                                     tree.SelectedIndex = 0
+                                     CallPrivate(tree, "OnKeyDown", New KeyEventArgs(Keys.Space))
+                                 End Sub
+                toggleDead()
+                pc.btnStartStop.PerformClick()
+                ' The request goes to the listener as a proxy request (WebClient would bypass a proxy for 127.0.0.1).
+                Dim fetch = Function(u As String)
+                                Using c As New Net.Sockets.TcpClient("127.0.0.1", CInt(pc.txtPort.Value)), st = c.GetStream
+                                    Dim req = Text.Encoding.ASCII.GetBytes("GET " & server.Url & u & " HTTP/1.0" & vbCrLf & vbCrLf)
+                                    st.Write(req, 0, req.Length)
+                                    Return New StreamReader(st).ReadToEnd
+                                End Using
+                            End Function
+                Assert.Contains("hello from the test server", fetch("x"))
+                toggleDead()
+                Assert.DoesNotContain("hello from the test server", fetch("y"))
+                pc.btnStartStop.PerformClick()
+            End Using
+        Finally
+            CloseChecker(form)
             StopProcess(socks)
         End Try
     End Sub
