@@ -1,4 +1,3 @@
-Imports System.Collections.Concurrent
 Imports System.IO
 Imports ZalsaNo
 
@@ -34,7 +33,6 @@ Public Class TorEngineTests
     Implements IClassFixture(Of TorRoamingFixture)
 
     Private ReadOnly Fx As TorRoamingFixture
-    Private ReadOnly Log As New ConcurrentQueue(Of String)
 
     Public Sub New(fx As TorRoamingFixture)
         Me.Fx = fx
@@ -44,8 +42,10 @@ Public Class TorEngineTests
                            Optional bridges As String = "", Optional nodes As TorSettings.NodesType = TorSettings.NodesType.Auto,
                            Optional strict As Boolean = False) As TorInstance
         Dim ocx As New TorProxyOcx With {.meFriendlyName = name}
-        Return TorManager.CreateTorInstance(ocx, Sub(s, r, e) Log.Enqueue(r), Sub(s, v, c)
-                                                                              End Sub,
+        Return TorManager.CreateTorInstance(ocx, Sub(s, r, e)
+                                                 End Sub,
+                                            Sub(s, v, c)
+                                            End Sub,
                                             TorSettings.LogMode.LogNotice, countries, bridges, nodes, password, True, strict)
     End Function
 
