@@ -299,35 +299,37 @@ Module H
         Return toret
     End Function
     Private Sub MakeStartupSetup()
-        ' A failure in any step skips all the remaining ones, and the error is discarded.
+        ' A failure in one step does not stop the rest, and the errors are shown together at the end.
         Try
             ' Without administrator rights nothing is changed and no message is shown. Each item
             ' is set only if it is not already available.
             If GF.IsAdministrator = True Then
-                If WINMGMT.Available = False Then
-                    WINMGMT.SetAvailable()
-                End If
+                Dim errors As New Text.StringBuilder
+                RunSetupStep(WINMGMT.Title, Function() WINMGMT.Available, Function() WINMGMT.SetAvailable(), errors)
 
-                If WINHTTPAUTOPROXYSVC.Available = False Then
-                    WINHTTPAUTOPROXYSVC.SetAvailable()
-                End If
-                If SSTPSVC.Available = False Then
-                    SSTPSVC.SetAvailable()
-                End If
-                If RASMAN.Available = False Then
-                    RASMAN.SetAvailable()
-                End If
-                If SSTPSVC_UseHttps.Available = False Then
-                    SSTPSVC_UseHttps.SetAvailable()
-                End If
-                If TCP_MAXUSERPORT.Available = False Then
-                    TCP_MAXUSERPORT.SetAvailable()
+                RunSetupStep(WINHTTPAUTOPROXYSVC.Title, Function() WINHTTPAUTOPROXYSVC.Available, Function() WINHTTPAUTOPROXYSVC.SetAvailable(), errors)
+                RunSetupStep(SSTPSVC.Title, Function() SSTPSVC.Available, Function() SSTPSVC.SetAvailable(), errors)
+                RunSetupStep(RASMAN.Title, Function() RASMAN.Available, Function() RASMAN.SetAvailable(), errors)
+                RunSetupStep(SSTPSVC_UseHttps.Title, Function() SSTPSVC_UseHttps.Available, Function() SSTPSVC_UseHttps.SetAvailable(), errors)
+                RunSetupStep(TCP_MAXUSERPORT.Title, Function() TCP_MAXUSERPORT.Available, Function() TCP_MAXUSERPORT.SetAvailable(), errors)
+                If errors.Length > 0 Then
+                    MessageBox.Show(errors.ToString, AppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End If
             End If
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+        End Try
+    End Sub
+    Private Sub RunSetupStep(ByVal title As String, ByVal isAvailable As Func(Of Boolean), ByVal setAvailable As Func(Of Boolean), ByVal errors As Text.StringBuilder)
+        ' SetAvailable catches its own errors and returns False, so its result is what tells a failure.
+        Try
+            If isAvailable() = False Then
+                If setAvailable() = False Then errors.AppendLine(title)
+            End If
+        Catch ex As Exception
+            errors.AppendLine(title & ": " & ex.Message)
         End Try
     End Sub
 End Module
