@@ -131,6 +131,7 @@ Module d
             Alert.Location = MM.Devcomponent.SetFormLocation(Alert, Location, 0)
             Alert.Show(False)
 
+            l.Dispose()
             l = Nothing
             B = Nothing
 
