@@ -132,10 +132,10 @@ Partial Friend Module g
         Else
             formatter = Globalization.CultureInfo.InvariantCulture
         End If
-        ' The formatter only shapes the default's text; TryParse below uses the current culture.
+        ' The formatter shapes the default's text and is also used by TryParse below.
         Dim value As String = a(lineData, sectionPath, key, defaultValue.ToString(formatter))
         Dim result As Double = -1.0
-        If (Double.TryParse(value, result)) Then
+        If (Double.TryParse(value, Globalization.NumberStyles.Float Or Globalization.NumberStyles.AllowThousands, formatter, result)) Then
             If (result < minimumValue) Then result = minimumValue
             If (result > maximumValue) Then result = maximumValue
             Return result
@@ -156,7 +156,7 @@ Partial Friend Module g
         End If
         Dim value As String = a(lineData, sectionPath, key, defaultValue.ToString(formatter))
         Dim result As Single = -1.0F
-        If (Single.TryParse(value, result)) Then
+        If (Single.TryParse(value, Globalization.NumberStyles.Float Or Globalization.NumberStyles.AllowThousands, formatter, result)) Then
             If (result < minimumValue) Then result = minimumValue
             If (result > maximumValue) Then result = maximumValue
             A = result
