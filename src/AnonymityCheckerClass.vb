@@ -59,6 +59,7 @@ Public Class AnonymityCheckerClass
     End Sub
     Private Sub StartAnonymityCheck(ByVal d As Object)
         Dim ProxyTypeDetailsResult As ProxyHelperClass.ProxyTypeDetails = Nothing
+        Me.____exception___ = Nothing
         Dim _exchange_ As [String] = Localization.Translate
 #Disable Warning IDE0059 ' Unnecessary assignment of a value
         ' Both start at 0, and the later "> 0" tests treat 0 as no level found.
