@@ -129,7 +129,7 @@ Public Class ClassETAcalculator
             IterationCount = -1 '-1 indicates that process already done. we can disable this block from executing again (increasing the duration)
         End If
 
-        If itemsCompleted <> LastDone Then
+        If itemsCompleted <> LastDone AndAlso IterationCount >= 0 Then
             IterationCount += 1
         End If
         LastDone = itemsCompleted
@@ -191,7 +191,7 @@ Public Class ClassETAcalculator
             IterationCount = -1 '-1 indicates that process already done. we can disable this block from executing again (increasing the duration)
         End If
 
-        If mProgress <> progress Then
+        If mProgress <> progress AndAlso IterationCount >= 0 Then
             IterationCount += 1
         End If
         mProgress = progress
@@ -546,6 +546,7 @@ Public Class ClassFileDownloader
         Catch ex As Exception
         End Try
         ser.Filename = newFilename
+        ser.ContentLength = Response.ContentLength
         Return ser
     End Function
 
@@ -680,7 +681,7 @@ StartDownloadProcess:
             If _FileSizeMustBeGreaterThanKB > 0 Then
                 'only if we know the original size of the file before downloading
                 If fileBytesCount > 0 Then
-                    If fileBytesCount < _FileSizeMustBeGreaterThanKB Then
+                    If fileBytesCount < _FileSizeMustBeGreaterThanKB * 1024 Then
                         downloadOn = False
                     End If
                 End If
@@ -762,7 +763,7 @@ StartDownloadProcess:
             Using fileStream As New FileStream(newFilePathFileName, fileAccess, System.IO.FileAccess.ReadWrite, FileShare.Read)
                 ' HttpWebResponse.ContentLength is -1 when the server sends no length.
                 fileBytesCount = response.ContentLength
-                JustFileName = GetFilenameFromPath(newFilePathFileName)
+                JustFileName = GetFilenameFromPath(ModStringExtensions.RemoveText(newFilePathFileName, baa.ben.Dx()))
 
                 If downloadFrom > -1 Then
                     fileStream.Seek(0, SeekOrigin.End)
@@ -780,7 +781,7 @@ StartDownloadProcess:
 
 
 
-                    mTotalFileSize = fileBytesCount + downloadFrom
+                    mTotalFileSize = Math.Max(fileBytesCount, 0) + downloadFrom
                     mTotalDownloadedBytes = downloadFrom
                     elapsedTimeTick.Start()
                     elapsedTimeProgressTick.Start()
@@ -828,7 +829,7 @@ StartDownloadProcess:
                                 ' Bytes per window are scaled by 1024 over the elapsed
                                 ' milliseconds. For example, 500,000 bytes in 1000 ms gives
                                 ' 512,000.
-                                mDownloadSpeed = CInt((bytesReceived * 1024) / elapsedTimeTick.ElapsedMilliseconds)
+                                mDownloadSpeed = CInt((CLng(bytesReceived) * 1024) / elapsedTimeTick.ElapsedMilliseconds)
 
                             Catch ex As Exception
 
@@ -972,11 +973,13 @@ StopDownload:
                                 ' Jumping out of the Catch runs the Finally block first. The
                                 ' restarted attempt then builds a fresh request and a fresh
                                 ' partial path.
+                                r.Close()
                                 GoTo StartDownloadProcess
                             End If
                         End If
 
                 End Select
+                r.Close()
             End If
             _WebException = ex
             Exc = ex
