@@ -262,8 +262,8 @@ Partial Public Class ClassGetRawHTML
                     ' This is -1 when the server sends no Content-Length header.
                     _ContentLength = Resp.ContentLength
                     If String.IsNullOrEmpty(_ContentType) Then _ContentType = String.Empty
-                    ' The body read stops at 5 * 1024 * 1024 = 5,242,880 bytes.
-                    _Content = GF.ResponseStreamReadAllText(Resp, _forcedEncoding, 5 * 1024 * 1024, _timeout, False)
+                    ' The body read stops at MaxContentSizeToRead bytes.
+                    _Content = GF.ResponseStreamReadAllText(Resp, _forcedEncoding, _MaxContentSizeToRead, _timeout, False)
                     _Headers = Resp.Headers
                 End Using
             Else
@@ -275,6 +275,7 @@ Partial Public Class ClassGetRawHTML
         Catch ex As Exception
             Try
                 If Resp IsNot Nothing Then Resp.Close()
+                If TypeOf ex Is WebException AndAlso DirectCast(ex, WebException).Response IsNot Nothing Then DirectCast(ex, WebException).Response.Close()
             Catch
             End Try
             Exc = ex
