@@ -119,7 +119,7 @@ Public Class UndoRedoForTextBox
                 })
                 Dim undoState As SimplifiedTextBoxState = undoStack.Pop()
 
-                If undoStack.Count > 1 Then
+                If undoStack.Count > 0 Then
                     If String.Compare(txtBox.Text, undoState.Text) = 0 Then
                         Return undoStack.Pop()
                     End If
@@ -151,7 +151,7 @@ Public Class UndoRedoForTextBox
                 })
                 Dim redoState As SimplifiedTextBoxState = redoStack.Pop()
 
-                If redoStack.Count > 1 Then
+                If redoStack.Count > 0 Then
                     If String.Compare(txtBox.Text, redoState.Text) = 0 Then
                         Return redoStack.Pop()
                     End If
@@ -265,17 +265,19 @@ Public Class SaveLoadList
         Public ClassNamespace As String
     End Class
     ''' <summary>
-    ''' The file number comes from enumeration order, but the parallel loop looks up TList by key 0
-    ''' to Count-1. Example: with keys 0 and 2, only key 0 is written, as file 0. _folder must end
+    ''' The file number is the position of the key in ascending key order. Example: with keys 0
+    ''' and 2, key 0 is written as file 0 and key 2 as file 1. _folder must end
     ''' with a path separator because the path is built by concatenation. A failure on one file does
-    ''' not stop the others and does not reach the caller.
+    ''' not stop the others; all failures are thrown together once every file has been attempted.
     ''' </summary>
     Public Shared Sub Serialize2Folder(Of T)(ByVal _folder As String, ByVal _filewildcard As String, ByVal TList As ConcurrentDictionary(Of Integer, List(Of T)), Optional NonTypeParameters As Boolean = False)
 
         DeleteFiles(_folder, _filewildcard)
         Dim ClassList As New ConcurrentDictionary(Of Integer, ClassForSingleSave)
         Dim Counter As Integer = 0
-        For Each ItemToBeadded In TList
+        Dim Items As KeyValuePair(Of Integer, List(Of T))() = TList.ToArray()
+        Array.Sort(Items, Function(a, b) a.Key.CompareTo(b.Key))
+        For Each ItemToBeadded In Items
             Dim CFSS = New ClassForSingleSave()
             ' Example: with _folder "D:\data\", _filewildcard "srv_" and Counter 2, the path is
             ' "D:\data\srv_2" followed by baa.su.WaK.
@@ -290,7 +292,7 @@ Public Class SaveLoadList
 
                     Try
                         Dim model As List(Of T) = Nothing
-                        If TList.TryGetValue(i, model) Then  'if class present under such index
+                        If TList.TryGetValue(Items(i).Key, model) Then  'if class present under such index
                             Dim cc As ClassForSingleSave = Nothing
                             If ClassList.TryGetValue(i, cc) Then  'if class present under such index
                                 MM.JsonHelperNet4.Serialize2JSONFile(Of List(Of T))(cc.FullFilePath, model, NonTypeParameters)
@@ -301,6 +303,9 @@ Public Class SaveLoadList
                     End Try
 
                 End Sub)
+        If ccc.Count > 0 Then
+            Throw New AggregateException(ccc.Values)
+        End If
     End Sub
 
     ''' <summary>
