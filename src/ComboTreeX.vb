@@ -119,6 +119,7 @@ Public Class ComboTreeX
         Node.Cells.Add(NodeCell)
 
         ComboTree1.Nodes.Add(Node)
+        addedItems.Add(itm)
 
         ' Outside a restore, each accepted entry rewrites the file at once.
         If defaultItemsGenerated = False Then CreateOrAppendDefaultItems()
@@ -150,6 +151,7 @@ Public Class ComboTreeX
             Dim fnfo As New IO.FileInfo(FilePath) : If fnfo.Exists Then fnfo.Attributes = IO.FileAttributes.Normal
 
             ComboTree1.Nodes.Clear()
+            addedItems.Clear()
 
             ' The blank entry sits at index 0 with an empty TagString and a delete button with no
             ' caption.
@@ -158,10 +160,11 @@ Public Class ComboTreeX
             ' While this flag is True, AddItem skips rewriting the file for each restored entry.
             ' It is reset below even when an exception was caught.
             defaultItemsGenerated = True
-            If fnfo.Exists Then Dim AllText = IO.File.ReadAllLines(FilePath, System.Text.Encoding.UTF8) : defaultItems.AddRange(AllText)
+            Dim restoreItems As New List(Of String)(defaultItems)
+            If fnfo.Exists Then restoreItems.AddRange(IO.File.ReadAllLines(FilePath, System.Text.Encoding.UTF8))
 
 
-            For Each itm In defaultItems
+            For Each itm In restoreItems
 
                 If String.IsNullOrEmpty(itm) Then Continue For
 
@@ -260,7 +263,7 @@ Public Class ComboTreeX
 
         Obj = TryCast(objB.Tag, DevComponents.AdvTree.Node) : If Obj Is Nothing Then Exit Sub
 
-        addedItems.Remove(Obj.Cells.Item(0).Text)
+        addedItems.Remove(Obj.Cells.Item(0).TagString)
 
         ComboTree1.Nodes.Remove(Obj)
 
