@@ -462,9 +462,10 @@ Public Class ip2countryHolder
 
     Public Shared Function ParseCSVFromText(sCsv As String) As List(Of String())
 
-        ' Splits only on Environment.NewLine. Text without that separator becomes a single line,
-        ' which is skipped as the header, so the result is an empty list.
-        Dim lines() As String = Split(sCsv, Environment.NewLine)
+        ' Splits on line feeds, with carriage return plus line feed counted as one break. Text
+        ' without a line break becomes a single line, which is skipped as the header, so the
+        ' result is an empty list.
+        Dim lines() As String = Split(sCsv.Replace(vbCrLf, vbLf), vbLf)
         Dim data As New List(Of String())
 
         For i = 1 To lines.Length - 1
