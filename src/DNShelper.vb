@@ -29,7 +29,7 @@ Public Class DnscryptResolverItem
     End Function
 End Class
 Public Class DnscryptResolversParser
-    Private mResolvers As List(Of DnscryptResolverItem)
+    Private mResolvers As New List(Of DnscryptResolverItem)
     Public ReadOnly Property DnscryptResolvers() As DnscryptResolverItem()
         Get
             Return mResolvers.ToArray
@@ -339,8 +339,8 @@ Public Class DNShelper
     End Function
     Public Shared Function is_Adapter_Using_ISP_DNS_Server(NetworkAdapterGUID As String) As Boolean
         Dim ret = GET_Adapter_DNS_Servers(NetworkAdapterGUID)
-        If String.IsNullOrEmpty(ret) Then Return False
-        Return True
+        If String.IsNullOrEmpty(ret) Then Return True
+        Return False
     End Function
     Public Shared Function GET_Adapter_DNS_Servers(NetworkAdapterGUID As String) As String
         Try
