@@ -53,7 +53,7 @@ Public Class DoYouSeeThisWindow
                 strWork = Global.A.e.HighLightString("Information to the Software:")
                 strWork = strWork & vbCrLf
                 strWork = strWork & vbCrLf & "If you write correct information then you should win %20 Number."
-                strWork = strWork & " second immediately than you should and continue the rank, will otherwise the winning property will revert to %70."
+                strWork = strWork & CounterX.ToString() & " second immediately than you should and continue the rank, will otherwise the winning property will revert to %70."
                 strWork = strWork & vbCrLf
                 strWork = strWork & vbCrLf & "For that reason you have to read the information of article and to be certain that the art written is correct." & Global.A.e.HighLightString(CheckBoxDonotShowAgain.Text) & "your information that will be written."
             End If
