@@ -37,12 +37,13 @@ Public Class FlagsOcx
             ' Only an empty list gets the ben.an entry with no image. Items added later show the
             ' country's display name and flag.
             If ComboBoxEx_.Items.Count < 1 Then
-                oComboItem_.Text = ben.an
-                oComboItem_.Image = Nothing
-            Else
-                oComboItem_.Text = RegionInfoD_.DisplayName
-                oComboItem_.Image = Me.GetFlag(RegionInfoD_.Name)
+                Dim oEmptyItem_ As New DevComponents.Editors.ComboItem
+                oEmptyItem_.Text = ben.an
+                oEmptyItem_.Image = Nothing
+                ComboBoxEx_.Items.Add(oEmptyItem_)
             End If
+            oComboItem_.Text = RegionInfoD_.DisplayName
+            oComboItem_.Image = Me.GetFlag(RegionInfoD_.Name)
 
             ComboBoxEx_.Items.Add(oComboItem_)
 
