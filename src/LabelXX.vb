@@ -118,9 +118,9 @@ Public Class LabelXX
                     ff.Controls.Add(rr)
 
                     Dim sbpgnb As New StringBuilder
-                    sbpgnb.AppendLine("<html><head><style type=""text/css"">")
+                    sbpgnb.AppendLine("<html><head><style type=""text/css""></style></head><body>")
                     sbpgnb.AppendLine(Me.documentTextValue)
-                    sbpgnb.AppendLine("</style></head><body></body></html>")
+                    sbpgnb.AppendLine("</body></html>")
                     rr._DocumentText = sbpgnb.ToString
 
                     Dim mXX As IWin32Window = Me.GetTopLevelWindow(Me)
