@@ -24,6 +24,10 @@ Public Class Devcomponent
     ''' Whitening amount for the Metro canvas colour.
     ''' </summary>
     Private Shared _WhitenColor As Byte = 245
+    ''' <summary>
+    ''' Tooltip components created by AddToolTip, kept per component so they stay alive.
+    ''' </summary>
+    Private Shared _ToolTips As New Dictionary(Of System.ComponentModel.IComponent, DevComponents.DotNetBar.SuperTooltip)
 
     Public Shared Sub MeClosing(ByRef frm As Form)
         ' On Error Resume Next lets each failed write be skipped while the following writes still
@@ -627,7 +631,7 @@ Public Class Devcomponent
 
     Public Shared Sub AddToolTip(ctl As System.ComponentModel.IComponent, BodyText As String, Optional HeaderText As String = "", Optional FooterText As String = "", Optional CustomSize As Size = Nothing, Optional BodyImage As Image = Nothing, Optional footerImage As Image = Nothing, Optional ShowTooltipImmediately As Boolean = False, Optional HoverDelayMultiplier As Integer = 1, Optional Clickable As Boolean = False)
         Try
-            Using newSuperToolTip = New DevComponents.DotNetBar.SuperTooltip()
+            Dim newSuperToolTip = New DevComponents.DotNetBar.SuperTooltip()
                 Dim superTooltipInfo3 = New DevComponents.DotNetBar.SuperTooltipInfo()
                 superTooltipInfo3.HeaderText = HeaderText
                 superTooltipInfo3.BodyText = BodyText
@@ -644,9 +648,27 @@ Public Class Devcomponent
                 newSuperToolTip.HoverDelayMultiplier = HoverDelayMultiplier
                 newSuperToolTip.ShowTooltipImmediately = ShowTooltipImmediately
                 newSuperToolTip.SetSuperTooltip(ctl, superTooltipInfo3)
-            End Using
+            Dim oldSuperToolTip As DevComponents.DotNetBar.SuperTooltip = Nothing
+            If _ToolTips.TryGetValue(ctl, oldSuperToolTip) Then
+                oldSuperToolTip.SetSuperTooltip(ctl, Nothing)
+                oldSuperToolTip.Dispose()
+            Else
+                ' Released with the component, so a closed form is not kept alive by the table.
+                AddHandler ctl.Disposed, AddressOf ReleaseToolTip
+            End If
+            _ToolTips(ctl) = newSuperToolTip
         Catch ex As Exception
         End Try
+    End Sub
+
+    Private Shared Sub ReleaseToolTip(sender As Object, e As EventArgs)
+        On Error Resume Next
+        Dim c As System.ComponentModel.IComponent = TryCast(sender, System.ComponentModel.IComponent)
+        Dim t As DevComponents.DotNetBar.SuperTooltip = Nothing
+        If c IsNot Nothing AndAlso _ToolTips.TryGetValue(c, t) Then
+            _ToolTips.Remove(c)
+            t.Dispose()
+        End If
     End Sub
 
     Private Shared Sub OpenlinkInDefultBrowser(e As Object, ByVal f As MarkupLinkClickEventArgs)
@@ -656,24 +678,28 @@ Public Class Devcomponent
 
     Public Shared Sub ChangeToolTip(ApplyCtl As Windows.Forms.Control, BodyText As String, Optional HeaderText As String = "", Optional FooterText As String = "", Optional CustomSize As Size = Nothing, Optional BodyImage As Image = Nothing, Optional footerImage As Image = Nothing)
         Try
-            Using newSuperToolTip = New DevComponents.DotNetBar.SuperTooltip()
+            Dim newSuperToolTip As DevComponents.DotNetBar.SuperTooltip = Nothing
+            If Not _ToolTips.TryGetValue(ApplyCtl, newSuperToolTip) Then Exit Sub
                 Dim superTooltipInfo3 = newSuperToolTip.GetSuperTooltip(ApplyCtl)
                 If superTooltipInfo3 IsNot Nothing Then
                     superTooltipInfo3.CustomSize = CustomSize
                     superTooltipInfo3.HeaderText = HeaderText
                     superTooltipInfo3.BodyText = BodyText
                     superTooltipInfo3.FooterText = FooterText
+                    newSuperToolTip.SetSuperTooltip(ApplyCtl, superTooltipInfo3)
                 End If
-            End Using
         Catch ex As Exception
         End Try
     End Sub
 
     Public Shared Sub RemoveToolTip(ApplyCtl As Windows.Forms.Control)
         Try
-            Using newSuperToolTip = New DevComponents.DotNetBar.SuperTooltip()
-                newSuperToolTip.SetSuperTooltip(ApplyCtl, Nothing)
-            End Using
+            Dim newSuperToolTip As DevComponents.DotNetBar.SuperTooltip = Nothing
+            If Not _ToolTips.TryGetValue(ApplyCtl, newSuperToolTip) Then Exit Sub
+            newSuperToolTip.SetSuperTooltip(ApplyCtl, Nothing)
+            _ToolTips.Remove(ApplyCtl)
+            RemoveHandler ApplyCtl.Disposed, AddressOf ReleaseToolTip
+            newSuperToolTip.Dispose()
         Catch ex As Exception
         End Try
     End Sub
