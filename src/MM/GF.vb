@@ -420,11 +420,11 @@ Partial Public Class GF
         Try
             Dim filename = Path.GetFileNameWithoutExtension(FileNameOrPath)
             If String.IsNullOrEmpty(filename) Then Return -1
-            If Not filename.EndsWith("_") Then Return -1
+            If Not filename.Contains("_") Then Return -1
 
             Dim firstIndex = filename.LastIndexOf("_"c) + 1 ' filename = a_b. firstindex=2
             If firstIndex < 0 Then Return -1
-            Dim lastUnderScoreIndex = filename.LastIndexOf("_"c)
+            Dim lastUnderScoreIndex = filename.Length
             If lastUnderScoreIndex <= firstIndex Then Return -1
             Dim lenn = lastUnderScoreIndex - firstIndex
             Dim possibleNum = filename.Substring(firstIndex, lenn)
