@@ -104,7 +104,7 @@ Public Class GZIPHelperClass
                 Dim key() As Byte = Kripto.CreateIVorKey(passWord_, Kripto.IV_KEY.Key, cryptoAlgo)
                 Dim iv() As Byte = Kripto.CreateIVorKey(passWord_, Kripto.IV_KEY.IV, cryptoAlgo)
                 Dim encryptor As ICryptoTransform = cryptoAlgo.CreateEncryptor(key, iv)
-                Using cryptoStream As New CryptoStream(compressed, encryptor, CryptoStreamMode.Write)
+                Using cryptoStream As New CryptoStream(compressed, encryptor, CryptoStreamMode.Write, True)
                     Using zs As New GZipStream(cryptoStream, CompressionMode.Compress, True)
                         While True
                             Dim i As Integer = uncompressed.Read(buffer, 0, buffer.Length)
@@ -215,7 +215,7 @@ Public Class GZIPHelperClass
                 Dim key() As Byte = Kripto.CreateIVorKey(passWord_, Kripto.IV_KEY.Key, cryptoAlgo)
                 Dim iv() As Byte = Kripto.CreateIVorKey(passWord_, Kripto.IV_KEY.IV, cryptoAlgo)
                 Dim decryptor As ICryptoTransform = cryptoAlgo.CreateDecryptor(key, iv)
-                Using cryptoStream As New CryptoStream(compressed, decryptor, CryptoStreamMode.Read)
+                Using cryptoStream As New CryptoStream(compressed, decryptor, CryptoStreamMode.Read, True)
                     Using zs As New GZipStream(cryptoStream, CompressionMode.Decompress)
                         While True
                             Dim i As Integer = zs.Read(buffer, 0, buffer.Length)
