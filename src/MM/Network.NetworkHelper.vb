@@ -196,7 +196,7 @@ Partial Public Class Network
         Public Shared Function GetActiveNetworkAdapters(AssumeActiveOnlyBytesReceivedGreaterThanZEORO As Boolean) As List(Of NetworkInterfaceEx)
             Dim lsActiveNics As New List(Of NetworkInterfaceEx)
             Try
-                Dim lsInterfaces As New SortedDictionary(Of Long, NetworkInterfaceEx)
+                Dim lsInterfaces As New SortedDictionary(Of Long, List(Of NetworkInterfaceEx))
                 Dim nics As Net.NetworkInformation.NetworkInterface() = Net.NetworkInformation.NetworkInterface.GetAllNetworkInterfaces()
                 For Each Nic In nics
                     If Nic.NetworkInterfaceType = Net.NetworkInformation.NetworkInterfaceType.Loopback Then
@@ -218,13 +218,13 @@ Partial Public Class Network
                             ' Keys are negated byte counts, so the ascending SortedDictionary
                             ' yields the busiest adapter first. Received counts of 5000 and 200
                             ' become -5000 and -200, which puts 5000 first.
-                            lsInterfaces.Add(-ipstats.BytesReceived, adapter)
+                            AddRanked(lsInterfaces, -ipstats.BytesReceived, adapter)
                         End If
                     Else
                         ' Without the flag, an adapter that has only sent bytes is kept as well.
                         ' It is still ranked by bytes received.
                         If ipstats.BytesReceived > 0 OrElse ipstats.BytesSent > 0 Then
-                            lsInterfaces.Add(-ipstats.BytesReceived, adapter)
+                            AddRanked(lsInterfaces, -ipstats.BytesReceived, adapter)
                         End If
                     End If
 
@@ -232,7 +232,7 @@ Partial Public Class Network
 
 
                 For Each k In lsInterfaces.Keys
-                    lsActiveNics.Add(lsInterfaces(k))
+                    lsActiveNics.AddRange(lsInterfaces(k))
                 Next
 
             Catch ex As Exception
@@ -240,6 +240,13 @@ Partial Public Class Network
 
             Return lsActiveNics
         End Function
+
+        Private Shared Sub AddRanked(d As SortedDictionary(Of Long, List(Of NetworkInterfaceEx)), key As Long, adapter As NetworkInterfaceEx)
+            If Not d.ContainsKey(key) Then
+                d.Add(key, New List(Of NetworkInterfaceEx))
+            End If
+            d(key).Add(adapter)
+        End Sub
 
         ''' <summary>
         ''' Only Ethernet and Wireless80211 adapters are returned, optionally only those that are
