@@ -80,7 +80,7 @@ Partial Public Class Network
 
 
     ''' <summary>
-    ''' Local IPv4 address the OS would use to reach the default adapter's first gateway. Any
+    ''' Local IPv4 address the OS would use to reach the default adapter's first IPv4 gateway. Any
     ''' failure, including an adapter with no gateway, gives IPAddress.None.
     ''' </summary>
     Public Shared Function GetCurrentDefaultNetwordIPaddress() As IPAddress
@@ -93,7 +93,7 @@ Partial Public Class Network
                 ' Connecting a datagram socket sends nothing. It only makes the OS pick a route
                 ' and a local address, which LocalEndPoint then reports. The port given is the
                 ' remote port and does not need to be open.
-                udpSocket.Connect(GetCurrentDefaultNetworkAdapter().GetIPProperties().GatewayAddresses.Item(0).Address, localPort)
+                udpSocket.Connect(GetCurrentDefaultNetworkAdapter().GetIPProperties().GatewayAddresses.FirstOrDefault(Function(g) g.Address.AddressFamily = AddressFamily.InterNetwork).Address, localPort)
 
                 Dim myEndPoint As IPEndPoint = TryCast(udpSocket.LocalEndPoint, IPEndPoint)
                 Return myEndPoint.Address
@@ -123,6 +123,8 @@ Partial Public Class Network
                 Try
                     If Nic.OperationalStatus = Net.NetworkInformation.OperationalStatus.Up AndAlso Nic.NetworkInterfaceType <> Net.NetworkInformation.NetworkInterfaceType.Loopback Then
                         If defaultNetworkAdapter Is Nothing Then
+                            ' Reading the index first skips an adapter without IPv4 properties.
+                            Dim ipv4Index As Integer = Nic.GetIPProperties().GetIPv4Properties().Index
                             defaultNetworkAdapter = Nic
                         Else
                             ' An adapter without IPv4 properties throws here and is skipped by the
