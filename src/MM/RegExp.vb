@@ -146,8 +146,7 @@ Partial Public Class RegExp
         Try
             If onlyValidIPaddressAndPortRegex Is Nothing Then
                 onlyValidIPaddressAndPortRegex = New Regex(
-                    "IP-address with port is not stored in this string! 
-" & Vars.U_CHECK,
+                    Vars.U_CHECK,
                     RegexOptions.Compiled)
             End If
             ' Any exception, including a pattern that fails to parse, yields False.
