@@ -97,13 +97,18 @@ Namespace MM
                 End If
 
                 registeredValue = Convert.ToInt32(rootKey.GetValue("Start", -1))
-                defaultValue = Convert.ToInt32(rootKey.GetValue("DefaultValue", 0))
+                defaultValue = Convert.ToInt32(rootKey.GetValue("DelayedAutostart", 0))
 
                 ' if value is -1, value not found, service does not exists
                 If registeredValue = -1 Then
 
                     Return SvcStartMode.Failed
                 End If
+
+                If registeredValue < SvcStartMode.Automatic Then
+                    Return SvcStartMode.Undefinied
+                End If
+                If registeredValue <> SvcStartMode.Automatic Then defaultValue = 0
 
                 Return DirectCast([Enum].Parse(GetType(SvcStartMode), (registeredValue - defaultValue).ToString()), SvcStartMode)
 
@@ -122,17 +127,19 @@ Namespace MM
 
 
         Public Shared Function GetServiceStatus(ByVal serviceName As String) As ServiceProcess.ServiceControllerStatus
-            Dim result As New ServiceProcess.ServiceController(serviceName)
-            Return result.Status
+            Using result As New ServiceProcess.ServiceController(serviceName)
+                Return result.Status
+            End Using
         End Function
 
         'Starts a service
         'name: Name of the service
         Public Shared Sub StartService(ByVal serviceName As String)
             If (GF.IsAdmin = True) Then
-                Dim serviceController As New ServiceProcess.ServiceController(serviceName)
-                Services.SetServiceStartMode(serviceController, ServiceProcess.ServiceStartMode.Automatic)
-                serviceController.Start()
+                Using serviceController As New ServiceProcess.ServiceController(serviceName)
+                    Services.SetServiceStartMode(serviceController, ServiceProcess.ServiceStartMode.Automatic)
+                    serviceController.Start()
+                End Using
             Else
                 If serviceName IsNot Nothing Then serviceName = serviceName.Replace("""", String.Empty)
                 Dim arguments As String = String.Format("start ""{0}""", serviceName)
@@ -169,8 +176,9 @@ Namespace MM
         End Sub
 
         Public Shared Sub StopService(ByVal serviceName As String)
-            Dim serviceController As New ServiceProcess.ServiceController(serviceName)
-            serviceController.Stop()
+            Using serviceController As New ServiceProcess.ServiceController(serviceName)
+                serviceController.Stop()
+            End Using
 
         End Sub
     End Class

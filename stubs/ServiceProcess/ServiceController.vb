@@ -23,6 +23,7 @@ Namespace System.ServiceProcess
     End Enum
 
     Public Class ServiceController
+        Inherits ComponentModel.Component
         ' Service names are case-insensitive, as on Windows.
         Private Shared ReadOnly States As New Dictionary(Of String, ServiceControllerStatus)(StringComparer.OrdinalIgnoreCase) From {
             {"Winmgmt", ServiceControllerStatus.Running}, {"RasMan", ServiceControllerStatus.Running},
