@@ -53,7 +53,6 @@ Namespace MM.Updater
 
 
             Catch ex As Exception
-                RaiseEvent Completed(Me, Nothing)
                 Me._isCompleted = True
                 RaiseEvent Completed(Me, Nothing)
 
