@@ -26,7 +26,7 @@ Partial Public Class MacAddressInputBox
                 If k < tokens Then
                     ' Builds the mask as six copies of the group mask joined by five separator
                     ' literals, with no trailing separator.
-                    maskText = maskText & hexChars & separatorChar
+                    maskText = maskText & hexChars & "\" & separatorChar
                 Else
                     maskText &= hexChars
                 End If
