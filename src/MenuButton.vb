@@ -88,14 +88,18 @@ Public Class MenuButton
         If Me.DesignMode = True Then Exit Sub
 
         If Me.imageValue Is Nothing Then
+            Dim oldBm As Image = MyBase.Image
             MyBase.Image = Nothing
+            If oldBm Is Nothing = False Then oldBm.Dispose()
             Exit Sub
         End If
 
         Dim bm As New Bitmap(imageValue.Width, imageValue.Height)
         Using g As Graphics = Graphics.FromImage(bm)
             g.Clear(Color.Transparent)
+            Dim oldBm As Image = MyBase.Image
             MyBase.Image = bm
+            If oldBm Is Nothing = False Then oldBm.Dispose()
         End Using
     End Sub
     ''' <summary>
@@ -160,7 +164,7 @@ Public Class MenuButton
                 sValX = Me.Width - imageValue.Width - sValMarginLeft
 
             ElseIf sValImageAligns = ContentAlignment.TopCenter Then
-                sValY = Me.Padding.Top - sValMarginLeft
+                sValY = Me.Padding.Top + sValMarginLeft
                 sValX = CInt(Me.Width - imageValue.Width) \ 2
             ElseIf sValImageAligns = ContentAlignment.TopLeft Then
                 sValY = sValMarginLeft
