@@ -92,6 +92,7 @@ Public Class Privoxy
     Dim privoxyActionTemplateFull As String = UIBlackAndWhiteList.BlankString
 
     Private m_forceHTTPS As Boolean = False
+    Private actionFileExtracted As Boolean = False
     Private privoxyProcess As Process = Nothing
     Private m_privoxySettings As String = UIBlackAndWhiteList.BlankString
     Private m_error As Exception = Nothing
@@ -129,10 +130,14 @@ Public Class Privoxy
         privoxyActionFull = privoxyDir & UIBlackAndWhiteList.privoxy_actionFile
         privoxyActionTemplateFull = privoxyDir & UIBlackAndWhiteList.privoxy_actionFileOriginal
 
-        ' File.Move fails when the destination exists, so any older template is deleted first. The
-        ' shipped action file then becomes the template.
-        If IO.File.Exists(privoxyActionTemplateFull) Then MM.GF.DeleteFile(privoxyActionTemplateFull, True)
-        IO.File.Move(privoxyActionFull, privoxyActionTemplateFull)
+        ' An existing template is replaced only after a fresh extraction, because otherwise the
+        ' action file may hold lines written by WriteActionFile. File.Move fails when the
+        ' destination exists, so any older template is deleted first. The shipped action file
+        ' then becomes the template.
+        If actionFileExtracted OrElse Not IO.File.Exists(privoxyActionTemplateFull) Then
+            If IO.File.Exists(privoxyActionTemplateFull) Then MM.GF.DeleteFile(privoxyActionTemplateFull, True)
+            IO.File.Move(privoxyActionFull, privoxyActionTemplateFull)
+        End If
         WriteActionFile()
     End Sub
 
@@ -171,6 +176,7 @@ Public Class Privoxy
     End Sub
 
     Private Sub RunPrivoxy(state As Object)
+        Dim proc As Process = Nothing
         Try
             Dim sb As New StringBuilder
             sb.AppendLine(String.Format(UIBlackAndWhiteList.privoxy_listenAddress, m_privoxyPort))
@@ -185,23 +191,27 @@ Public Class Privoxy
                 fs.Flush(True)
             End Using
             MM.GF.Delay(1000)
-            privoxyProcess = New Process
-            With privoxyProcess.StartInfo
+            proc = New Process
+            With proc.StartInfo
                 .FileName = privoxyPath
                 .UseShellExecute = True
                 .WindowStyle = ProcessWindowStyle.Minimized
                 .WorkingDirectory = privoxyDir
             End With
-            privoxyProcess.Start()
+            privoxyProcess = proc
+            proc.Start()
             ' Blocks the pool thread until Privoxy exits. A normal exit raises PrivoxyHasExited
-            ' only if StopPrivoxy was not called. A failure sets Error and always raises it.
-            privoxyProcess.WaitForExit()
-            If Not isStopped Then
+            ' only if StopPrivoxy was not called and no newer process replaced this one. A failure
+            ' of the current process sets Error and raises it.
+            proc.WaitForExit()
+            If Not isStopped AndAlso privoxyProcess Is proc Then
                 RaiseEvent PrivoxyHasExited(Me, New EventArgs())
             End If
         Catch ex As Exception
-            m_error = ex
-            RaiseEvent PrivoxyHasExited(Me, New EventArgs())
+            If proc Is Nothing OrElse privoxyProcess Is proc Then
+                m_error = ex
+                RaiseEvent PrivoxyHasExited(Me, New EventArgs())
+            End If
         End Try
     End Sub
 
@@ -219,13 +229,14 @@ Public Class Privoxy
     End Sub
 
     Private Sub KillPrivoxyProcess()
+        Dim p As Process = privoxyProcess
+        privoxyProcess = Nothing
         KillProcessCommandLine()
         Try
-            If privoxyProcess IsNot Nothing AndAlso Not privoxyProcess.HasExited Then
-                TrayIconBuster.RemoveIconFromSystemTray(privoxyProcess)
-                privoxyProcess.Kill()
-                privoxyProcess.Dispose()
-                privoxyProcess = Nothing
+            If p IsNot Nothing AndAlso Not p.HasExited Then
+                TrayIconBuster.RemoveIconFromSystemTray(p)
+                p.Kill()
+                p.Dispose()
             End If
         Catch ex As Exception
 
@@ -251,6 +262,8 @@ Public Class Privoxy
                     End If
                 Catch ex As Exception
 
+                Finally
+                    p.Dispose()
                 End Try
             Next
         Catch ex As Exception
@@ -268,6 +281,7 @@ Public Class Privoxy
         Try
             If Not IO.File.Exists(privoxyPath) OrElse mustExtract Then
                 MM.ProcessH.ExtractWith7za(zipCurentApp, MM.GF.GetApplicationRoamingFolder() & UIBlackAndWhiteList.privoxyDir, False)
+                actionFileExtracted = True
                 mustExtract = False
                 ' Saved as False only after extraction returns without throwing.
                 AppSettingsH.SaveSettingValue(UIBlackAndWhiteList.RegistryAppName, UIBlackAndWhiteList.RegistrySectionPrivoxy, UIBlackAndWhiteList.RegistryKeyPrivoxyExtract & MM.GF.GetApplicationVersion(), mustExtract.ToString())
