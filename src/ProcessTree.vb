@@ -56,7 +56,8 @@ Public Class ProcessTree
     Private Sub checkChildrenEnabled1()
         On Error Resume Next
         For Each nn As Node In AdvTree1.Nodes
-            nn.Enabled = Enabled
+            Dim ph As ProcessHolder = TryCast(nn.Tag, ProcessHolder)
+            nn.Enabled = Enabled AndAlso Not (DisableCurrentProcess AndAlso ph IsNot Nothing AndAlso String.CompareOrdinal(ph.ProcessName, System.Diagnostics.Process.GetCurrentProcess.ProcessName) = 0)
         Next
     End Sub
 
@@ -238,7 +239,7 @@ Public Class ProcessTree
                         If Not x.IsUserProcess Then Continue For
                         If String.IsNullOrEmpty(x.Path) Then Continue For
                         Dim ph As New ProcessHolder With {.ProcessName = x.ProcessName, .img = x.Icon, .path = x.Path}
-                        If Not Me.knownProcesses.Contains(ph) Then
+                        If Not Me.knownProcesses.Contains(ph) AndAlso Not Me.knownProcesses.Contains(New ProcessHolder With {.ProcessName = x.ProcessName}) Then
                             Me.knownProcesses.Add(ph)
                             Me.AddNode(ph, False)
                         End If
