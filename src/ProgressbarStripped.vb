@@ -101,11 +101,12 @@ Public Class ProgressbarStripped
 
     Private Sub _runThread()
         Try
-            ' Only one loop runs at a time; the worker sets this flag itself.
+            ' Only one loop runs at a time; this flag is set before the worker is queued.
             If (_threadIsrunning) Then Exit Sub
             If (_isComponetLoadedSuccess) Then
                 If (_framesList IsNot Nothing) Then
                     If (_framesList.Count > 0) Then
+                        _threadIsrunning = True
                         System.Threading.ThreadPool.QueueUserWorkItem(New System.Threading.WaitCallback(AddressOf _MTrunning))
                     End If
                 End If
@@ -186,8 +187,18 @@ Public Class ProgressbarStripped
 
 #Region "Componets events"
 
+    Private Sub componentdisposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If (_framesList IsNot Nothing) Then
+            For Each _f As Bitmap In _framesList
+                _f.Dispose()
+            Next
+        End If
+        If (_BackgroundLoadedImage IsNot Nothing) Then _BackgroundLoadedImage.Dispose()
+    End Sub
     Private Sub Componentvisible(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.HandleCreated
         _canRun = True
+        _StopThread = False
+        If (m_isRunning) Then Me._runThread()
     End Sub
     Private Sub Componentnotvisible(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.HandleDestroyed
         _canRun = False
@@ -264,11 +275,15 @@ Public Class ProgressbarStripped
             ' Each scheme is stored as five base64 pieces joined in order; any decode or image
             ' failure lands in the outer Catch.
             Dim _maindata() As Byte = System.Convert.FromBase64String(_base64.ToString)
+            Dim _oldImage As Bitmap = Me._BackgroundLoadedImage
+            Dim _oldFrames As List(Of Bitmap) = Me._framesList
             Using ms As New System.IO.MemoryStream
                 ms.Write(_maindata, 0, _maindata.Length)
                 ' Rewind after writing so FromStream reads the image from its first byte.
                 ms.Seek(0, 0)
-                Me._BackgroundLoadedImage = System.Drawing.Image.FromStream(ms, True)
+                Using _img As System.Drawing.Image = System.Drawing.Image.FromStream(ms, True)
+                    Me._BackgroundLoadedImage = New Bitmap(_img)
+                End Using
             End Using
 
             ' load the frames
@@ -287,6 +302,12 @@ Public Class ProgressbarStripped
                 Me.BackgroundImage = Me._framesList(Me._CurrentIndex)
             Catch ex As Exception
             End Try
+            If (_oldFrames IsNot Nothing) Then
+                For Each _f As Bitmap In _oldFrames
+                    If (_f IsNot Me.BackgroundImage) Then _f.Dispose()
+                Next
+            End If
+            If (_oldImage IsNot Nothing) Then _oldImage.Dispose()
 
         Catch ex As Exception
             ' With no frames list, _runThread never queues the loop and _callAnimation only
