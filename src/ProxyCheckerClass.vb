@@ -397,7 +397,7 @@ Public Class ProxyCheckerClass
                 PSC.ProxyTesterExePath = _ProxyTesterExePath
                 Dim proxyCH_type As ProxyCheckerSingleClass.ProxyCheckType = DetermineBestProxyCheckType_PerProxy(proxyItem)
 
-                PSC.ServerUpChekingCount = 1
+                PSC.ServerUpChekingCount = _ServerUpChekingCount
                 PSC.CheckProxy(proxyItem, xTimeOut4Check, _UseProxyTesterExe, proxyCH_type, xRequiredCountryCode)
 
                 proxyJobs.Add(PSC)
@@ -415,7 +415,7 @@ Public Class ProxyCheckerClass
 
                 If _isCancelledRequested Then Exit For
 
-                If AllProxyCheckerJobs.Count >= MaxJobCount Then Exit For
+                If proxyJobs.Count >= MaxJobCount Then Exit For
 
             Next
 
@@ -532,6 +532,8 @@ Public Class ProxyCheckerClass
                     End If
                 Catch ex As Exception
 
+                Finally
+                    prc.Dispose()
                 End Try
             Next
         Catch ex As Exception
@@ -555,6 +557,8 @@ Public Class ProxyCheckerClass
                     End If
                 Catch ex As Exception
 
+                Finally
+                    prc.Dispose()
                 End Try
             Next
         Catch ex As Exception
