@@ -501,7 +501,7 @@ Public Class ProxyCheckerSingleClass
             End If
 
             ' http checking.
-            If _ProxyChekingType = ProxyCheckType.Normal Then
+            If _ProxyChekingType = ProxyCheckType.Normal OrElse _ProxyChekingType = ProxyCheckType.Automatic Then
 
                 ' Uses the stored type as it is, so no protocol detection happens in Normal mode.
                 proxyWasFine = CurlCheckProxy(localProxyItem.IPaddress, localProxyItem.Port, _
@@ -992,9 +992,9 @@ l1:
 #Region "CURL__CheckNumberOfLinksForCustomURL"
 
     ''' <summary>
-    ''' Counts the non-empty pieces left after splitting the page text and its collected links on
-    ''' the host name of the custom URL. For example, with host "x.com" and text "x.com/a" newline
-    ''' "x.com/b", the split gives "", "/a", "/b", and dropping the empty piece leaves 2. It returns
+    ''' Counts the occurrences of the host name of the custom URL in the page text and its collected
+    ''' links, as the pieces left after splitting on it, minus one. For example, with host "x.com" and text "x.com/a" newline
+    ''' "x.com/b", the split gives "", "/a", "/b", and three pieces minus one leaves 2. It returns
     ''' 0 when the host name is empty or anything throws.
     ''' </summary>
     Private Shared Function CURL__CheckNumberOfLinksForCustomURL(ByVal url As String, ByVal fullStringDownloaded As String) As Integer
@@ -1027,9 +1027,8 @@ l1:
 
             Dim masterstring As String = t2.ToString
 
-            ' Splitting on the host name counts its occurrences, minus any that leave an empty
-            ' piece.
-            Return masterstring.Split(New String() {tdomain}, StringSplitOptions.RemoveEmptyEntries).Count
+            ' Splitting on the host name gives one more piece than it has occurrences.
+            Return masterstring.Split(New String() {tdomain}, StringSplitOptions.None).Length - 1
 
         Catch ex As Exception
         End Try
