@@ -57,7 +57,7 @@ Public Class ProxyFileHelperClass
         Dim x1() As Byte = System.Text.Encoding.UTF8.GetBytes(s0)
         Dim x2() As Byte = MM.GF.gZipCompress(x1)
         Dim bEnc() As Byte = MM.Kripto.EncryptByteArray(x2, p_y, MM.Kripto.SymmetricAlgorithms.RijndaelManagedi)
-        MM.GF.ClearReadOnlyProperty4File(xFiOrg)
+        MM.GF.ClearReadOnlyProperty4File(fName)
         Application.DoEvents()
         IO.File.WriteAllBytes(fName, bEnc)
     End Sub
@@ -78,7 +78,7 @@ Public Class ProxyFileHelperClass
         Dim x1() As Byte = System.Text.Encoding.UTF8.GetBytes(s0)
         Dim x2() As Byte = MM.GF.gZipCompress(x1)
         Dim bEnc() As Byte = MM.Kripto.EncryptByteArray(x2, p_y, MM.Kripto.SymmetricAlgorithms.RijndaelManagedi)
-        MM.GF.ClearReadOnlyProperty4File(xFiOrg)
+        MM.GF.ClearReadOnlyProperty4File(fName)
         Application.DoEvents()
         IO.File.WriteAllBytes(fName, bEnc)
     End Sub
@@ -97,8 +97,9 @@ Public Class ProxyFileHelperClass
             ' the readers open.
             Dim Pfile As String = xFiOrg & ".DEF"
             IO.File.WriteAllBytes(Pfile, bEnc)
+            Dim writeFailed As Boolean = (Err.Number <> 0)
             Application.DoEvents()
-            If deleteOriginalFile Then
+            If deleteOriginalFile AndAlso Not writeFailed Then
                 ' File.Delete fails on a read-only file, so the attribute is cleared first.
                 MM.GF.ClearReadOnlyProperty4File(xFiOrg)
                 Application.DoEvents()
