@@ -428,11 +428,12 @@ Public Class ProxyHubLocalProxy
             res = True
         Else
             Dim Proc As Process = Process.GetProcessById(p)
+            Dim parentProc As Process = Nothing
+            Try
             Dim procNames As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
             For Each item In SelectedProcesses
                 procNames.Add(item.ProcessName)
             Next
-            Dim parentProc As Process = Nothing
             ' Failing to read the parent is tolerated. parentProc stays Nothing, and only the
             ' process's own name is checked.
             Try
@@ -465,6 +466,10 @@ Public Class ProxyHubLocalProxy
                     End If
                 End If
             End If
+            Finally
+                If parentProc IsNot Nothing Then parentProc.Dispose()
+                Proc.Dispose()
+            End Try
 
         End If
 
