@@ -176,7 +176,7 @@ Public Class ProxyItem
     End Function
 
     Public Overrides Function GetHashCode() As Integer
-        Return FullAddress.GetHashCode()
+        Return StringComparer.OrdinalIgnoreCase.GetHashCode(FullAddress)
     End Function
 
     Public Property Country As String
