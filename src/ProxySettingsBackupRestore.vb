@@ -83,9 +83,10 @@ Public Class ProxySettingsBackupRestore
         End Try
     End Function
     ''' <summary>
-    ''' Restore and SetNoProxy both finish by calling BackUpProxySettingsToMemory, which clears and
-    ''' refills LocalList. After that the snapshot holds the state just applied, not the earlier
-    ''' one. Restore runs the loop over LocalList to the end before that call, so the refill never
+    ''' Restore finishes by calling BackUpProxySettingsToMemory, which clears and refills
+    ''' LocalList. After that the snapshot holds the state just applied, not the earlier one.
+    ''' SetNoProxy leaves LocalList and its entries as they were, so a later restore applies the
+    ''' earlier state. Restore runs the loop over LocalList to the end before that call, so the refill never
     ''' changes a list that is still being looped over.
     ''' </summary>
     Private Shared Sub Restore(ByVal _BackupList As List(Of ConnectionSettings))
@@ -107,24 +108,25 @@ Public Class ProxySettingsBackupRestore
     End Sub
     Private Shared Sub SetNoProxy(ByVal _BackupList As List(Of ConnectionSettings))
         For Each c In _BackupList
+            Dim blank As ConnectionSettings = c
             Try
                 If c.Settings IsNot Nothing Then
                     c.Settings.Reset2NoProxy(c.ConnectionName)
                 End If
                 ' The blanking is inside the same Try and comes after Reset2NoProxy. If
-                ' Reset2NoProxy throws, the old values stay in the fields and
+                ' Reset2NoProxy throws, the entry's own values are used and
                 ' SetEnvironmentVariables writes them back.
-                c.EnvironmentProxyNO = misc.Empty
-                c.EnvironmentProxyALL = misc.Empty
-                c.EnvironmentProxyHttp = misc.Empty
-                c.EnvironmentProxyHttps = misc.Empty
+                blank = New ConnectionSettings()
+                blank.EnvironmentProxyNO = misc.Empty
+                blank.EnvironmentProxyALL = misc.Empty
+                blank.EnvironmentProxyHttp = misc.Empty
+                blank.EnvironmentProxyHttps = misc.Empty
             Catch
             End Try
             If String.IsNullOrEmpty(c.ConnectionName) Then
-                c.SetEnvironmentVariables()
+                blank.SetEnvironmentVariables()
             End If
         Next
-        BackUpProxySettingsToMemory()
     End Sub
     Public Shared Sub DeleteBackupFiles()
         GF.DeleteFile(BackupFilePath, True)
