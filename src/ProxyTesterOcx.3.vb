@@ -135,6 +135,7 @@ Partial Public Class ProxyTesterOcx
         ' tooltips below build on these captions, so these assignments must stay above them.
         RadioChekingTypeNromal.Text = "NORMAL"
         RadioChekingTypeFull.Text = MM.Localization.GetLocalString("Full", ResName, Nothing)
+        GroupFilter.Text = MM.Localization.GetLocalString("Proxy Filter", ResName, Nothing)
         Dim SuggestionTip As String = ""
         'RadioChekingTypeRapid, RadioChekingTypeNromal, RadioChekingTypeFull
         If isTRR Then
@@ -142,8 +143,7 @@ Partial Public Class ProxyTesterOcx
             Msg = Msg & "<br/>"
             Msg = Msg & "Sadece ihtiyaç duyduğunuz proksileri test ederek zaman kazanabilirsiniz. "
             ' This embeds GroupFilter.Text as it is at this moment. The localized "Proxy
-            ' Filter" caption is assigned further down, so the tip holds the text the group
-            ' had before that.
+            ' Filter" caption is assigned above, so the tip holds the caption the user sees.
             Msg = Msg & A.Bold(GroupFilter.Text) & " bölümünü kullanın. "
             Msg = Msg & "<br/>"
             Msg = Msg & "Örneğin; IP adresinizi gizlemek istiyorsanız sadece <b>Elit ve Anonim</b> proksi türlerini seçin. "
