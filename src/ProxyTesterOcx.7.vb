@@ -546,7 +546,7 @@ Partial Public Class ProxyTesterOcx
 
     Private Sub TestSelected()
         On Error Resume Next
-        If VirtualSuperGridX1.PrimaryGrid.SelectedRowCount > 0 And ProxyChecker IsNot Nothing Then
+        If VirtualSuperGridX1.PrimaryGrid.SelectedRowCount < 1 Then
             Dim msg As String = Localization.GetLocalString("First, Select proxy or proxies from the list", ResName, Nothing)
             ShowAlert(HtmlFont(msg, Color.Empty, "+2", "courier new"), AlertCustom.msgTypeEnum.MsgExclamation, True, 10, LocationNew.BottomCenter)
             Exit Sub
