@@ -292,6 +292,7 @@ ExitFromFunction:
                                         End Sub))
         Else
             If Not CircularProgress1.IsRunning Then CircularProgress1.IsRunning = True
+            UpdateProxyValues(p)
         End If
     End Sub
 
@@ -315,9 +316,9 @@ ExitFromFunction:
     Private Sub ProxyChecker_Failed(sender As Object, ex As Exception)
         On Error Resume Next
         Me.CircularProgress1.IsRunning = False
+        disposeProxyChecker()
         ProxyChecker = Nothing
         enDisButtons()
-        disposeProxyChecker()
         WaitHide()
         msg_(GetErrorHTML(ex.Message, Color.DarkRed, "+2"), AlertCustom.msgTypeEnum.MsgError, True, 10, LocationNew.BotomRight)
         Application.DoEvents()
@@ -328,9 +329,9 @@ ExitFromFunction:
     Private Sub ProxyChecker_Canceled(sender As Object, e As EventArgs)
         On Error Resume Next
         Me.CircularProgress1.IsRunning = False
+        disposeProxyChecker()
         ProxyChecker = Nothing
         enDisButtons()
-        disposeProxyChecker()
         WaitHide()
         KillRemainingProxyTesterProcesses()
         ArrangeUserWorkingProxy()
