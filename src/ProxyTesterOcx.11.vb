@@ -173,8 +173,7 @@ Partial Public Class ProxyTesterOcx
         IO.File.WriteAllText(path, sb.ToString)
     End Sub
 
-    ''' <summary>The list update's summary. The caller leaves its count placeholders unfilled (the
-    ''' counts stay in the worker), so the lines holding them are left out.</summary>
+    ''' <summary>The list update's summary; a line still holding a count placeholder is left out.</summary>
     Private Sub WarnUserAutoUpdate(text As String)
         text = String.Join("<br/>", text.Split({vbCrLf}, StringSplitOptions.None).Where(Function(l) Not l.Contains("{")))
         msg_(HighLight(text, Color.DarkBlue, "+2"), AlertCustom.msgTypeEnum.MsgInfo, True, 10, LocationNew.BotomRight)

@@ -73,6 +73,7 @@ Partial Public Class ProxyTesterOcx
                                                               Dim UserInformedText As String = ""
                                                               Dim UserInformedNumNewProxy As Integer = 0
                                                               Dim UserInformedNumUpdatedProxy As Integer = 0
+                                                              Dim hadError As Boolean = False
                                                               Try
                                                                   isAutoUpdate = isNewProxyListFromUserVersionAvailable() 'users list updates are considered auto updates
 
@@ -121,16 +122,17 @@ Partial Public Class ProxyTesterOcx
                                                                   ' the users list.
                                                                   Dim isAutoUpdate_2 As Boolean = isNewProxyListVersionAvailable() 'developer's list updates
                                                                   If isAutoUpdate_2 Then
+                                                                      Dim tempx As String = ""
                                                                       Try
                                                                           ' download file to temp then parse the xml, then compare item with favs, and add if not exists
-                                                                          Dim tempx As String = System.IO.Path.GetTempFileName()
+                                                                          tempx = System.IO.Path.GetTempFileName()
                                                                           If ProxyFileHelperClass.DownloadWorkingProxyList(tempx) Then
                                                                               ProxyFileHelperClass.ChagePasswrd(tempx)
                                                                               Dim UnEnc As String = ""
                                                                               If System.IO.File.Exists(tempx) Then
                                                                                   UnEnc = ProxyFileHelperClass.XMLiDeSifrele(tempx)
                                                                                   Dim prxListTemp As ProxyItemsClass = MM.XMLx.DeserializeFromXMLString(Of ProxyItemsClass)(UnEnc)
-                                                                                  FoundedProxiesItems.Version = prxListTemp.Version
+                                                                                  If Not prxListTemp Is Nothing Then FoundedProxiesItems.Version = prxListTemp.Version
 
                                                                                   If Not prxListTemp Is Nothing Then
                                                                                       If Not prxListTemp.ProxiesItems Is Nothing Then
@@ -165,6 +167,11 @@ Partial Public Class ProxyTesterOcx
                                                                           End If
                                                                       Catch ex As Exception
 
+                                                                      Finally
+                                                                          Try
+                                                                              If Not String.IsNullOrEmpty(tempx) Then System.IO.File.Delete(tempx)
+                                                                          Catch
+                                                                          End Try
                                                                       End Try
                                                                   End If
 
@@ -219,8 +226,8 @@ Partial Public Class ProxyTesterOcx
                                                                                     End Try
                                                                                 End Sub)
 
-                                                                      ' The text keeps its {0} and {1} placeholders. It is
-                                                                      ' passed to WarnUserAutoUpdate unformatted.
+                                                                      ' The {0} and {1} placeholders are filled with the
+                                                                      ' new and updated counts before WarnUserAutoUpdate.
                                                                       UserInformedText = ""
                                                                       If Localization.CurrentLanguage_is_Turkish Then
                                                                           UserInformedText &= "{0} Yeni Proxy" & vbCrLf
@@ -232,12 +239,13 @@ Partial Public Class ProxyTesterOcx
                                                                           UserInformedText &= vbCrLf & "Proxy List has been updated."
                                                                       End If
 
-                                                                      Me.Invoke(Sub() WarnUserAutoUpdate(UserInformedText))
+                                                                      Me.Invoke(Sub() WarnUserAutoUpdate(String.Format(UserInformedText, UserInformedNumNewProxy, UserInformedNumUpdatedProxy)))
 
                                                                   Else
                                                                   End If
 
                                                               Catch ex As Exception
+                                                                  hadError = True
 
                                                                   Try
                                                                       Me.Invoke(Sub()
@@ -259,7 +267,7 @@ Partial Public Class ProxyTesterOcx
                                                                       Me.Invoke(Sub()
                                                                                     Try
                                                                                         enDisButtons()
-                                                                                        WaitHide()
+                                                                                        If Not hadError Then WaitHide()
                                                                                     Catch ex As Exception
 
                                                                                     End Try
@@ -379,6 +387,7 @@ Partial Public Class ProxyTesterOcx
             PleaseWaitOcx1.ProgressBarItem.ProgressType = eProgressItemType.Marquee
             PleaseWaitOcx1.BringToFront()
             PleaseWaitOcx1.btnCancel.Visible = ShowCancelButton
+            RemoveHandler PleaseWaitOcx1.btnCancel.Click, AddressOf PleaseWaitOcx1_btnCancel_click
             AddHandler PleaseWaitOcx1.btnCancel.Click, AddressOf PleaseWaitOcx1_btnCancel_click
         End If
         Application.DoEvents()
