@@ -111,8 +111,8 @@ Public Class Requirements
         ''' </summary>
         ''' <returns> True is operation performed without error, and False if the Exception arisen.</returns>
         Public Shared Function SetAvailable() As Boolean
-            ' Both helpers swallow their own exceptions, so this returns True even when
-            ' nothing was changed; call Available to confirm.
+            ' The netsh helper swallows its own exceptions; a failed registry write
+            ' is passed on and returns False.
             Try
                 ' With a single argument, VB picks the overload without the optional
                 ' parameter, so this runs the netsh helper and not the registry helper.
@@ -159,7 +159,7 @@ Public Class Requirements
             Try
                 Dim keyword As String = "System\CurrentControlSet\Services\Tcpip\Parameters"
                 ' Opening for write under HKLM needs administrator rights; if it fails, or the
-                ' key is missing, the exception is swallowed and nothing is written.
+                ' key is missing, the exception is passed to the caller and nothing is written.
                 Using Key As RegistryKey = Registry.LocalMachine.OpenSubKey(keyword, True)
                     If Disable = False Then
                         Key.SetValue("MaxUserPort", value, RegistryValueKind.DWord)
@@ -174,7 +174,7 @@ Public Class Requirements
                 End Using
 
             Catch ex As Exception
-
+                Throw
 
             End Try
         End Sub
@@ -214,9 +214,9 @@ Public Class Requirements
             End If
             Dim CodeString As String = ""
             If String.CompareOrdinal(dwValueString, "string") = 0 Then
-                CodeString = String.Format("@=""{0}""", dwValue)
+                CodeString = String.Format("""{0}""", dwValue)
             Else
-                CodeString = String.Format("@={0}", dwValue)
+                CodeString = dwValue.ToString("x8")
             End If
             With New StringBuilder
                 .AppendFormat("-  {0}", Title).AppendLine()
@@ -312,9 +312,9 @@ Public Class Requirements
                 End If
                 Dim CodeString As String = ""
                 If String.CompareOrdinal(dwValueString, "string") = 0 Then
-                    CodeString = String.Format("@=""{0}""", dwValue)
+                    CodeString = String.Format("""{0}""", dwValue)
                 Else
-                    CodeString = String.Format("@={0}", dwValue)
+                    CodeString = dwValue.ToString("x8")
                 End If
                 With New StringBuilder
                     .AppendFormat("-  {0}", Title).AppendLine()
@@ -733,8 +733,8 @@ Public Class MainStyleManager
     Public Shared BackColor_, BorderColor As Integer
 
     ''' <summary>
-    ''' Created on first use and keyed by window handle. Entries are never removed in this
-    ''' class.
+    ''' Created on first use and keyed by window handle. Entries are removed when their form
+    ''' closes.
     ''' </summary>
     Private Shared ___Forms As Dictionary(Of IntPtr, FormInfo) = Nothing
     Private Shared ___SyncRoot As Object = New Object()
@@ -755,19 +755,35 @@ Public Class MainStyleManager
                 ' form already registered is ignored.
                 If Not ___Forms.ContainsKey(frm.Handle) Then
                     ___Forms.Add(frm.Handle, New FormInfo With {.Handle = frm.Handle, .Form = frm, .Control = False})
+                    AddHandler frm.FormClosed, AddressOf ___FormClosed
                 End If
 
             End If
 
         End SyncLock
-        ' This parses as Not ((frm Is Nothing) = True), so it runs only for a non-null form.
-        If Not frm Is Nothing = True Then
+        ' This parses as Not ((frm Is Nothing) = True), so it runs only for a non-null form,
+        ' and only once the colours have been built.
+        If Not frm Is Nothing = True AndAlso _Updated Then
             ApplyStyleToReg()
         End If
 
         ' After the first successful build this returns at once, and new forms are painted
         ' only through ApplyStyleToReg above.
         ApplyStyleAsync()
+    End Sub
+
+    Private Shared Sub ___FormClosed(sender As Object, e As FormClosedEventArgs)
+        SyncLock ___ThreadSafeLock
+            If ___Forms Is Nothing Then Return
+            Dim keys As New List(Of IntPtr)
+            For Each info As FormInfo In ___Forms.Values
+                If info.Form Is sender Then keys.Add(info.Handle)
+            Next
+            For Each key As IntPtr In keys
+                ___Forms.Remove(key)
+            Next
+        End SyncLock
+        RemoveHandler DirectCast(sender, Form).FormClosed, AddressOf ___FormClosed
     End Sub
 
     ''' <summary>
