@@ -77,7 +77,12 @@ Public Class TorInstance
                     End If
                 End If
             End If
+            TorProcess.Dispose()
             TorProcess = Nothing
+        End If
+        If TorControl Is Nothing = False Then
+            TorControl.Close()
+            TorControl = Nothing
         End If
 
     End Sub
@@ -160,6 +165,7 @@ Public Class TorInstance
             End If
         Catch ex As Exception
             tor_launchexception = ex
+            tor_constructexception = ex
         End Try
     End Sub
 
@@ -170,6 +176,7 @@ Public Class TorInstance
     Private TSet As TorSettings
     Private Tor_Is_Disposing As Boolean = False
     Private tor_launchexception As Exception = Nothing
+    Private tor_constructexception As Exception = Nothing
     Private TimeOutCount As Integer = 0
     Private TimeoutLaunchSec As Integer = 300
     Private TorBootstrapReady As Boolean = False
@@ -228,6 +235,7 @@ Public Class TorInstance
     Private Function StartTor(ByVal TorPort As Integer, ByVal ControlPort As Integer) As Boolean
         Try
             Me.Tor_Is_Disposing = False
+            Me.tor_launchexception = Me.tor_constructexception
 
             Me.m_SocksPort = TorPort
             Me.m_ControlPort = ControlPort
@@ -476,7 +484,7 @@ Public Class TorInstance
         WriteLine("GETINFO tor")
         Dim ip As String = ReadLine()
 
-        Return ReadLine()
+        Return ip
     End Function
 
     Public Function xxxxx() As String
@@ -658,6 +666,7 @@ Public Class TorInstance
 
             Catch ex As Exception
                 Err = ex
+                Close()
                 Open = False
             End Try
         End Sub
