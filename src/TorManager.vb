@@ -619,7 +619,7 @@ Public Class TorManager
         fictionalTorrcinMemorySanitizedFinal = Replace(fictionalTorrcinMemorySanitizedFinal, cu.push_nextLine_Here, cu.SpaceSeparator)
         fictionalTorrcinMemorySanitizedFinal = Replace(fictionalTorrcinMemorySanitizedFinal, cu.push_nextLine_Here, cu.SpaceSeparator)
         fictionalTorrcinMemorySanitizedFinal = Replace(fictionalTorrcinMemorySanitizedFinal, cu.push_nextLine_Here, cu.SpaceSeparator)
-        File.WriteAllText(Path.Combine(DataDirectory, fs.appNames.Temp_torrc_Filename), fictionalTorrcinMemory)
+        File.WriteAllText(Path.Combine(DataDirectory, fs.appNames.Temp_torrc_Filename), fictionalTorrcinMemorySanitizedFinal)
         Application.DoEvents()
         _localizedString_TorIsExtracting = Localization.GetLocalString(fs.localizedStringIds.TorIsStarting, _localizedStringId_TorIsExtracting, Nothing)
         GotResponseEvetnHandler.Invoke(Nothing, _localizedString_TorIsExtracting, New EventArgs())
