@@ -21,8 +21,8 @@ Partial Public Class TorProxyOcx
     Dim messageBoxWithWEBProxyGetBridge As frmGetTorBridgeWithWebProxy
 
     ''' <summary>
-    ''' Returns Nothing when Tor should connect directly, when the control values are unusable, or
-    ''' when any step throws.
+    ''' Returns Nothing when Tor should connect directly, or when any step throws. Unusable control
+    ''' values raise an ArgumentException instead.
     ''' </summary>
     Private Function igGetUpstreamStaticProxy() As ProxyHub.ProxyInfo
         Try
@@ -59,6 +59,8 @@ Partial Public Class TorProxyOcx
                 ' HTTP_HTTPS maps to ProxyHub's HTTPS type, not to a plain HTTP type.
                 Return New ProxyHub.ProxyInfo(aTorNetworkProxy.ProxyIPorAddress, aTorNetworkProxy.ProxyPort, ProxyHub.ProxyType.HTTPS, False)
             End If
+        Catch ex As ArgumentException
+            Throw
         Catch ex As Exception
 
         End Try
@@ -156,10 +158,12 @@ Partial Public Class TorProxyOcx
                     ''nop..unknown proxy type??
                 End If
             End If
+        Catch ex As ArgumentException
+            Throw
         Catch ex As Exception
 
         End Try
-        ' Any exception returns whatever was appended before it, which may be an empty string.
+        ' Any other exception returns whatever was appended before it, which may be an empty string.
         Return aSb.ToString
 
     End Function
@@ -181,7 +185,7 @@ Partial Public Class TorProxyOcx
         ' One file per friendly name, so each Tor instance keeps its own upstream settings.
         Dim aPath As String = GF.GetApplicationRoamingFolder & meFriendlyName & strings.a103
         Dim aTorNetworkProxy As TorNetworkProxy = ig_GetTorNetworkProxy()
-        ' Writes a default TorNetworkProxy if none is built, so a settings file is always written.
+        ' Writes a default TorNetworkProxy if none is built, so a settings file is still written.
         If aTorNetworkProxy Is Nothing Then aTorNetworkProxy = New TorNetworkProxy
         XMLx.Serialize2XMLfile(Of TorNetworkProxy)(aPath, aTorNetworkProxy)
 
@@ -221,9 +225,8 @@ Partial Public Class TorProxyOcx
 
             Return aTorNetworkProxy
         Catch ex As Exception
-            ' Invalid input does not surface as an error. The caller gets a default
-            ' TorNetworkProxy, and the focused field is the only sign.
-            Return New TorNetworkProxy
+            ' Invalid input surfaces as an error to the caller, with the offending field focused.
+            Throw
         End Try
 
 
