@@ -96,7 +96,7 @@ Partial Public Class TorProxyOcx
             Me.chkUseForclosedAccessibility.Text = My.Resources.TorOcx_UseClosedAccessibility
             Me.pnlEnableClosedAccessibilityFilter.Text = My.Resources.TorOcx_ClosedAccessibilityPanel
             Me.TextBoxAdv2.Text = My.Resources.TorOcx_SearchSpeed
-            Me.chkHideInfoCloser.Text = My.Resources.TorOcx_SearchSpeed
+            Me.chkHideInfoCloser.Text = My.Resources.TorOcx_HideInfoCloser
             Me.lblTranslatedSearch.Text = My.Resources.TorOcx_TranslatedSearch
 
             Dim templatePath As String = GF.ApplicationStartupPath() & My.Resources.TorOcx_BridgeLinesTemplate
@@ -167,6 +167,7 @@ Partial Public Class TorProxyOcx
         Me.ButtonCustom12.Text = tmpText
 
         'I write torrc file's path as text
+        Me.TextBoxAdv14.Text = Localization.GetLocalString(My.Resources.TorOcx_TorrcPathKey, m_FriendlyNameINI, Nothing)
         If PackageInfo.InCryptedFiles() Then
             tmpText = String.Format(My.Resources.TorOcx_ReadMoreCrypted, Me.TextBoxAdv14.Text.Split(":")(0))
             tmpText &= My.Resources.TorOcx_ReadMoreCrypted_1

@@ -75,6 +75,7 @@ Namespace My.Resources
         Friend ReadOnly Property TorOcx_UseClosedAccessibility As String = RM.GetString("TorOcx_UseClosedAccessibility")
         Friend ReadOnly Property TorOcx_ClosedAccessibilityPanel As String = RM.GetString("TorOcx_ClosedAccessibilityPanel")
         Friend ReadOnly Property TorOcx_SearchSpeed As String = RM.GetString("TorOcx_SearchSpeed")
+        Friend ReadOnly Property TorOcx_HideInfoCloser As String = RM.GetString("TorOcx_HideInfoCloser")
         Friend ReadOnly Property TorOcx_TranslatedSearch As String = RM.GetString("TorOcx_TranslatedSearch")
         Friend ReadOnly Property TorOcx_BridgeLinesTemplate As String = RM.GetString("TorOcx_BridgeLinesTemplate")
         Friend ReadOnly Property TorOcx_HowToConfigCrypted As String = RM.GetString("TorOcx_HowToConfigCrypted")
