@@ -390,7 +390,9 @@ Partial Public Class TorProxyOcx
             Next
         End Using
         pb1.Size = bmp.Size
+        Dim oldImage As Image = pb1.Image
         pb1.Image = bmp
+        If oldImage IsNot Nothing Then oldImage.Dispose()
     End Sub
 
     Private Sub UpdateGroupConButtonImage()

@@ -369,7 +369,9 @@ Partial Public Class TorProxyOcx
             End Using
         Else
             ' With config index 0 the strip is replaced by a blank bitmap of the control's width.
+            Dim oldImage As Image = pb1.Image
             pb1.Image = New Bitmap(pb1.Width, pb1.Height)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
             Using myg As Graphics = Graphics.FromImage(pb1.Image)
                 myg.Clear(Color.White)
             End Using
