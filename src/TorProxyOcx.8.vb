@@ -46,8 +46,8 @@ Partial Public Class TorProxyOcx
                             End If
                         Else
                             Dim listerinos As New List(Of String)
-                            ' If this call throws, the inner Catch swallows it without logging and
-                            ' nothing is cached. The next call then tries to resolve again.
+                            ' If this call throws, the inner Catch logs it and nothing is cached.
+                            ' The next call then tries to resolve again.
                             Dim addresses() As IPAddress = System.Net.Dns.GetHostAddresses(ZalsaNo.MM.GF.toPunycodeIDN(up.Hostname))
                             If Not addresses Is Nothing Then
                                 For Each foundip As IPAddress In addresses
@@ -88,7 +88,7 @@ Partial Public Class TorProxyOcx
 
                         End If
                     Catch ex As Exception
-
+                        Me.Logger.WriteLine(ex.Message, LoggerConsole.DebugCode.Error, True)
                     End Try
                 Else
                     'IS IP
@@ -429,7 +429,7 @@ Partial Public Class TorProxyOcx
 
 
                     Catch ex As Exception
-
+                        Me.Logger.WriteLine(ex.Message, LoggerConsole.DebugCode.Error, True)
                     End Try
 
 
