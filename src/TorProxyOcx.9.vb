@@ -325,8 +325,9 @@ Partial Public Class TorProxyOcx
 				Dim aRez As DialogResult
 				aRez = aFile.ShowDialog
 				If aRez = Windows.Forms.DialogResult.OK Then
+					For Each sFile As String In aFile.FileNames
 					Dim aProxyHolder As New ProcessTree.ProcessHolder
-					aProxyHolder.path = aFile.FileName
+					aProxyHolder.path = sFile
 
 					aProxyHolder.FromUser = True
 					' A failed icon lookup is ignored, so the application is still added, just
@@ -345,6 +346,7 @@ Partial Public Class TorProxyOcx
 					If Not String.IsNullOrEmpty(aProxyHolder.ProcessName) Then
 						dtcTor.AddNode(aProxyHolder, True, True)
 					End If
+					Next
 
 
 				End If
