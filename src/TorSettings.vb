@@ -21,7 +21,7 @@ Public Class TorSettings
             ' Path.Combine throws when TorrcFolder is Nothing or holds invalid path
             ' characters; a fallback value is returned instead of an exception.
             Try
-                Return IO.Path.Combine(TorrcFolder, TorrcFolder)
+                Return IO.Path.Combine(TorrcFolder, "torrc")
             Catch ex As Exception
                 Return baa.ben.an()
             End Try
