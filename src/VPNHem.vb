@@ -167,7 +167,7 @@ End Class
     End Function
 
     Public Overrides Function GetHashCode() As Int32
-        Return $"{HostName}:{Port}".GetHashCode()
+        Return StringComparer.CurrentCultureIgnoreCase.GetHashCode($"{HostName}:{Port}")
     End Function
 
     ''' <summary>
