@@ -41,9 +41,9 @@ Public Class frmRequirements
                 Dim str As String = el.GetAttribute("href")
                 If str.ToLowerInvariant().StartsWith(My.Resources.WEB_SCHEME) = True Then
 
-                    ' Keeps the second space-separated part, so a web address here must contain a
+                    ' Keeps the second space-separated part when the web address contains a
                     ' space.
-                    str = Split(str, " ")(1)
+                    If str.Contains(" ") Then str = Split(str, " ")(1)
                 End If
                 MsgBox(str)
             End If
