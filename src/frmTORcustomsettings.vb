@@ -52,6 +52,10 @@ Public Class frmTORcustomsettings
                     Exit Sub
                 Case Windows.Forms.DialogResult.Yes
                     Me.SubSaveChanges()
+                    If Me.hasChanges Then
+                        e.Cancel = True
+                        Exit Sub
+                    End If
                 Case Else
             End Select
         End If
@@ -444,6 +448,7 @@ Public Class frmTORcustomsettings
             btnSave.Enabled = Me.hasChanges
 
         Catch ex As Exception
+            MessageBox.Show(Me, ex.Message, Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
