@@ -35,15 +35,15 @@ Public Class TorBridge
         is_meek = Bridgeline_line.ToLowerInvariant().StartsWith("meek_lite")
 
         If is_meek Then
-            Dim Parametros() As String = Split(Bridgeline_line, " ")
+            Dim Parametros() As String = Bridgeline_line.Split(New Char() {" "c, ","c})
             For Each MiniParametro As String In Parametros
                 If String.IsNullOrEmpty(MiniParametro) Then
 
                 ElseIf MiniParametro.ToLowerInvariant().StartsWith("url=") Then
-                    ' Only the text between the first and second "=" is kept.
-                    meek_url = Split(MiniParametro, "=")(1)
+                    ' All the text after the first "=" is kept.
+                    meek_url = MiniParametro.Substring(4)
                 ElseIf MiniParametro.ToLowerInvariant().StartsWith("front=") Then
-                    meek_Front = Split(MiniParametro, "=")(1)
+                    meek_Front = MiniParametro.Substring(6)
                 End If
             Next
         Else
