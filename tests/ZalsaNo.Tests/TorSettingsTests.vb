@@ -108,6 +108,8 @@ Public Class TorSettingsTests
         AddHandler t.Tick, Sub()
                                Dim dlg = Application.OpenForms.OfType(Of frmTORcustomsettings).FirstOrDefault()
                                If dlg Is Nothing OrElse Not dlg.Visible Then Return
+                               ' Load ends by attaching the undo helper; until then it may still reset the baseline.
+                               If dlg.GetType().GetField("defaultSettingsUndoHelper", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dlg) Is Nothing Then Return
                                t.Stop()
                                dlg.Controls.Find("TextBoxX1", True)(0).Parent.Controls.OfType(Of FastColoredTextBoxNS.FastColoredTextBox).Single().Text = "MaxCircuitDirtiness 600"
                                CType(dlg.Controls.Find("btnSave", True)(0), Button).PerformClick()
