@@ -2,8 +2,8 @@ Imports System.IO
 Imports System.Threading
 
 Public Class InfrastructureTests
-    Private Shared Function Download(url As String, dir As String, ByRef failure As Exception) As Boolean
-        Dim d As New ZalsaNo.ClassFileDownloader With {.FileURL = url, .LocalDirectory = dir, .TimeOut = 10000}
+    Private Shared Function Download(url As String, dir As String, ByRef failure As Exception, Optional minimumKB As Long = 0) As Boolean
+        Dim d As New ZalsaNo.ClassFileDownloader With {.FileURL = url, .LocalDirectory = dir, .TimeOut = 10000, ._FileSizeMustBeGreaterThanKB = minimumKB}
         Dim done As New ManualResetEventSlim(False)
         Dim ok As Boolean = False
         Dim err As Exception = Nothing
@@ -32,6 +32,17 @@ Public Class InfrastructureTests
             Dim files = Directory.GetFiles(dir)
             Assert.Single(files)
             Assert.Equal("hello from the test server", File.ReadAllText(files(0)))
+        End Using
+    End Sub
+
+    ' A file smaller than the minimum size (in KB) is not kept.
+    <Fact>
+    Public Sub FileDownloader_FileBelowTheMinimumSize_IsNotKept()
+        Using server As New TestHttpServer()
+            Dim dir = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
+            Dim err As Exception = Nothing
+            Download(server.Url & "list.txt", dir, err, 1)
+            Assert.True(Not Directory.Exists(dir) OrElse Directory.GetFiles(dir).Length = 0)
         End Using
     End Sub
 

@@ -152,6 +152,9 @@ Public Class ProxyCheckerTests
             Assert.Equal(CInt(ProxyHelperClass.ProxyType.SOCKS5), p.ProxyType)
             Assert.Contains(p, Shown(ocx))
             Assert.Equal("socks5", TypeShown(ocx))
+            DirectCast(Member(ocx, "VirtualSuperGridX1"), VirtualSuperGridXV1).PrimaryGrid.VirtualRows(0).IsSelected = False
+            CallPrivate(ocx, "TestSelected")
+            Assert.Contains(Application.OpenForms.OfType(Of AlertCustom), Function(a) a.msgType = AlertCustom.msgTypeEnum.MsgExclamation)
             DirectCast(Member(ocx, "VirtualSuperGridX1"), VirtualSuperGridXV1).PrimaryGrid.VirtualRows(0).IsSelected = True
             CallPrivate(ocx, "deleteSelectedProxies")
             Paste(ocx, "127.0.0.1:8080", 3)

@@ -94,4 +94,19 @@ Public Class ProxyHubTests
         Assert.Equal(before.ProxyServer, after.ProxyServer)
         Assert.Equal(before.Flags, after.Flags)
     End Sub
+
+    ' Turning the system proxy off keeps the backup, so a restore puts the proxy back.
+    <Fact>
+    Public Sub SystemProxy_NoProxyThenRestore_GivesTheProxyBack()
+        Dim before = WinINETProxyInfo.CreateFromNamedConnection("")
+        Try
+            Assert.True(WinINETProxyInfo.CreateFromStrings("127.0.0.1:3999", "<local>").SetNamedConnection(""))
+            Assert.True(ProxySettingsBackupRestore.BackUpProxySettingsToMemory())
+            Assert.True(ProxySettingsBackupRestore.SetToUseNoProxy())
+            Assert.True(ProxySettingsBackupRestore.RestoreProxySettingsFromMemory())
+            Assert.Equal("127.0.0.1:3999", ProxyIE.GetCurrentProxy().ProxyServer)
+        Finally
+            before.SetNamedConnection("")
+        End Try
+    End Sub
 End Class

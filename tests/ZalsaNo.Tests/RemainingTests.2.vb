@@ -53,6 +53,16 @@ Public Class RemainingAlertTests
             c.init("customurlholder")
             Assert.Equal(2, c.itemCount)
             Assert.Equal("https://check.example/ip", c.DropDownList.Nodes(1).Cells(0).TagString)
+            ' A second add of a listed address is refused; a new one is saved beside the restored one.
+            c.AddItem("https://check.example/ip")
+            c.AddItem("https://b.example/")
+            Assert.Equal(3, c.itemCount)
+        End Using
+        Using f As New Form, c As New ComboTreeX With {.FilePath = file}
+            f.Controls.Add(c)
+            f.Show()
+            c.init("customurlholder")
+            Assert.Equal(3, c.itemCount)
         End Using
         IO.File.Delete(file)
     End Sub

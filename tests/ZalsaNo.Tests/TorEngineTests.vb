@@ -102,5 +102,8 @@ Public Class TorEngineTests
         Dim kept = TorManager.ArrangeBridgeLines(input).Split({Environment.NewLine}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal({valid1, valid2}, kept)
         Assert.False(TorManager.isValidBridgeLine("obfs4 no-address-here cert=abc"))
+        Dim meek As New TorBridge("meek_lite 192.0.2.1:80 url=https://meek.example/?a=b,front=ajax.example")
+        Assert.Equal("https://meek.example/?a=b", meek.URL)
+        Assert.Equal("ajax.example", meek.front)
     End Sub
 End Class
