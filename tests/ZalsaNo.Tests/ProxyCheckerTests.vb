@@ -137,7 +137,7 @@ Public Class ProxyCheckerTests
         Return CStr(view("col_ProxyType", 0).Value)
     End Function
 
-    ' C1: text copied while the watcher is open becomes a list entry of the chosen type, and the
+    ' Text copied while the watcher is open becomes a list entry of the chosen type, and the
     ' grid's Type column names that type.
     <Fact>
     Public Sub PastedText_AddsItsProxy_WithTheChosenType()
@@ -164,7 +164,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' C3: a Normal test fetches the custom URL through the proxy: a live tinyproxy is working.
+    ' A Normal test fetches the custom URL through the proxy: a live tinyproxy is working.
     <Fact>
     Public Sub NormalTest_ThroughLiveProxy_MarksItWorking()
         Using server As New TestHttpServer
@@ -188,7 +188,7 @@ Public Class ProxyCheckerTests
         End Using
     End Sub
 
-    ' C3: nothing listens on the proxy's port: the test marks it down.
+    ' Nothing listens on the proxy's port: the test marks it down.
     <Fact>
     Public Sub NormalTest_DeadPort_MarksItDown()
         Using server As New TestHttpServer
@@ -209,7 +209,7 @@ Public Class ProxyCheckerTests
         End Using
     End Sub
 
-    ' C6: the type, anonymity and favourites filters show only the proxies they name.
+    ' The type, anonymity and favourites filters show only the proxies they name.
     <Fact>
     Public Sub Filters_AndFavourites_SelectWhatTheySay()
         PrepareProfile()
@@ -244,7 +244,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' C6: the export writes the listed proxies as CSV lines under a header.
+    ' The export writes the listed proxies as CSV lines under a header.
     <Fact>
     Public Sub Export_WritesTheListAsCsv()
         PrepareProfile()
@@ -263,7 +263,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' C7: a backup (.gz) restored into an emptied list gives the same list back.
+    ' A backup (.gz) restored into an emptied list gives the same list back.
     <Fact>
     Public Sub Backup_ThenRestore_GivesTheSameList()
         PrepareProfile()
@@ -284,7 +284,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' Issue 25: the list and the favourites are saved and a new checker reads them back.
+    ' The list and the favourites are saved and a new checker reads them back.
     <Fact>
     Public Sub ListAndFavourites_AreKeptForTheNextChecker()
         PrepareProfile()
@@ -306,7 +306,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' Issue 25: on a fresh profile (no saved list) Restore reads the chosen backup into the list.
+    ' On a fresh profile (no saved list) Restore reads the chosen backup into the list.
     <Fact>
     Public Sub Restore_OnAFreshProfile_LoadsTheBackup()
         PrepareProfile()
@@ -334,7 +334,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' C5: "Set to System Proxy" writes the LAN proxy; "No Proxy / Restore Defaults" puts the old one back.
+    ' "Set to System Proxy" writes the LAN proxy; "No Proxy / Restore Defaults" puts the old one back.
     <Fact>
     Public Sub SetSystemProxy_ThenNoProxy_RestoresTheSetting()
         PrepareProfile()
@@ -359,7 +359,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' C2: the list update downloads the list server's newer list and merges its proxies.
+    ' The list update downloads the list server's newer list and merges its proxies.
     <Fact>
     Public Sub ListUpdate_FromTheListServer_MergesItsProxies()
         PrepareProfile()
@@ -385,7 +385,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' Issue 18: the Proxy Chain tab chains tinyproxy and microsocks to a local web server; Stop
+    ' The Proxy Chain tab chains tinyproxy and microsocks to a local web server; Stop
     ' closes the listener.
     <Fact>
     Public Sub ProxyChainTab_CarriesARequestThroughTwoProxies_StopClosesIt()
@@ -415,7 +415,7 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' Issue 25: a ticked proxy of the Proxy Chain tab is left out of the chain; unticked, it is back.
+    ' A ticked proxy of the Proxy Chain tab is left out of the chain; unticked, it is back.
     <Fact>
     Public Sub ProxyChainTab_SkipsATickedProxy()
         PrepareProfile()
