@@ -84,7 +84,7 @@ Partial Class TorProxyOcx
     Public Sub New()
         InitializeComponent()
         InitializeComponent2()
-        ' The other names of one control (TorProxyOcx.10.vb).
+        ' The other names of one control (TorProxyOcx.Wiring.vb).
         ButtonX1 = StartTorProxy : btnStartTor = StartTorProxy : btnStart1 = StartTorProxy : btnStart2 = StartTorProxy : btnStart3 = StartTorProxy
         btnStart4 = StartTorProxy : btnStartMain = StartTorProxy : StartStopButton = StartTorProxy : btnTorStop = StopTorProxy
         ButtonX7 = btnCancel : ProgressStatus = CircularProgress3 : CircularProgressTor = CircularProgress3 : ProgressBarTor = AeroCircleTorStatus
@@ -99,7 +99,7 @@ Partial Class TorProxyOcx
 
     ''' <summary>
     ''' The control as the code lays it out: SuperTabControl1 on top, its tab 0 the main page, tabs 1
-    ''' to 6 the containers SyncGuiToSelectedTab (TorProxyOcx.8.vb) sizes and brings to front.
+    ''' to 6 the containers SyncGuiToSelectedTab (TorProxyOcx.KillSwitch.vb) sizes and brings to front.
     ''' </summary>
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent2()

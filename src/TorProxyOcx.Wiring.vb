@@ -4,7 +4,7 @@
 ''' </summary>
 Partial Public Class TorProxyOcx
 
-#Region "Other names of one control (set in Sub New, TorProxyOcx.10.Designer.vb)"
+#Region "Other names of one control (set in Sub New, TorProxyOcx.Wiring.Designer.vb)"
     Friend ReadOnly Property ButtonX1 As ButtonX
     Friend ReadOnly Property btnStartTor As ButtonX
     Friend ReadOnly Property btnStart1 As ButtonX

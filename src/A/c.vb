@@ -1,5 +1,5 @@
 Namespace Global.A
-    ''' <summary>The markup helpers ProxyTesterOcx.3.vb reads as A.Bold and C.LocalButtonImage.</summary>
+    ''' <summary>The markup helpers ProxyTesterOcx.Load.vb reads as A.Bold and C.LocalButtonImage.</summary>
     Public Module c
         Public Function Bold(s As String, Optional color As Object = Nothing, Optional size As String = "") As String
             Return Global.ZalsaNo.Markup.HighLight(s, color, size)

@@ -301,7 +301,7 @@ Partial Public Class GF
         Next
         Return s
     End Function
-    ''' <summary>File extension (with its dot) for a MIME type, from the key-value store of GF.2.vb
+    ''' <summary>File extension (with its dot) for a MIME type, from the key-value store of GF.MimeTypes.vb
     ''' (extension to MIME type); empty when unknown.</summary>
     Public Shared Function GetDefaultExtensionFromMimeType(mime As String) As String
         Try

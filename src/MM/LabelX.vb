@@ -1,6 +1,6 @@
 Namespace MM
     ''' <summary>
-    ''' Markup helpers TorProxyOcx.5.vb calls as LabelX.GetText / LabelX.FormatText. That file
+    ''' Markup helpers TorProxyOcx.LocalProxy.vb calls as LabelX.GetText / LabelX.FormatText. That file
     ''' imports ZalsaNo.MM, and a file-level import is searched before the project-level
     ''' DevComponents.DotNetBar import, so there LabelX means this class; no file that imports
     ''' ZalsaNo.MM or lives in MM names DevComponents' LabelX unqualified.

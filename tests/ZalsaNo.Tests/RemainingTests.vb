@@ -61,7 +61,7 @@ Public Class RemainingTests
         End Using
     End Sub
 
-    ' The Tor window keeps its bridges gzip-compressed and then encrypted (TorProxyOcx.7): reading
+    ' The Tor window keeps its bridges gzip-compressed and then encrypted (TorProxyOcx.Bridges): reading
     ' reverses both steps and gives back the same text.
     <Fact>
     Public Sub Bridges_CompressThenEncrypt_ReadsBackTheSameText()
