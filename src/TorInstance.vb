@@ -482,12 +482,10 @@ Public Class TorInstance
     'Expects "250 tor=xx.xx.xx.xx\n
     Public Function GetRemoteIP() As String
         WriteLine("GETINFO tor")
-        Dim ip As String = ReadLine()
-
-        Return ip
+        Return ReadLine()
     End Function
 
-    Public Function xxxxx() As String
+    Public Function SendInfo() As String
         WriteLine("INFO")
         Dim resp As String = ReadLine()
 
