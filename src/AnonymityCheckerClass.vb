@@ -14,15 +14,15 @@ Public Class AnonymityCheckerClass
     ''' <summary>
     ''' This key selects the localized error text used when the final result fails validation.
     ''' </summary>
-    Private ___whatismyiplang_ As [String] = Localization.LANG_KEYS.AnonymityChecker_Exceptions  '"AnonymityChecker_Exceptions"
+    Private exceptionsLangSection As [String] = Localization.LANG_KEYS.AnonymityChecker_Exceptions  '"AnonymityChecker_Exceptions"
 
-    Private ____proxyItem___ As ProxyItem = Nothing
-    Private ____exception___ As Exception = Nothing
+    Private _proxyItem As ProxyItem = Nothing
+    Private _exception As Exception = Nothing
     ''' <summary>
     ''' This is only a default; Start overwrites it with the caller's timeout before every run.
     ''' </summary>
     Private ___timeout_MS As Integer = 20000 '20 sec 
-    Private ___shouldstop As Boolean = False
+    Private _shouldStop As Boolean = False
 
     ''' <summary>
     ''' One instance per protocol probe. It is created only when the probe returned a nonzero level,
@@ -35,11 +35,11 @@ Public Class AnonymityCheckerClass
     End Class
 
     Public Sub New(ByVal Proxy_ As ProxyItem)
-        Me.____proxyItem___ = Proxy_
+        Me._proxyItem = Proxy_
     End Sub
 
     Public Sub New(ByVal ProxyIP As String, ByVal Port As Integer)
-        Me.____proxyItem___ = New ProxyItem() With {.IPaddress = ProxyIP, .Port = Port}
+        Me._proxyItem = New ProxyItem() With {.IPaddress = ProxyIP, .Port = Port}
     End Sub
 
 
@@ -49,18 +49,18 @@ Public Class AnonymityCheckerClass
     ''' </summary>
     Public Sub Start(ByVal timeoutms As Integer)
         ' A cancelled checker never starts again; a new instance is needed.
-        If ___shouldstop Then Return
+        If _shouldStop Then Return
         ___timeout_MS = timeoutms
         ThreadPool.QueueUserWorkItem(AddressOf StartAnonymityCheck)
     End Sub
 
     Public Sub cancel()
-        ___shouldstop = True
+        _shouldStop = True
     End Sub
     Private Sub StartAnonymityCheck(ByVal d As Object)
         Dim ProxyTypeDetailsResult As ProxyHelperClass.ProxyTypeDetails = Nothing
-        Me.____exception___ = Nothing
-        Dim _exchange_ As [String] = Localization.Translate
+        Me._exception = Nothing
+        Dim errorMessage As [String] = Localization.Translate
 #Disable Warning IDE0059 ' Unnecessary assignment of a value
         ' Both start at 0, and the later "> 0" tests treat 0 as no level found.
         Dim NumThreadsFinished As Integer = 0
@@ -75,11 +75,11 @@ Public Class AnonymityCheckerClass
             Dim _noneed As Boolean = False
             ' ProxyType values of 1 or below take the generic path, which probes HTTPS and the
             ' SOCKS variants.
-            If Me.____proxyItem___.ProxyType <= 1 Then
+            If Me._proxyItem.ProxyType <= 1 Then
                 '' if igone, http, we will perform HTTP, HTTPS tests
                 _noneed = True
             Else
-                Dim requested_type_ = CType(Me.____proxyItem___.ProxyType, ProxyHelperClass.ProxyType)
+                Dim requested_type_ = CType(Me._proxyItem.ProxyType, ProxyHelperClass.ProxyType)
                 If requested_type_ = ProxyHelperClass.ProxyType.FAILED _
                     Or requested_type_ = ProxyHelperClass.ProxyType.UNKNOWN Then
                     '' if the supplied one was failed or unknown,
@@ -93,8 +93,8 @@ Public Class AnonymityCheckerClass
             End If
             '' - check what type of protocol we have
 
-            Dim __curlhelper___ As New CURLhelper(True)
-            Dim curlToUse As String = __curlhelper___._CurlPath
+            Dim curlFiles As New CURLhelper(True)
+            Dim curlToUse As String = curlFiles._CurlPath
 
             ' Our own public IP is fetched first, with port 0, type UNKNOWN and a 10000 ms
             ' timeout. GetProxyAnonymityType later compares it with what the target sees through
@@ -132,7 +132,7 @@ Public Class AnonymityCheckerClass
             End If
             '' ------------------------------- PROXY TYPE FOUND SHOULD WORK WITHOUT RETURN RESULTS ------------------------------- 
             Dim ProxyCheckUrl_ As String = ProxyCheckerSingleClass.IPdetailedURL
-            Dim curlPath_ As String = __curlhelper___._CurlPath
+            Dim curlPath_ As String = curlFiles._CurlPath
 
             If _noneed Then
                 '' if no need, we will perform HTTPS and SOCKS tests!
@@ -156,15 +156,15 @@ Public Class AnonymityCheckerClass
                                                        Dim socksversiontype As ProxyHelperClass.ProxyType = ProxyHelperClass.ProxyType.HTTPS
                                                        Dim checkip_str As String = ProxyHelperClass.DownloadStringWithCURL(curlPath_,
                                                                                                                            ProxyCheckUrl_,
-                                                                                                                           Me.____proxyItem___.IPaddress,
-                                                                                                                           Me.____proxyItem___.Port,
+                                                                                                                           Me._proxyItem.IPaddress,
+                                                                                                                           Me._proxyItem.Port,
                                                                                                                            socksversiontype,
                                                                                                                            ___timeout_MS, 1, 1, 0)
                                                        ' A null or empty answer means the proxy did not
                                                        ' serve the page over this protocol, and the
                                                        ' variable stays Nothing.
                                                        If Not String.IsNullOrEmpty(checkip_str) Then
-                                                           Dim _res = ProxyHelperClass.GetProxyAnonymityType(Me.____proxyItem___.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
+                                                           Dim _res = ProxyHelperClass.GetProxyAnonymityType(Me._proxyItem.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
                                                            ' The details' ProxyType value is stored as the
                                                            ' level, and 0 counts as no usable answer. The other
                                                            ' three cases follow the same rule.
@@ -185,12 +185,12 @@ Public Class AnonymityCheckerClass
                                                        Dim socksversiontype As ProxyHelperClass.ProxyType = ProxyHelperClass.ProxyType.SOCKS4
                                                        Dim checkip_str As String = ProxyHelperClass.DownloadStringWithCURL(curlPath_,
                                                                                                                            ProxyCheckUrl_,
-                                                                                                                           Me.____proxyItem___.IPaddress,
-                                                                                                                           Me.____proxyItem___.Port,
+                                                                                                                           Me._proxyItem.IPaddress,
+                                                                                                                           Me._proxyItem.Port,
                                                                                                                            socksversiontype,
                                                                                                                            ___timeout_MS, 1, 1, 0)
                                                        If Not String.IsNullOrEmpty(checkip_str) Then
-                                                           Dim _res = ProxyHelperClass.GetProxyAnonymityType(Me.____proxyItem___.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
+                                                           Dim _res = ProxyHelperClass.GetProxyAnonymityType(Me._proxyItem.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
                                                            If Not _res.ProxyType = 0 Then
                                                                SOCKS4_result_type = New CheckResultClass()
                                                                With SOCKS4_result_type
@@ -208,12 +208,12 @@ Public Class AnonymityCheckerClass
                                                        Dim socksversiontype As ProxyHelperClass.ProxyType = ProxyHelperClass.ProxyType.SOCKS4A
                                                        Dim checkip_str As String = ProxyHelperClass.DownloadStringWithCURL(curlPath_,
                                                                                                                            ProxyCheckUrl_,
-                                                                                                                           Me.____proxyItem___.IPaddress,
-                                                                                                                           Me.____proxyItem___.Port,
+                                                                                                                           Me._proxyItem.IPaddress,
+                                                                                                                           Me._proxyItem.Port,
                                                                                                                            socksversiontype,
                                                                                                                            ___timeout_MS, 1, 1, 0)
                                                        If Not String.IsNullOrEmpty(checkip_str) Then
-                                                           Dim _res = ProxyHelperClass.GetProxyAnonymityType(Me.____proxyItem___.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
+                                                           Dim _res = ProxyHelperClass.GetProxyAnonymityType(Me._proxyItem.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
                                                            If Not _res.ProxyType = 0 Then
                                                                SOCKS4a_result_type = New CheckResultClass()
                                                                With SOCKS4a_result_type
@@ -231,12 +231,12 @@ Public Class AnonymityCheckerClass
                                                        Dim socksversiontype As ProxyHelperClass.ProxyType = ProxyHelperClass.ProxyType.SOCKS5
                                                        Dim checkip_str As String = ProxyHelperClass.DownloadStringWithCURL(curlPath_,
                                                                                                                            ProxyCheckUrl_,
-                                                                                                                           Me.____proxyItem___.IPaddress,
-                                                                                                                           Me.____proxyItem___.Port,
+                                                                                                                           Me._proxyItem.IPaddress,
+                                                                                                                           Me._proxyItem.Port,
                                                                                                                            socksversiontype,
                                                                                                                            ___timeout_MS, 1, 1, 0)
                                                        If Not String.IsNullOrEmpty(checkip_str) Then
-                                                           Dim _res = ProxyHelperClass.GetProxyAnonymityType(Me.____proxyItem___.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
+                                                           Dim _res = ProxyHelperClass.GetProxyAnonymityType(Me._proxyItem.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
                                                            If Not _res.ProxyType = 0 Then
                                                                SOCKS5_result_type = New CheckResultClass()
                                                                With SOCKS5_result_type
@@ -263,7 +263,7 @@ Public Class AnonymityCheckerClass
 
                 ' This stays 0 only when no probe succeeded, and in that case the follow-up
                 ' request is skipped.
-                Dim _selectedtype_ As Integer = 0
+                Dim selectedType As Integer = 0
                 ' The priority order is SOCKS5 with SOCKS4A, then SOCKS5 with SOCKS4, SOCKS5,
                 ' SOCKS4A, SOCKS4 and finally HTTPS. Whenever SOCKS5 answered, its details and
                 ' level are used; the combined type only picks the protocol for the follow-up
@@ -273,27 +273,27 @@ Public Class AnonymityCheckerClass
                     ' From here on NumThreadsFinished holds the chosen probe's level, which is
                     ' compared with the follow-up level below.
                     NumThreadsFinished = CInt(SOCKS5_result_type._details.ProxyType)
-                    _selectedtype_ = ProxyHelperClass.ProxyType.SOCKS5_SOCKS4A
+                    selectedType = ProxyHelperClass.ProxyType.SOCKS5_SOCKS4A
                 ElseIf Not SOCKS5_result_type Is Nothing AndAlso Not SOCKS4_result_type Is Nothing Then
                     ProxyTypeDetailsResult = SOCKS5_result_type._details
                     NumThreadsFinished = CInt(SOCKS5_result_type._details.ProxyType)
-                    _selectedtype_ = ProxyHelperClass.ProxyType.SOCKS5_SOCKS4
+                    selectedType = ProxyHelperClass.ProxyType.SOCKS5_SOCKS4
                 ElseIf Not SOCKS5_result_type Is Nothing Then
                     ProxyTypeDetailsResult = SOCKS5_result_type._details
                     NumThreadsFinished = CInt(SOCKS5_result_type._details.ProxyType)
-                    _selectedtype_ = ProxyHelperClass.ProxyType.SOCKS5
+                    selectedType = ProxyHelperClass.ProxyType.SOCKS5
                 ElseIf Not SOCKS4a_result_type Is Nothing Then
                     ProxyTypeDetailsResult = SOCKS4a_result_type._details
                     NumThreadsFinished = CInt(SOCKS4a_result_type._details.ProxyType)
-                    _selectedtype_ = ProxyHelperClass.ProxyType.SOCKS4A
+                    selectedType = ProxyHelperClass.ProxyType.SOCKS4A
                 ElseIf Not SOCKS4_result_type Is Nothing Then
                     ProxyTypeDetailsResult = SOCKS4_result_type._details
                     NumThreadsFinished = CInt(SOCKS4_result_type._details.ProxyType)
-                    _selectedtype_ = ProxyHelperClass.ProxyType.SOCKS4
+                    selectedType = ProxyHelperClass.ProxyType.SOCKS4
                 ElseIf Not HTTPS_socks_result_type Is Nothing Then
                     ProxyTypeDetailsResult = HTTPS_socks_result_type._details
                     NumThreadsFinished = CInt(HTTPS_socks_result_type._details.ProxyType)
-                    _selectedtype_ = ProxyHelperClass.ProxyType.HTTPS
+                    selectedType = ProxyHelperClass.ProxyType.HTTPS
                 Else
                     ProxyTypeDetailsResult = Nothing
                 End If
@@ -304,16 +304,16 @@ Public Class AnonymityCheckerClass
                 If Not ProxyTypeDetailsResult Is Nothing Then
                     Dim connectionExtended As ProxyHelperClass.ProxyTypeDetails = Nothing
                     Try
-                        Dim mainproxytpe = CType(_selectedtype_, ProxyHelperClass.ProxyType)
+                        Dim mainproxytpe = CType(selectedType, ProxyHelperClass.ProxyType)
                         Dim checkip_str As String = ProxyHelperClass.DownloadStringWithCURL(curlPath_,
                                                                               ProxyCheckerSingleClass.IPdetailedURL_HTTP,
-                                                                              Me.____proxyItem___.IPaddress,
-                                                                              Me.____proxyItem___.Port,
+                                                                              Me._proxyItem.IPaddress,
+                                                                              Me._proxyItem.Port,
                                                                               mainproxytpe,
                                                                               ___timeout_MS, 1, 1, 0)
 
                         If Not String.IsNullOrEmpty(checkip_str) Then
-                            connectionExtended = ProxyHelperClass.GetProxyAnonymityType(Me.____proxyItem___.IPaddress,
+                            connectionExtended = ProxyHelperClass.GetProxyAnonymityType(Me._proxyItem.IPaddress,
                                                                                         MyRealIPCheck_fromCurl,
                                                                                         checkip_str)
                             If Not connectionExtended.ProxyType = 0 Then
@@ -328,10 +328,10 @@ Public Class AnonymityCheckerClass
                     ' second result of 0, 3 or more leaves Anonymity at 3 with the first details.
                     If NumThreadsFinished > 0 Then
                         If NumThreadsFinished_succ > 0 AndAlso NumThreadsFinished_succ < NumThreadsFinished Then
-                            Me.____proxyItem___.Anonymity = NumThreadsFinished_succ
+                            Me._proxyItem.Anonymity = NumThreadsFinished_succ
                             ProxyTypeDetailsResult = connectionExtended
                         Else
-                            Me.____proxyItem___.Anonymity = NumThreadsFinished
+                            Me._proxyItem.Anonymity = NumThreadsFinished
                         End If
                     End If
                 End If
@@ -350,15 +350,15 @@ Public Class AnonymityCheckerClass
                                                Try
                                                    Dim checkip_str As String = ProxyHelperClass.DownloadStringWithCURL(curlPath_,
                                                                                                      ProxyCheckUrl_,
-                                                                                                     Me.____proxyItem___.IPaddress,
-                                                                                                     Me.____proxyItem___.Port,
-                                                                                                     CType(Me.____proxyItem___.ProxyType, ProxyHelperClass.ProxyType),
+                                                                                                     Me._proxyItem.IPaddress,
+                                                                                                     Me._proxyItem.Port,
+                                                                                                     CType(Me._proxyItem.ProxyType, ProxyHelperClass.ProxyType),
                                                                                                      ___timeout_MS, 1, 1, 0)
                                                    ' Debug.WriteLine is compiled out of release builds,
                                                    ' so this has no effect there.
                                                    Debug.WriteLine(checkip_str)
                                                    If Not String.IsNullOrEmpty(checkip_str) Then
-                                                       specific_socks_result_type = ProxyHelperClass.GetProxyAnonymityType(Me.____proxyItem___.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
+                                                       specific_socks_result_type = ProxyHelperClass.GetProxyAnonymityType(Me._proxyItem.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
                                                        If Not specific_socks_result_type.ProxyType = 0 Then
                                                            NumThreadsFinished = CInt(specific_socks_result_type.ProxyType)
                                                        End If
@@ -369,13 +369,13 @@ Public Class AnonymityCheckerClass
                                                Try
                                                    Dim checkip_str As String = ProxyHelperClass.DownloadStringWithCURL(curlPath_,
                                                                                                                        ProxyCheckerSingleClass.IPdetailedURL_HTTP,
-                                                                                                                       Me.____proxyItem___.IPaddress,
-                                                                                                                       Me.____proxyItem___.Port,
-                                                                                                                       CType(Me.____proxyItem___.ProxyType, ProxyHelperClass.ProxyType),
+                                                                                                                       Me._proxyItem.IPaddress,
+                                                                                                                       Me._proxyItem.Port,
+                                                                                                                       CType(Me._proxyItem.ProxyType, ProxyHelperClass.ProxyType),
                                                                                                                        ___timeout_MS, 1, 1, 0)
                                                    Debug.WriteLine(checkip_str)
                                                    If Not String.IsNullOrEmpty(checkip_str) Then
-                                                       generic_socks_result_type = ProxyHelperClass.GetProxyAnonymityType(Me.____proxyItem___.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
+                                                       generic_socks_result_type = ProxyHelperClass.GetProxyAnonymityType(Me._proxyItem.IPaddress, MyRealIPCheck_fromCurl, checkip_str)
                                                        If Not generic_socks_result_type.ProxyType = 0 Then
                                                            NumThreadsFinished_succ = CInt(generic_socks_result_type.ProxyType)
                                                        End If
@@ -394,10 +394,10 @@ Public Class AnonymityCheckerClass
                 ' error.
                 If NumThreadsFinished > 0 Then
                     If NumThreadsFinished_succ > 0 AndAlso NumThreadsFinished_succ < NumThreadsFinished Then
-                        Me.____proxyItem___.Anonymity = NumThreadsFinished_succ
+                        Me._proxyItem.Anonymity = NumThreadsFinished_succ
                         ProxyTypeDetailsResult = generic_socks_result_type
                     Else
-                        Me.____proxyItem___.Anonymity = NumThreadsFinished
+                        Me._proxyItem.Anonymity = NumThreadsFinished
                         ProxyTypeDetailsResult = specific_socks_result_type
                     End If
                 End If
@@ -411,42 +411,42 @@ Public Class AnonymityCheckerClass
                         ' A missing result, an invalid real IP, missing IP details or an invalid
                         ' reported IP all set the localized error text, and the Finally below
                         ' turns that text into an exception.
-                        _exchange_ = MM.Localization.GetLocalString("", ___whatismyiplang_, Nothing)
+                        errorMessage = MM.Localization.GetLocalString("", exceptionsLangSection, Nothing)
                         Return
                     End If
                     If Not MM.GF.IsValidIP(ProxyTypeDetailsResult.RealIP) Then
-                        _exchange_ = MM.Localization.GetLocalString("", ___whatismyiplang_, Nothing)
+                        errorMessage = MM.Localization.GetLocalString("", exceptionsLangSection, Nothing)
                         Return
                     End If
                     If ProxyTypeDetailsResult.IpDetails Is Nothing Then
-                        _exchange_ = MM.Localization.GetLocalString("", ___whatismyiplang_, Nothing)
+                        errorMessage = MM.Localization.GetLocalString("", exceptionsLangSection, Nothing)
                         Return
                     End If
                     If Not MM.GF.IsValidIP(ProxyTypeDetailsResult.IpDetails.WhatIsMyIp()) Then
-                        _exchange_ = MM.Localization.GetLocalString("", ___whatismyiplang_, Nothing)
+                        errorMessage = MM.Localization.GetLocalString("", exceptionsLangSection, Nothing)
                         Return
                     End If
                 Catch ex As Exception
                     ' An exception thrown by these checks becomes the message instead, so it
                     ' reaches the caller the same way.
-                    _exchange_ = ex.Message
+                    errorMessage = ex.Message
                 End Try
             Finally
-                ' Any step above that leaves _exchange_ non-empty ends here as an exception, even
+                ' Any step above that leaves errorMessage non-empty ends here as an exception, even
                 ' after a Return, so the outer Catch stores it and Completed still reports it.
-                If Not String.IsNullOrEmpty(_exchange_) Then
-                    Throw New Exception(_exchange_)
+                If Not String.IsNullOrEmpty(errorMessage) Then
+                    Throw New Exception(errorMessage)
                 End If
             End Try
         Catch ex As Exception
             ' The exception is kept in a field and passed with the proxy item.
             ' ProxyTypeDetailsResult may still be set when the failure came from its validation.
-            Me.____exception___ = ex
+            Me._exception = ex
         Finally
             ' After cancel() no Completed event is raised at all, so a caller must not wait for
             ' one once it has cancelled.
-            If Not ___shouldstop Then
-                RaiseEvent Completed(Me, New System.EventArgs, Me.____exception___, Me.____proxyItem___, ProxyTypeDetailsResult)
+            If Not _shouldStop Then
+                RaiseEvent Completed(Me, New System.EventArgs, Me._exception, Me._proxyItem, ProxyTypeDetailsResult)
             End If
         End Try
     End Sub
