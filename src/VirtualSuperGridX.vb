@@ -77,20 +77,10 @@ Public Class VirtualSuperGridXV1
             If itms Is Nothing Then Exit Sub
 
             'use hash set for O(1) previously O(itms.count)
-            Dim lookupMatchHash As New Generic.Dictionary(Of Integer, Generic.List(Of ProxyItem))
-            For Each i In itms
-                If i Is Nothing Then Continue For
-                ' Rows are matched by reference, so only the passed items themselves are removed.
-                ' Nothing entries are skipped.
-                Dim h As Integer = System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(i)
-                If Not lookupMatchHash.ContainsKey(h) Then lookupMatchHash.Add(h, New Generic.List(Of ProxyItem))
-                lookupMatchHash(h).Add(i)
-            Next
-
-            VirtualRows.RemoveAll(Function(y)
-                                      Dim same As Generic.List(Of ProxyItem) = Nothing
-                                      Return lookupMatchHash.TryGetValue(System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(y), same) AndAlso same.Exists(Function(x) x Is y)
-                                  End Function)
+            ' Rows are matched by reference, so only the passed items themselves are removed.
+            ' Nothing entries are skipped.
+            Dim lookupMatchHash = itms.Where(Function(i) i IsNot Nothing).ToLookup(Function(i) System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(i))
+            VirtualRows.RemoveAll(Function(y) lookupMatchHash(System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(y)).Any(Function(x) x Is y))
         Catch : End Try
         SetVirtualNodeMode()
     End Sub
@@ -174,18 +164,10 @@ Public Class VirtualSuperGridXV2
             If itms Is Nothing Then Exit Sub
 
             'use hash set for O(1) previously O(itms.count x itms.count)
-            Dim lookupMatchHash As New Generic.Dictionary(Of Integer, Generic.List(Of VPNHolder))
-            For Each i In itms
-                If i Is Nothing Then Continue For
-                Dim h As Integer = System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(i)
-                If Not lookupMatchHash.ContainsKey(h) Then lookupMatchHash.Add(h, New Generic.List(Of VPNHolder))
-                lookupMatchHash(h).Add(i)
-            Next
-
-            VirtualRows.RemoveAll(Function(y)
-                                      Dim same As Generic.List(Of VPNHolder) = Nothing
-                                      Return lookupMatchHash.TryGetValue(System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(y), same) AndAlso same.Exists(Function(x) x Is y)
-                                  End Function)
+            ' Rows are matched by reference, so only the passed items themselves are removed.
+            ' Nothing entries are skipped.
+            Dim lookupMatchHash = itms.Where(Function(i) i IsNot Nothing).ToLookup(Function(i) System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(i))
+            VirtualRows.RemoveAll(Function(y) lookupMatchHash(System.Runtime.CompilerServices.RuntimeHelpers.GetHashCode(y)).Any(Function(x) x Is y))
         Catch : End Try
         SetVirtualNodeMode()
     End Sub
