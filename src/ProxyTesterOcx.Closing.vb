@@ -24,9 +24,10 @@ Partial Public Class ProxyTesterOcx
         ' running.
         On Error Resume Next
 
-        ' Only a close started by the user goes ahead; any other close reason is cancelled here
-        ' and skips every shutdown step below.
-        If e.CloseReason <> CloseReason.UserClosing Then
+        ' A close by the user, Windows shutdown or logoff, Task Manager, Application.Exit or the
+        ' owner window goes ahead; any other close reason is cancelled here and skips every
+        ' shutdown step below.
+        If Not {CloseReason.UserClosing, CloseReason.WindowsShutDown, CloseReason.TaskManagerClosing, CloseReason.ApplicationExitCall, CloseReason.FormOwnerClosing}.Contains(e.CloseReason) Then
             e.Cancel = True
             Exit Sub
         End If

@@ -284,7 +284,8 @@ Public Class ProxyCheckerTests
         End Try
     End Sub
 
-    ' The list and the favourites are saved and a new checker reads them back.
+    ' The list and the favourites are saved, also when Windows shuts the window down, and a new
+    ' checker reads them back.
     <Fact>
     Public Sub ListAndFavourites_AreKeptForTheNextChecker()
         PrepareProfile()
@@ -293,6 +294,10 @@ Public Class ProxyCheckerTests
         Try
             Paste(ocx, "127.0.0.1:3128", 1)
             CallPrivate(ocx, "Add2Favorites", Items(ocx).Single)
+            Dim shutdown As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+            GetType(Form).GetMethod("OnFormClosing", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, {shutdown})
+            Assert.False(shutdown.Cancel)
+            Assert.False(Member(ocx, "isDirty"))
         Finally
             CloseChecker(form)
         End Try
