@@ -8,9 +8,10 @@ Public Class frmVpn
     Private Sub frmVpn_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         On Error Resume Next
         MM.Devcomponent.MeClosing(Me)
-        ' MeClosing runs even for closes that are cancelled below. Any close not started by the
-        ' user, such as a shutdown or Application.Exit, is always refused.
-        If e.CloseReason <> CloseReason.UserClosing Then
+        ' MeClosing runs even for closes that are cancelled below. A close by the user, Windows
+        ' shutdown or logoff, Task Manager, Application.Exit or the owner window goes ahead; any
+        ' other close is refused.
+        If Not {CloseReason.UserClosing, CloseReason.WindowsShutDown, CloseReason.TaskManagerClosing, CloseReason.ApplicationExitCall, CloseReason.FormOwnerClosing}.Contains(e.CloseReason) Then
             e.Cancel = True
             Exit Sub
         End If

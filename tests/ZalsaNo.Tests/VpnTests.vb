@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 Imports System.Text
 Imports System.Windows.Forms
 Imports DevComponents.DotNetBar.SuperGrid
@@ -14,6 +15,7 @@ Public Class VpnTests
 
     ' VPN window: a server list is read, sorted by score and shown; Connect dials the chosen server's
     ' SSTP host through Windows RAS, whose failure here is logged; the kill switch gets that server's address.
+    ' A Windows shutdown may close the window.
     <Fact>
     Public Sub VpnWindow_ReadsTheServerList_AndConnectReachesTheRasStepForTheChosenServer()
         Dim csv = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".csv")
@@ -44,6 +46,9 @@ Public Class VpnTests
             client.GetKillSwitchIPandPorts(ips, ports)
             Assert.Equal({"127.0.0.11"}, ips.ToArray())
             Assert.Equal({1194}, ports.ToArray())
+            Dim shutdown As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+            GetType(Form).GetMethod("OnFormClosing", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {shutdown})
+            Assert.False(shutdown.Cancel)
             f.Close()
         End Using
     End Sub
