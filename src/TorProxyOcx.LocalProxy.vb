@@ -227,7 +227,7 @@ Partial Public Class TorProxyOcx
 
     ''' <summary>
     ''' A checked node is added to the chooser's must-disabled set and an unchecked node is removed.
-    ''' The main listener's proxy list is then rebuilt.
+    ''' This chooser feeds the before-chainer, so its list is reordered before the path is redrawn.
     ''' </summary>
     Private Sub ProxyOrderChooser_PreviewCheckChanged(sender As Object, node As DevComponents.AdvTree.Node)
         On Error Resume Next
@@ -239,13 +239,13 @@ Partial Public Class TorProxyOcx
             Me.ProxyOrderChooser.RemoveMustDisabledIndex(node)
         End If
 
-        Me.MakeSureServerHostNameIsNotLocalHostAndSetHttpTunnelHostName()
+        Me.ReoderBeforeChainer()
 
         Me.DrawCurrentProxyPath()
     End Sub
 
     ''' <summary>
-    ''' This chooser feeds the before-chainer, so its list is reordered before the path is redrawn.
+    ''' This chooser feeds the main listener, so its proxy list is rebuilt before the path is redrawn.
     ''' </summary>
     Private Sub OrderChooserHttpTunnel_PreviewCheckChanged(sender As Object, node As DevComponents.AdvTree.Node)
         On Error Resume Next
@@ -257,7 +257,7 @@ Partial Public Class TorProxyOcx
             Me.OrderChooserHttpTunnel.RemoveMustDisabledIndex(node)
         End If
 
-        Me.ReoderBeforeChainer()
+        Me.MakeSureServerHostNameIsNotLocalHostAndSetHttpTunnelHostName()
         Me.DrawCurrentProxyPath()
     End Sub
 
