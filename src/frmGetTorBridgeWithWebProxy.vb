@@ -30,6 +30,7 @@ Public Class frmGetTorBridgeWithWebProxy
             ComboBoxEx1.Items.Add("obfs4 - Recommended")
             ComboBoxEx1.Items.Add("meek_lite (Azure)")
             ComboBoxEx1.Items.Add("meek_lite (Amazon)")
+            ComboBoxEx1.Items.Add("snowflake")
 
             If IsPersian Then
                 ComboBoxEx1.Items.Add("i don't know!")
@@ -216,15 +217,15 @@ Public Class frmGetTorBridgeWithWebProxy
         Dim tmpstr = $"obfs4 recommended [{MM.OS.TryToGuessUserCulture().TwoLetterISOLanguageName}]"
         Dim BridgeString2Add = String.Empty
 
-        ' Checks run in order and the first match wins. The last-item test is reached only for
-        ' indices above 3.
-        If ComboBoxEx1.SelectedIndex = 0 Then
+        ' Checks run in order and the first match wins. Index 0 is the "Choose Bridge Type..."
+        ' placeholder, which adds nothing.
+        If ComboBoxEx1.SelectedIndex = 1 Then
             BridgeString2Add = "Obfs4"
-        ElseIf ComboBoxEx1.SelectedIndex = 1 Then
-            BridgeString2Add = "meek_lite (Azure)"
         ElseIf ComboBoxEx1.SelectedIndex = 2 Then
-            BridgeString2Add = "meek_lite (Amazon)"
+            BridgeString2Add = "meek_lite (Azure)"
         ElseIf ComboBoxEx1.SelectedIndex = 3 Then
+            BridgeString2Add = "meek_lite (Amazon)"
+        ElseIf ComboBoxEx1.SelectedIndex = 4 Then
             BridgeString2Add = "snowflake"
         ElseIf ComboBoxEx1.SelectedIndex = ComboBoxEx1.Items.Count - 1 Then
             BridgeString2Add = "I don’t know"

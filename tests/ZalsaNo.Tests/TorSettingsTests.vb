@@ -122,13 +122,20 @@ Public Class TorSettingsTests
         Assert.Contains("MaxCircuitDirtiness 600", StartAndReadTorrc())
     End Sub
 
-    ' Getting bridges through a web proxy: the web-proxy list's public address can't be reached
-    ' here, so updating the list shows the error in a balloon and the dialog stays open.
+    ' Getting bridges through a web proxy: each bridge type (after the placeholder) names its own
+    ' bridge. The web-proxy list's public address can't be reached here, so updating the list
+    ' shows the error in a balloon and the dialog stays open.
     <Fact>
     Public Sub GetBridgesWithWebProxy_UnreachableListUpdate_ShowsTheErrorAndStaysOpen()
         C("ButtonItemGetBridgesWithWebProxy").RaiseClick()
         Dim dlg = Application.OpenForms.OfType(Of frmGetTorBridgeWithWebProxy).Single()
         Try
+            Dim bridgeType As Object = dlg.Controls.Find("ComboBoxEx1", True)(0)
+            Assert.Equal("", dlg.Controls.Find("TextBoxobfs4", True)(0).Text)
+            bridgeType.SelectedIndex = 1
+            Assert.Equal("Obfs4", dlg.Controls.Find("TextBoxobfs4", True)(0).Text)
+            bridgeType.SelectedIndex = 3
+            Assert.Equal("meek_lite (Amazon)", dlg.Controls.Find("TextBoxobfs4", True)(0).Text)
             CType(dlg.Controls.Find("btnUpdateWebProxyList", True)(0), Object).PerformClick()
             Pump(Function() Application.OpenForms.OfType(Of AlertCustom).Any(), 10)
             Assert.NotEmpty(Application.OpenForms.OfType(Of AlertCustom))
