@@ -513,7 +513,6 @@ Public Class TorManager
                 If .ExitNodesType = TorSettings.NodesType.ExitNodes Then
                     torrc_torInstance.AppendFormat(fs.torSettingLog.ExitNodes, .Countries).AppendLine()
                 Else
-                    torrc_torInstance.AppendFormat(fs.torSettingLog.EntryNodes, .Countries).AppendLine()
                     torrc_torInstance.AppendFormat(fs.torSettingLog.ExcludeNodes, .Countries).AppendLine()
                 End If
             End If

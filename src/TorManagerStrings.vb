@@ -64,7 +64,6 @@ Public Class fs
         Public Const AvoidDiskWrites As String = "AvoidDiskWrites {0}"
         Public Const ClientOnly As String = "ClientOnly {0}"
         Public Const ExitNodes As String = "ExitNodes {0}"
-        Public Const EntryNodes As String = "EntryNodes {0}"
         Public Const ExcludeNodes As String = "ExcludeNodes {0}"
         Public Const StrictNodes As String = "StrictNodes {0}"
         Public Const GeoIPFile As String = "GeoIPFile {0}"

@@ -83,11 +83,15 @@ Public Class TorEngineTests
     End Sub
 
     ' A profile whose start failed is stopped and its data folder deleted, so it can start again.
+    ' Countries given as excluded nodes are only excluded, not also made the entry nodes.
     <Fact>
     Public Sub StopTorInstances_AfterAFailedStart_FreesTheProfileAndItsDataFolder()
         Dim name = fs.appNames.tor4_browser
-        Assert.Throws(Of FormatException)(Function() Start(name))
+        Assert.Throws(Of FormatException)(Function() Start(name, "", "{RU}", "", TorSettings.NodesType.ExcludeNodes))
         TorManager.StopTorInstances(name)
+        Dim torrc = File.ReadAllLines(Path.Combine(DataDir(name), fs.appNames.Temp_torrc_Filename))
+        Assert.Contains("ExcludeNodes {ru}", torrc)
+        Assert.DoesNotContain(torrc, Function(l) l.StartsWith("EntryNodes"))
         TorManager.DeleteTorDataFolder(name)
         Assert.False(Directory.Exists(DataDir(name)))
         Assert.Throws(Of FormatException)(Function() Start(name))
