@@ -743,19 +743,18 @@ Public Class Devcomponent
         Dim InputText As String = Convert.ToString(Sender.Text)
         If Not IsNumeric(InputText) Then Sender.Text = ben.an()
         ' Uses the text captured before the reset above, so non-numeric text does not count as
-        ' empty here. With an empty box and the flag False, NumPad0 is refused, so the first digit
-        ' cannot be zero.
+        ' empty here. With an empty box and the flag False, both zero keys are refused, so the first
+        ' digit cannot be zero.
         If String.IsNullOrEmpty(InputText) AndAlso (Not ilkHaneSifirOlabilir) Then
-            If (e.KeyCode = Keys.NumPad0) Then
+            If (e.KeyCode = Keys.NumPad0 Or e.KeyCode = Keys.D0) Then
                 e.Handled = True
                 Return True
             End If
         End If
 
-        ' Only the numeric keypad digits pass; the top-row digit keys are refused. Ctrl+C, V, A
-        ' and X pass, and pasted text is not checked until the next key press resets it if it is
-        ' not numeric.
-        If (e.KeyCode >= Keys.NumPad0 And e.KeyCode <= Keys.NumPad9) Or e.KeyCode = Keys.Delete _
+        ' The digits of the numeric keypad and of the top row (without Shift) pass. Ctrl+C, V, A and X
+        ' pass, and pasted text is not checked until the next key press resets it if it is not numeric.
+        If (e.KeyCode >= Keys.NumPad0 And e.KeyCode <= Keys.NumPad9) Or (e.KeyCode >= Keys.D0 And e.KeyCode <= Keys.D9 And Not e.Shift) Or e.KeyCode = Keys.Delete _
             Or e.KeyCode = Keys.Up Or e.KeyCode = Keys.Down Or e.KeyCode = Keys.Left Or e.KeyCode = Keys.Right _
             Or (e.KeyCode = Keys.C And e.Control) Or (e.KeyCode = Keys.V And e.Control) Or (e.KeyCode = Keys.A And e.Control) _
             Or (e.KeyCode = Keys.X And e.Control) Or e.KeyCode = Keys.Back Then

@@ -45,6 +45,18 @@ Public Class RemainingTests
         End Sub
     End Class
 
+    ' A number box takes the top-row digit keys as well as the keypad's, refuses a leading zero
+    ' from either when asked to, and refuses letters and Shift+digit symbols.
+    <Fact>
+    Public Sub PreventNonNumericInputs_TakesTopRowDigits()
+        Using box As New TextBox
+            Assert.False(Devcomponent.PreventNonNumericInputs(box, New KeyEventArgs(Keys.D7)))
+            Assert.True(Devcomponent.PreventNonNumericInputs(box, New KeyEventArgs(Keys.D0), False))
+            Assert.True(Devcomponent.PreventNonNumericInputs(box, New KeyEventArgs(Keys.D1 Or Keys.Shift)))
+            Assert.True(Devcomponent.PreventNonNumericInputs(box, New KeyEventArgs(Keys.A)))
+        End Using
+    End Sub
+
     ' Pasting an address: bare hex is grouped, other separators become ':', and an address that is
     ' not valid (here all zero) is dropped.
     <Fact>
