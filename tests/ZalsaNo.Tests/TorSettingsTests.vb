@@ -131,11 +131,12 @@ Public Class TorSettingsTests
         Dim dlg = Application.OpenForms.OfType(Of frmGetTorBridgeWithWebProxy).Single()
         Try
             Dim bridgeType As Object = dlg.Controls.Find("ComboBoxEx1", True)(0)
-            Assert.Equal("", dlg.Controls.Find("TextBoxobfs4", True)(0).Text)
+            Dim bridge = dlg.Controls.Find("TextBoxobfs4", True)(0)
+            Assert.Equal("", bridge.Text)
             bridgeType.SelectedIndex = 1
-            Assert.Equal("Obfs4", dlg.Controls.Find("TextBoxobfs4", True)(0).Text)
+            Assert.Equal("Obfs4", bridge.Text)
             bridgeType.SelectedIndex = 3
-            Assert.Equal("meek_lite (Amazon)", dlg.Controls.Find("TextBoxobfs4", True)(0).Text)
+            Assert.Equal("meek_lite (Amazon)", bridge.Text)
             CType(dlg.Controls.Find("btnUpdateWebProxyList", True)(0), Object).PerformClick()
             Pump(Function() Application.OpenForms.OfType(Of AlertCustom).Any(), 10)
             Assert.NotEmpty(Application.OpenForms.OfType(Of AlertCustom))
